@@ -1,0 +1,53 @@
+Partial Class FrmAdmHojaDeRuta
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tbcPestanias As System.Windows.Forms.TabControl
+    Friend WithEvents tabHojaRuta As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvComprobantesHoja As System.Windows.Forms.DataGridView
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvHojaRuta As System.Windows.Forms.DataGridView
+    Friend WithEvents lklNuevas As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents lklDescargadas As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklLiquidadas As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents lklTodas As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnBuscarHoja As System.Windows.Forms.Button
+    Friend WithEvents dtpDesdeHoja As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents dtpHastaHoja As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lklDespachadas As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnNuevaHR As System.Windows.Forms.Button
+    Friend WithEvents cmsHojaRuta As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnModificarHoja As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnDespacharHR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnDescargarHR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLiquidarHR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnHojaCarga As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnProductosDevueltos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnHojaComprobantes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnComprobanteLiquidacionHR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents dgvDetalle As System.Windows.Forms.DataGridView
+    Friend WithEvents spcDchaAbajo As System.Windows.Forms.SplitContainer
+    Friend WithEvents cmsHRCDetalle As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnDescargarBolsa As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents gbxUsuarioResponsable As System.Windows.Forms.GroupBox
+    Friend WithEvents cbxUsuarioResp As System.Windows.Forms.ComboBox
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnModificarResp As System.Windows.Forms.Button
+    Friend WithEvents btnModifUsuarioResp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirComprobantes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsComprobantes As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnImprimirComprobantes1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents colNumeroHojaRuta As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewImageColumn
+End Class
