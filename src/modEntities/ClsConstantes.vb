@@ -1,0 +1,3 @@
+''' <summary>Constants shared by the modules.</summary>
+Public Class ClsConstantes
+End Class

@@ -1,0 +1,47 @@
+#!/usr/bin/env bash
+# The test command: installs what is missing, starts MariaDB on 127.0.0.1, creates the databases
+# from the schema, builds the solution and runs the xunit tests under mono and Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+DB="${LOGISTICA_DB:-logistica_test}"
+
+need=()
+command -v mono >/dev/null || need+=(mono-devel)
+command -v mysqld >/dev/null || need+=(mariadb-server)
+command -v xvfb-run >/dev/null || need+=(xvfb xauth)
+if [ ${#need[@]} -gt 0 ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+fi
+
+if ! mysqladmin ping -h 127.0.0.1 --silent 2>/dev/null; then
+  mkdir -p /run/mysqld && chown mysql:mysql /run/mysqld 2>/dev/null || true
+  (mysqld_safe --bind-address=127.0.0.1 >/dev/null 2>&1 &)
+  for _ in $(seq 1 60); do mysqladmin ping -h 127.0.0.1 --silent 2>/dev/null && break; sleep 1; done
+fi
+
+mysql -uroot <<SQL
+CREATE USER IF NOT EXISTS 'logistica'@'localhost' IDENTIFIED BY 'logistica';
+CREATE USER IF NOT EXISTS 'logistica'@'127.0.0.1' IDENTIFIED BY 'logistica';
+GRANT ALL ON *.* TO 'logistica'@'localhost';
+GRANT ALL ON *.* TO 'logistica'@'127.0.0.1';
+DROP DATABASE IF EXISTS \`$DB\`;
+CREATE DATABASE \`$DB\` CHARACTER SET utf8mb4;
+SQL
+mysql -uroot "$DB" < src/modEntities/schema.sql
+if ! mysql -uroot -e "USE logistica" 2>/dev/null; then
+  mysql -uroot -e "CREATE DATABASE logistica CHARACTER SET utf8mb4"
+  mysql -uroot logistica < src/modEntities/schema.sql
+fi
+
+dotnet build modLogistica.sln -nologo -v q -clp:ErrorsOnly
+RUNNER="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+export MONO_IOMAP=all LOGISTICA_DB="$DB"
+set +e
+xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -nologo "$@" | tee /tmp/xunit-$$.log
+rc=${PIPESTATUS[0]}
+set -e
+sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/p' /tmp/xunit-$$.log | tail -1 |
+  while read -r t e f s; do echo "$((t - f - s)) passed, $((f + e)) failed, $s skipped"; done
+rm -f /tmp/xunit-$$.log
+exit "$rc"
