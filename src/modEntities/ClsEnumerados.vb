@@ -1,5 +1,5 @@
 ''' <summary>The enumerations of the system and the lookup lists it caches for the session.</summary>
-Public Class ClsEnumerados
+Partial Public Class ClsEnumerados
 
     Private Shared _instancia As ClsEnumerados
 

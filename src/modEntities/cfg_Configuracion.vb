@@ -1,5 +1,5 @@
 ''' <summary>The project the system runs for and the parameters read through typed names.</summary>
-Public Class cfg_Configuracion
+Partial Public Class cfg_Configuracion
 
     Public Enum cfg_proyecto
         GENERICO = 0
