@@ -8,6 +8,7 @@ CREATE TABLE sucursal (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NUL
 CREATE TABLE usuario (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100), apellido VARCHAR(100), login VARCHAR(50), activo TINYINT(1) NOT NULL DEFAULT 1,
   superusuario TINYINT(1) NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, roles VARCHAR(200) NOT NULL DEFAULT '');
 CREATE TABLE usuario_permiso (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL, permiso VARCHAR(100) NOT NULL);
+CREATE TABLE permiso (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL UNIQUE, descripcion TEXT, grupo VARCHAR(100));
 CREATE TABLE parametro (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, valor TEXT, descripcion TEXT, acceso INT NOT NULL DEFAULT 0,
   grupos VARCHAR(100), sucursal_id INT NOT NULL DEFAULT 0, UNIQUE KEY (nombre, sucursal_id));
 
@@ -36,5 +37,4 @@ CREATE TABLE parametro (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) N
 INSERT INTO empresa (id, razonsocial, marca, condicion_iva, cuit) VALUES (1, 'Empresa de prueba S.A.', 'Prueba', 'RESPONSABLE INSCRIPTO', '30-00000000-0');
 INSERT INTO localidad (id, nombre) VALUES (1, 'Córdoba');
 INSERT INTO sucursal (id, empresa_id, entidad_id, nro, nombre, direccion, localidad_id, latitud, longitud) VALUES (1, 1, 0, 1, 'Casa central', 'Av. Colón 100', 1, -31.4135, -64.1811);
-INSERT INTO usuario (id, nombre, apellido, login, activo, superusuario, sucursal_id, roles) VALUES (1, 'Admin', 'Sistema', 'admin', 1, 0, 1, 'ADMINISTRADOR');
-INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'LOGISTICA');
+INSERT INTO usuario (id, nombre, apellido, login, activo, superusuario, sucursal_id, roles) VALUES (1, 'Admin', 'Sistema', 'admin', 1, 1, 1, 'ADMINISTRADOR');

@@ -1,4 +1,5 @@
 Imports modEntities
+Imports modPermisos
 Imports Xunit
 
 <Collection("db")>
@@ -21,10 +22,15 @@ Public Class InicioTests
     End Sub
 
     <Fact>
-    Public Sub Permiso_del_usuario_se_lee_de_la_base()
-        Dim u = ClsVariablesSesion.Instancia.Usuario
-        Assert.True(u.vTienePermiso("logistica"))
-        Assert.False(u.vTienePermiso("OTRO PERMISO"))
+    Public Sub Permiso_se_concede_por_la_base_y_se_registra_en_el_catalogo()
+        Dim conn = ClsVariablesSesion.Instancia.getConn
+        Dim u As New usuario With {.nombre = "Sin", .apellido = "Permisos"}
+        u.Insert(conn, Nothing)
+        EntidadBase.Ejecutar("INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (@p0, 'VER HOJA')", conn, Nothing, u.id)
+        Assert.True(ClsPermisos.EstaAutorizadoPara(u, "ver hoja"))
+        Assert.False(ClsPermisos.EstaAutorizadoPara(u, "OTRO PERMISO TEST", False, "", "desc"))
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM permiso WHERE nombre = 'OTRO PERMISO TEST'", conn, Nothing)))
+        Assert.True(ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "OTRO PERMISO TEST"))
     End Sub
 
 End Class
