@@ -31,6 +31,10 @@ Public Class ClsMain
         End Get
     End Property
 
+    Public Shared Function getDefaultValue(t As Type) As Object
+        Return dbCOLUMNS.getDefaultValue(t)
+    End Function
+
     Public Function get_FirstDay(fecha As Date) As Date
         Return ClsVariablesSesion.Instancia.get_FirstDay(fecha)
     End Function

@@ -90,6 +90,36 @@ Public MustInherit Class EntidadBase
         Return id
     End Function
 
+    ''' <summary>A value of the "adicionales" column (see adicional); "" when missing.</summary>
+    Public Function getAdicional(clave As String) As String
+        Return adicional.getValor(CStr(Me.GetType.GetProperty("adicionales")?.GetValue(Me)), clave)
+    End Function
+
+    Public Sub setAdicional(clave As String, valor As Object)
+        Dim p = Me.GetType.GetProperty("adicionales")
+        p.SetValue(Me, adicional.setValor(CStr(p.GetValue(Me)), clave, valor))
+    End Sub
+
+    ''' <summary>The row of table T with the id on the session's connection, or an empty T (for relations that are never Nothing).</summary>
+    Public Shared Function PorId(Of T As New)(id As Integer) As T
+        If id = 0 Then Return New T
+        Dim s = ClsVariablesSesion.Instancia
+        Return If(FillOne(Of T)("SELECT * FROM `" & GetType(T).Name & "` WHERE id = @p0", s.getConn, s.getTrn, id), New T)
+    End Function
+
+    ''' <summary>Fills this object with the first row of the SELECT; False (and unchanged) when there is none.</summary>
+    Protected Function Llenar(sql As String, conn As MySqlConnection, trn As MySqlTransaction, ParamArray params() As Object) As Boolean
+        Using cmd = Comando(sql, conn, trn, params), r = cmd.ExecuteReader()
+            If Not r.Read() Then Return False
+            For i = 0 To r.FieldCount - 1
+                Dim p = Me.GetType.GetProperty(r.GetName(i), BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+                If p IsNot Nothing AndAlso p.CanWrite AndAlso p.GetIndexParameters.Length = 0 Then p.SetValue(Me, Convertir(r.GetValue(i), p.PropertyType))
+            Next
+        End Using
+        EstadoFila = "N"
+        Return True
+    End Function
+
 #Region "Lectura"
     Public Shared Function Convertir(v As Object, t As Type) As Object
         Dim tb = If(Nullable.GetUnderlyingType(t), t)
