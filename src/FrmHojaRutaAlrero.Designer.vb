@@ -254,7 +254,7 @@ Partial Class FrmHojaRutaAlrero
         Me.myMap.Dock = System.Windows.Forms.DockStyle.Fill
         Me.myMap.EmptyTileColor = System.Drawing.Color.Navy
         Me.myMap.GrayScaleMode = False
-        Me.myMap.HelperLineOption = GMap.NET.WindowsForms.HelperLineOptions.DontShowHelperLines
+        Me.myMap.HelperLineOption = GMap.NET.WindowsForms.HelperLineOptions.DontShow
         Me.myMap.LevelsKeepInMemory = 5
         Me.myMap.Location = New System.Drawing.Point(0, 0)
         Me.myMap.MarkersEnabled = True
