@@ -1,4 +1,4 @@
-''' <summary>A client.</summary>
+''' <summary>A client: its id is its entity's id.</summary>
 Public Class cliente
     Inherits EntidadBase
 
@@ -9,5 +9,29 @@ Public Class cliente
     Public Overrides Function ToString() As String
         Return ApeyNom
     End Function
+
+    Public Property entidad_id As Integer
+
+    Private _Entidad As entidad
+    Public Property Entidad As entidad
+        Get
+            If Recargar(_Entidad, entidad_id) Then _Entidad = Uno(Of entidad)(entidad_id)
+            Return _Entidad
+        End Get
+        Set(value As entidad)
+            _Entidad = value
+        End Set
+    End Property
+
+    Private _lst_ClienteUsuarioSucursal As List(Of cliente_usuario_sucursal)
+    Public Property lst_ClienteUsuarioSucursal As List(Of cliente_usuario_sucursal)
+        Get
+            If _lst_ClienteUsuarioSucursal Is Nothing Then _lst_ClienteUsuarioSucursal = Hijos(Of cliente_usuario_sucursal)("cliente_id", id)
+            Return _lst_ClienteUsuarioSucursal
+        End Get
+        Set(value As List(Of cliente_usuario_sucursal))
+            _lst_ClienteUsuarioSucursal = value
+        End Set
+    End Property
 
 End Class
