@@ -44,6 +44,23 @@ Public Class ClsEstilo
         Next
     End Sub
 
+    ''' <summary>The keys of the hot-key names.</summary>
+    Private Shared ReadOnly Teclas As New Dictionary(Of String, Keys)(StringComparer.OrdinalIgnoreCase) From {
+        {"ACEPTAR", Keys.F12}, {"CANCELAR", Keys.Escape}, {"BUSCAR", Keys.F3}, {"BUSCAR2", Keys.F4}, {"NUEVO", Keys.F2}, {"NUEVA", Keys.F2},
+        {"ACCION 1", Keys.F5}, {"ACCION 2", Keys.F6}, {"ACCION 3", Keys.F7}, {"ACCION 4", Keys.F8}}
+
+    ''' <summary>Pressing the key of the name (ACEPTAR F12, CANCELAR Esc, BUSCAR F3, NUEVO F2, ACCION n F5...) on the form clicks the button or item.</summary>
+    Public Sub AddHotKey(frm As Form, boton As Object, clave As String, descripcion As String)
+        If frm Is Nothing OrElse boton Is Nothing OrElse Not Teclas.ContainsKey(clave) Then Return
+        Dim tecla = Teclas(clave)
+        frm.KeyPreview = True
+        AddHandler frm.KeyDown, Sub(s, e)
+                                    If e.KeyData <> tecla Then Return
+                                    e.Handled = True
+                                    If TypeOf boton Is ToolStripItem Then CType(boton, ToolStripItem).PerformClick() Else CType(boton, Button).PerformClick()
+                                End Sub
+    End Sub
+
     ''' <summary>Sets a colour property of the control (ForeColor, BackColor) to a named colour of the palette.</summary>
     Public Shared Sub AplicarPropiedad(c As Control, propiedad As String, nombreColor As String)
         Dim p = c.GetType.GetProperty(propiedad)

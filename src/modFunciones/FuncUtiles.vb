@@ -69,6 +69,16 @@ Public Class FuncUtiles
         Return texto.Split(separador.ToCharArray).Any(Function(p) p.Trim.Equals(palabra.Trim, StringComparison.OrdinalIgnoreCase))
     End Function
 
+    ''' <summary>The image in the bytes, or Nothing when there are none or they are not an image.</summary>
+    Public Shared Function Bytes2Image(bytes As Byte()) As Image
+        If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
+        Try
+            Return Image.FromStream(New MemoryStream(bytes))
+        Catch ex As ArgumentException
+            Return Nothing
+        End Try
+    End Function
+
     ''' <summary>The images side by side, in one image (the spacing in pixels between them).</summary>
     Public Shared Function UnirImagenes(imagenes As IEnumerable(Of Image), Optional espacio As Integer = 1) As Image
         Dim lst = imagenes.Where(Function(i) i IsNot Nothing).ToList
