@@ -6,6 +6,14 @@ Public Class salutacion_categoria
 
     Public Property id As Integer
     Public Property descripcion As String = ""
+    Public Property adicionales As String = ""
+
+    ''' <summary>The mail template kind of the category ("PRESUPUESTO", "PEDIDO EN CAMINO", ...), adicional TIPO; "" for none.</summary>
+    Public ReadOnly Property vTipoAdic As String
+        Get
+            Return getAdicional("TIPO")
+        End Get
+    End Property
 
     ''' <summary>The session's list of categories reloads with the new one.</summary>
     Public Overrides Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer

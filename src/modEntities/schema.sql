@@ -115,9 +115,9 @@ CREATE TABLE vehiculo_estado (id INT AUTO_INCREMENT PRIMARY KEY, vehiculo_id INT
   km_actual DECIMAL(12,2) NOT NULL DEFAULT 0, km_promedio DECIMAL(12,2) NOT NULL DEFAULT 0, adicionales TEXT);
 CREATE TABLE caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, tipo VARCHAR(100) NOT NULL DEFAULT '', descripcion VARCHAR(200) NOT NULL DEFAULT '',
   color VARCHAR(30) NOT NULL DEFAULT '', imagen MEDIUMBLOB, orden INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0);
-CREATE TABLE salutacion_categoria (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL DEFAULT '');
+CREATE TABLE salutacion_categoria (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL DEFAULT '', adicionales TEXT);
 CREATE TABLE salutacion (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, salutacion_categoria_id INT NOT NULL DEFAULT 0,
-  fecha_desde DATETIME NOT NULL DEFAULT '1900-01-01', fecha_hasta DATETIME NOT NULL DEFAULT '1900-01-01');
+  fecha_desde DATETIME NOT NULL DEFAULT '1900-01-01', fecha_hasta DATETIME NOT NULL DEFAULT '1900-01-01', asunto VARCHAR(200) NOT NULL DEFAULT '', texto TEXT);
 CREATE TABLE salutacion_linea (id INT AUTO_INCREMENT PRIMARY KEY, salutacion_id INT NOT NULL DEFAULT 0, cliente_id INT NOT NULL DEFAULT 0,
   fecha_salutacion DATETIME NOT NULL DEFAULT '1900-01-01', vehiculo_estado_id INT NOT NULL DEFAULT 0, equipo_estado_id INT NOT NULL DEFAULT 0, numero INT NOT NULL DEFAULT 0);
 CREATE TABLE formulario_configuracion (id INT AUTO_INCREMENT PRIMARY KEY, nombre_form VARCHAR(100) NOT NULL DEFAULT '', json TEXT, adicionales TEXT);
@@ -138,6 +138,11 @@ CREATE TABLE equipo_estado_operacion (id INT AUTO_INCREMENT PRIMARY KEY, equipo_
 -- == tramites y mapas ==
 
 -- == comunicaciones ==
+CREATE TABLE telefono (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, cod_area VARCHAR(10) NOT NULL DEFAULT '', numero VARCHAR(30) NOT NULL DEFAULT '',
+  descripcion VARCHAR(100) NOT NULL DEFAULT '', mensajes_default TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE comunicacion_linea (id INT AUTO_INCREMENT PRIMARY KEY, comunicacion_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NOT NULL DEFAULT '1900-01-01', motivo_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
+  valoracion VARCHAR(30) NOT NULL DEFAULT '', observaciones TEXT);
 
 -- == start rows ==
 INSERT INTO empresa (id, razonsocial, marca, condicion_iva, cuit) VALUES (1, 'Empresa de prueba S.A.', 'Prueba', 'RESPONSABLE INSCRIPTO', '30-00000000-0');
