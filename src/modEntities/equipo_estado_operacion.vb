@@ -20,6 +20,18 @@ Public Class equipo_estado_operacion
         End Set
     End Property
 
+    Private _Presupuesto As presupuesto
+    Public Property Presupuesto As presupuesto
+        Get
+            If _Presupuesto Is Nothing Then _Presupuesto = PorId(Of presupuesto)(presupuesto_id)
+            Return _Presupuesto
+        End Get
+        Set(value As presupuesto)
+            _Presupuesto = value
+            If value IsNot Nothing Then presupuesto_id = value.id
+        End Set
+    End Property
+
     Public Function FillByPresupuesto(presupuesto_id As Integer, conn As MySqlConnection) As Boolean
         _Equipo_estado = Nothing
         Return Llenar("SELECT * FROM equipo_estado_operacion WHERE presupuesto_id = @p0 ORDER BY id DESC", conn, ClsVariablesSesion.Instancia.getTrn, presupuesto_id)

@@ -134,6 +134,21 @@ CREATE TABLE equipo_estado_operacion (id INT AUTO_INCREMENT PRIMARY KEY, equipo_
 -- == ordenes ==
 
 -- == presupuestos ==
+CREATE TABLE presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, nro_presupuesto VARCHAR(20) NOT NULL DEFAULT '', fechahora DATETIME NOT NULL DEFAULT '1900-01-01 00:00:00',
+  observaciones TEXT, entidad_id INT NOT NULL DEFAULT 0, vehiculo_id INT NOT NULL DEFAULT 0, equipo_id INT NOT NULL DEFAULT 0, cliente_sucursal_id INT NOT NULL DEFAULT 0,
+  forma_pago_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, adicionales TEXT, KEY (fechahora), KEY (entidad_id));
+CREATE TABLE presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL DEFAULT 0, cantidad DECIMAL(18,4) NOT NULL DEFAULT 0,
+  precio DECIMAL(18,4) NOT NULL DEFAULT 0, descuento DECIMAL(18,4) NOT NULL DEFAULT 0, descripcion VARCHAR(250) NOT NULL DEFAULT '', trabajo_precio_id INT NOT NULL DEFAULT 0,
+  producto_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, adicionales TEXT, KEY (presupuesto_id));
+CREATE TABLE presupuesto_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL DEFAULT 0, caracteristica_id INT NOT NULL DEFAULT 0,
+  inicio DATETIME NOT NULL DEFAULT '1900-01-01 00:00:00', fin VARCHAR(19) NOT NULL DEFAULT '1900-01-01 00:00:00', observacion_inicio TEXT, observacion_fin TEXT,
+  usuario_inicio_id INT NOT NULL DEFAULT 0, usuario_fin_id INT NOT NULL DEFAULT 0, KEY (presupuesto_id));
+CREATE TABLE promocion (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL DEFAULT '', tipo VARCHAR(30) NOT NULL DEFAULT 'NORMAL');
+CREATE TABLE promocion_linea (id INT AUTO_INCREMENT PRIMARY KEY, promocion_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  tipo VARCHAR(30) NOT NULL DEFAULT 'PORCENTAJE', descuento DECIMAL(18,4) NOT NULL DEFAULT 0);
+CREATE TABLE tramite (id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0);
+CREATE TABLE tramite_linea (id INT AUTO_INCREMENT PRIMARY KEY, tramite_id INT NOT NULL DEFAULT 0, presupuesto_id INT NOT NULL DEFAULT 0, KEY (presupuesto_id));
+CREATE TABLE vehiculo_estado_presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, vehiculo_estado_id INT NOT NULL DEFAULT 0, presupuesto_id INT NOT NULL DEFAULT 0, KEY (presupuesto_id));
 
 -- == tramites y mapas ==
 

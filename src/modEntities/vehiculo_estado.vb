@@ -24,6 +24,21 @@ Public Class vehiculo_estado
         End Set
     End Property
 
+    Private _lstVehiculoEstadoPresupuesto As List(Of vehiculo_estado_presupuesto)
+    ''' <summary>The quotes linked to this check-in.</summary>
+    Public Property lstVehiculoEstadoPresupuesto As List(Of vehiculo_estado_presupuesto)
+        Get
+            If _lstVehiculoEstadoPresupuesto Is Nothing Then
+                Dim s = ClsVariablesSesion.Instancia
+                _lstVehiculoEstadoPresupuesto = If(id = 0, New List(Of vehiculo_estado_presupuesto), FillList(Of vehiculo_estado_presupuesto)("SELECT * FROM vehiculo_estado_presupuesto WHERE vehiculo_estado_id = @p0", s.getConn, s.getTrn, id))
+            End If
+            Return _lstVehiculoEstadoPresupuesto
+        End Get
+        Set(value As List(Of vehiculo_estado_presupuesto))
+            _lstVehiculoEstadoPresupuesto = value
+        End Set
+    End Property
+
     Public ReadOnly Property vDatosCargados As Boolean
         Get
             Return km_actual > 0 OrElse adicional.Leer(adicionales).Values.Any(Function(v) v <> "" AndAlso v <> "NO" AndAlso v <> "0")

@@ -1,0 +1,33 @@
+Imports MySql.Data.MySqlClient
+
+''' <summary>One discount of a promotion: a percentage ("PORCENTAJE") or a fixed amount per unit.</summary>
+Public Class promocion_linea
+    Inherits EntidadBase
+
+    Public Property id As Integer
+    Public Property promocion_id As Integer
+    Public Property descripcion As String = ""
+    Public Property tipo As String = ""
+    Public Property descuento As Decimal
+
+    Private _Promocion As promocion
+    Public Property Promocion As promocion
+        Get
+            If _Promocion Is Nothing OrElse _Promocion.id <> promocion_id Then
+                _Promocion = If(FillOne(Of promocion)("SELECT * FROM promocion WHERE id = @p0", ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn, promocion_id), New promocion)
+            End If
+            Return _Promocion
+        End Get
+        Set(value As promocion)
+            _Promocion = value
+        End Set
+    End Property
+
+    Public ReadOnly Property vDescripcionLarga As String
+        Get
+            Dim valor = If(tipo.ToUpper = "PORCENTAJE", descuento.ToString("0.##") & "%", descuento.ToString("c"))
+            Return (Promocion.descripcion & " - " & descripcion).Trim(" "c, "-"c) & ": " & valor
+        End Get
+    End Property
+
+End Class
