@@ -1,11 +1,11 @@
 Imports MySql.Data.MySqlClient
 
-''' <summary>A person or company the system deals with (clients, users, suppliers).</summary>
+''' <summary>A person or company the system deals with (clients, users, suppliers); a user is an entity with the same id (usuario inherits it).</summary>
 Public Class entidad
     Inherits EntidadBase
 
     Public Property id As Integer
-    Public Property ApeyNom As String = ""
+    Public Overridable Property ApeyNom As String = ""
     Public Property iva As String = "CONSUMIDOR FINAL"
     Public Property cuit As String = ""
     Public Property direccion As String = ""
@@ -15,14 +15,6 @@ Public Class entidad
     Public Overrides Function ToString() As String
         Return ApeyNom
     End Function
-
-    ''' <summary>A user is an entity: the user's id is the entity's id.</summary>
-    Public Shared Widening Operator CType(u As usuario) As entidad
-        If u Is Nothing Then Return Nothing
-        Dim e = Uno(Of entidad)(u.id)
-        If e.id = 0 Then e = New entidad With {.id = u.id, .ApeyNom = u.ApeyNom}
-        Return e
-    End Operator
 
     Public Shared Function FillById(id As Integer, conn As MySqlConnection, Optional trn As MySqlTransaction = Nothing) As entidad
         Return FillOne(Of entidad)("SELECT * FROM entidad WHERE id = @p0", conn, trn, id)

@@ -14,6 +14,19 @@ CREATE TABLE parametro (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) N
 
 -- Area sections: each area adds its tables below its own heading.
 -- == zonas ==
+CREATE TABLE zona (id INT AUTO_INCREMENT PRIMARY KEY, codigo VARCHAR(20) NOT NULL DEFAULT '', nombre VARCHAR(100) NOT NULL DEFAULT '', descripcion VARCHAR(250) NOT NULL DEFAULT '',
+  importe DECIMAL(18,2) NOT NULL DEFAULT 0, color VARCHAR(10) NOT NULL DEFAULT 'FF808080', usuario_id INT NOT NULL DEFAULT 0, usuario_chofer_id INT NOT NULL DEFAULT 0,
+  baja DATETIME NULL, adicionales TEXT, json TEXT);
+CREATE TABLE zona_punto (id INT NOT NULL, zona_id INT NOT NULL, latitud DOUBLE NOT NULL DEFAULT 0, longitud DOUBLE NOT NULL DEFAULT 0, PRIMARY KEY (zona_id, id),
+  FOREIGN KEY (zona_id) REFERENCES zona (id) ON DELETE CASCADE);
+CREATE TABLE cliente_sucursal (id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0, zona_id INT NOT NULL DEFAULT 0, nombre VARCHAR(150) NOT NULL DEFAULT '',
+  direccion VARCHAR(200) NOT NULL DEFAULT '', radio DOUBLE NOT NULL DEFAULT 0, observaciones TEXT, orden_reparto INT NOT NULL DEFAULT 0,
+  latitud DOUBLE NOT NULL DEFAULT 0, longitud DOUBLE NOT NULL DEFAULT 0, json TEXT);
+CREATE TABLE pedido (id INT AUTO_INCREMENT PRIMARY KEY, cliente_sucursal_id INT NOT NULL DEFAULT 0);
+CREATE TABLE agenda_ruta (id INT AUTO_INCREMENT PRIMARY KEY, codigo VARCHAR(20) NOT NULL DEFAULT '', dias VARCHAR(100) NOT NULL DEFAULT '', inicio DATE NULL, fin DATE NULL,
+  hora INT NOT NULL DEFAULT 0, vehiculo_id INT NOT NULL DEFAULT 0);
+CREATE TABLE agenda_ruta_linea (id INT AUTO_INCREMENT PRIMARY KEY, agenda_ruta_id INT NOT NULL, zona_id INT NOT NULL DEFAULT 0, horario DATETIME NULL,
+  FOREIGN KEY (agenda_ruta_id) REFERENCES agenda_ruta (id) ON DELETE CASCADE);
 
 -- == hoja de ruta ==
 

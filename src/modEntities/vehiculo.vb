@@ -58,6 +58,12 @@ Public Class vehiculo
         End Get
     End Property
 
+    Public ReadOnly Property v_Descripcion As String
+        Get
+            Return vChapaMarcaModelo
+        End Get
+    End Property
+
     ''' <summary>The vehicle has what an order or quote needs: a plate and a model.</summary>
     Public ReadOnly Property vDatosCargados As Boolean
         Get
