@@ -1,0 +1,134 @@
+Imports System.IO
+Imports modEntities
+Imports modComunicacion
+Imports modWebServices
+Imports Xunit
+
+<Collection("db")>
+Public Class ExternosTests
+
+    Private ReadOnly conn As MySql.Data.MySqlClient.MySqlConnection = ClsVariablesSesion.Instancia.getConn
+
+    Private Sub Ajustar(nombre As String, valor As String)
+        parametro.GetValor(nombre, valor, "prueba")
+        EntidadBase.Ejecutar("UPDATE parametro SET valor = @p0 WHERE nombre = @p1", conn, Nothing, valor, nombre)
+    End Sub
+
+    ''' <summary>A fresh pickup folder for the mails of the test.</summary>
+    Private Function CarpetaMail() As String
+        Dim c = Path.Combine(Path.GetTempPath(), "ext-mail-" & Guid.NewGuid.ToString("N"))
+        Ajustar("MAIL CARPETA ENVIO", c)
+        Return c
+    End Function
+
+    Private Function Plantilla(tipo As String, asunto As String, texto As String) As salutacion
+        Dim cat As New salutacion_categoria With {.descripcion = "MAIL " & tipo}
+        cat.setAdicional("TIPO", tipo)
+        cat.Insert(conn, Nothing)
+        Dim s As New salutacion With {.empresa_id = 1, .usuario_id = 1, .salutacion_categoria_id = cat.id, .fecha_desde = Date.Today.AddDays(-1),
+                                      .fecha_hasta = Date.Today.AddDays(30), .asunto = asunto, .texto = texto}
+        s.Insert(conn, Nothing)
+        Return s
+    End Function
+
+    Private Function Cliente(email As String) As entidad
+        Dim e As New entidad With {.ApeyNom = "Perez Juan " & Guid.NewGuid.ToString("N").Substring(0, 6), .email = email}
+        e.Insert(conn, Nothing)
+        Return e
+    End Function
+
+    Private Shared Function Recibido(carpeta As String, desde As Date) As String
+        Return String.Join(vbLf, New DirectoryInfo(carpeta).GetFiles.Where(Function(f) f.LastWriteTime >= desde).Select(Function(f) File.ReadAllText(f.FullName)))
+    End Function
+
+    <Fact>
+    Public Sub Mail_pedido_en_camino_llega_a_la_carpeta_con_la_plantilla_llenada_con_la_factura()
+        Dim carpeta = CarpetaMail()
+        Dim pl = Plantilla("PEDIDO EN CAMINO", "Su pedido esta en camino", "Hola [CLIENTE], su compra [COMPROBANTE] por $ [TOTAL] sale hoy [FECHA].")
+        Dim ent = Cliente("juan@example.com")
+        Dim fac As New factura With {.entidad_id = ent.id, .tipo = "B", .nro_factura = "0001-00000042"}
+        fac.Insert(conn, Nothing)
+        Call New factura_linea With {.factura_id = fac.id, .descripcion = "Cemento", .cantidad = 2, .precio = 1500}.Insert(conn, Nothing)
+        Dim seEnvio As Boolean
+        ClsCampaniaComunicacion.EnviarPlantilla(fac.entidad_id, "PEDIDO EN CAMINO", Nothing, Nothing, seEnvio, False, fac, False, 0)
+        Assert.True(seEnvio)
+        Dim eml = File.ReadAllText(Directory.GetFiles(carpeta).Single)
+        Assert.Contains("juan@example.com", eml)
+        Assert.Contains($"Hola {ent.ApeyNom}, su compra B 0001-00000042 por $ {3000D:N2} sale hoy {Date.Today:dd/MM/yyyy}.", eml)
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM salutacion_linea WHERE salutacion_id = @p0 AND cliente_id = @p1", conn, Nothing, pl.id, ent.id)))
+    End Sub
+
+    <Fact>
+    Public Sub Mail_sin_direccion_no_se_envia_y_sin_plantilla_falla()
+        Dim carpeta = CarpetaMail()
+        Plantilla("AVISO TEST", "Aviso", "Texto")
+        Dim seEnvio As Boolean
+        ClsCampaniaComunicacion.EnviarPlantilla(Cliente("").id, "AVISO TEST", Nothing, Nothing, seEnvio, False, Nothing, False, 0)
+        Assert.False(seEnvio)
+        Assert.False(Directory.Exists(carpeta) AndAlso Directory.GetFiles(carpeta).Any)
+        Assert.Throws(Of Exception)(Sub() ClsCampaniaComunicacion.EnviarPlantilla(Cliente("a@b.com").id, "SIN PLANTILLA", Nothing, Nothing, seEnvio, False, Nothing, False, 0))
+    End Sub
+
+    <Fact>
+    Public Sub Mail_de_la_orden_lleva_el_reporte_en_pdf()
+        Dim carpeta = CarpetaMail()
+        Plantilla("ORDEN DE TRABAJO", "Orden de trabajo", "Adjuntamos su orden.")
+        Dim rpt As New Telerik.Reporting.Report With {.DataSource = New List(Of factura_linea) From {New factura_linea With {.descripcion = "Cambio de aceite"}}}
+        Dim ok As Boolean
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() ClsCampaniaComunicacion.EnviarPlantilla(Cliente("taller@example.com").id, "ORDEN DE TRABAJO", New List(Of Telerik.Reporting.Report) From {rpt}, ok))
+        Assert.True(ok)
+        Assert.Contains(vistos, Function(v) v.Contains("taller@example.com"))
+        Dim eml = File.ReadAllText(Directory.GetFiles(carpeta).Single)
+        Assert.Contains("application/pdf", eml)
+        Assert.Contains("ORDEN DE TRABAJO 1.pdf", eml)
+    End Sub
+
+    <Fact>
+    Public Sub SMS_proximo_servicio_llega_al_gateway_con_patente_y_telefono()
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim mar As New marca With {.descripcion = "Ford"} : mar.Insert(conn, Nothing)
+        Dim mdl As New modelo With {.nombre = "Focus", .marca_id = mar.id} : mdl.Insert(conn, Nothing)
+        Dim v As New vehiculo With {.chapa = "AB123CD", .modelo_id = mdl.id} : v.Insert(conn, Nothing)
+        Call New vehiculo_estado With {.vehiculo_id = v.id, .fechahora = New Date(2026, 1, 10), .km_actual = 5000, .km_promedio = 1000}.Insert(conn, Nothing)
+        Dim ws As New ClsMensajes
+        Dim texto = ws.TextoMensajeProximoServicio(v)
+        Assert.Contains("AB123CD Ford Focus", texto)
+        Assert.Contains(New Date(2026, 1, 10).AddDays(300).ToString("(dd/MM/yyyy)"), texto)
+        Assert.Equal("OK", ws.EnviarMensaje("0351-154123456", texto, "77"))
+        Dim rec = Recibido(SmsGateway.Registro.Carpeta, desde)
+        Assert.Contains("telefono=351154123456", rec)
+        Assert.Contains("mensaje=" & texto, rec)
+    End Sub
+
+    <Fact>
+    Public Sub SMS_con_telefono_invalido_no_da_OK()
+        Assert.NotEqual("OK", New ClsMensajes().EnviarMensaje("123", "Hola", "1"))
+        Ajustar("SMS URL", "http://sms.example.com/sms")
+        Try
+            Assert.StartsWith("ERROR", New ClsMensajes().EnviarMensaje("3514123456", "Hola", "1"))
+        Finally
+            Ajustar("SMS URL", "http://127.0.0.1/sms/enviar")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Foto_subida_al_servicio_vuelve_entera_y_en_miniatura()
+        Dim f As New foto
+        f.setAdicional("PATH", "test/" & Guid.NewGuid.ToString("N"))
+        f.setAdicional("NOMBRE", "auto.png")
+        Using bmp As New Bitmap(900, 600), ms As New MemoryStream
+            bmp.Save(ms, Imaging.ImageFormat.Png)
+            f.fotoReal = ms.ToArray
+        End Using
+        Assert.True(ClsFoto.WebServiceAvailable())
+        Assert.True(ClsFoto.SubirWsFoto(f))
+        Dim copia As New foto With {.adicionales = f.adicionales}
+        ClsFoto.GetWsFotosReales(New List(Of foto) From {copia}, True)
+        Assert.Equal(f.fotoReal, copia.fotoReal)
+        ClsFoto.GetWsFotos(New List(Of foto) From {copia}, True)
+        Using ms As New MemoryStream(copia.fotoReal), img = Image.FromStream(ms)
+            Assert.Equal(300, img.Width)
+        End Using
+    End Sub
+
+End Class
