@@ -11,6 +11,19 @@ Public Class cliente
     End Function
 
     Public Property entidad_id As Integer
+    Public Property lista_precio_id As Integer
+    Public Property baja_cliente As DateTime = #1/1/1900#
+
+    Private _lst_Cliente_sucursal As List(Of cliente_sucursal)
+    Public Property lst_Cliente_sucursal As List(Of cliente_sucursal)
+        Get
+            If _lst_Cliente_sucursal Is Nothing Then _lst_Cliente_sucursal = Hijos(Of cliente_sucursal)("cliente_id", id)
+            Return _lst_Cliente_sucursal
+        End Get
+        Set(value As List(Of cliente_sucursal))
+            _lst_Cliente_sucursal = value
+        End Set
+    End Property
 
     Private _Entidad As entidad
     Public Property Entidad As entidad

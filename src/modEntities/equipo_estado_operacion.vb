@@ -9,6 +9,11 @@ Public Class equipo_estado_operacion
     Public Property presupuesto_id As Integer
     Public Property orden_id As Integer
 
+    ''' <summary>Nothing until someone marks the link to be saved (the order and quote saves test it).</summary>
+    Public Sub New()
+        EstadoFila = Nothing
+    End Sub
+
     Private _Equipo_estado As equipo_estado
     Public Property Equipo_estado As equipo_estado
         Get

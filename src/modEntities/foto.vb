@@ -8,6 +8,9 @@ Public Class foto
     Public Property adicionales As String = ""
 
     Public Property fotoReal As Byte()
+    ''' <summary>The file as the screens hand it on, and the bytes to store when the foto is saved.</summary>
+    Public Property foto As Byte()
+    Public Property vArchivoAGuardar As Byte()
 
     Public ReadOnly Property Modelo As modelo
         Get

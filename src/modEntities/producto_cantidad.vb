@@ -11,6 +11,8 @@ Public Class producto_cantidad
 
     ''' <summary>The deposit of the work order the quantity comes from, if any.</summary>
     Public Property v_DepositoOT As Integer
+    ''' <summary>The order product line the quantity is moved for.</summary>
+    Public Property v_orden_linea_id As Integer
 
     Public Function Clone() As producto_cantidad
         Dim c = CType(MemberwiseClone(), producto_cantidad)

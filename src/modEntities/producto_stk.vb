@@ -60,6 +60,35 @@ Public Class producto_stk
     End Property
 
     ''' <summary>The unit is in stock: not sold and its latest movement is an ingress.</summary>
+    Public ReadOnly Property es_producto_stk As Boolean
+        Get
+            Return True
+        End Get
+    End Property
+
+    ''' <summary>The deposit the unit was last moved into.</summary>
+    Public ReadOnly Property v_deposito_id As Integer
+        Get
+            Return vUltimoMovimiento.deposito_id
+        End Get
+    End Property
+
+    ''' <summary>The unit is in stock in the deposit (a deposito or its id; in any deposit when 0).</summary>
+    Public Function get_isStock(dep As Object) As Boolean
+        Dim depId = If(TypeOf dep Is deposito, CType(dep, deposito).id, CInt(If(dep, 0)))
+        Return isStock() AndAlso (depId = 0 OrElse v_deposito_id = depId)
+    End Function
+
+    ''' <summary>A unit of the product in stock in the deposit, other than the ones listed.</summary>
+    Public Shared Function BuscarProductoEnStockDeposito(producto_id As Integer, deposito_id As Integer, excluir As List(Of Integer)) As producto_stk
+        Return FillList(Of producto_stk)("SELECT * FROM producto_stk WHERE producto_id = @p0 AND vendido = 0 ORDER BY id", Conn, Trn, producto_id) _
+               .FirstOrDefault(Function(x) (excluir Is Nothing OrElse Not excluir.Contains(x.id)) AndAlso x.get_isStock(deposito_id))
+    End Function
+
+    Public Shared Widening Operator CType(p As producto_stk) As producto
+        Return p.Producto
+    End Operator
+
     Public Function isStock() As Boolean
         Return Not vendido AndAlso vUltimoMovimiento.Movimiento_estado.tipo = "INGRESO"
     End Function

@@ -23,6 +23,12 @@ Public Class promocion_linea
         End Set
     End Property
 
+    ''' <summary>The lines of the promotions of a type (e.g. GARANTIA) whose description has the text, for a use (e.g. ORDEN CLIENTE: every line of the type serves it).</summary>
+    Public Shared Function FillListByTipo(tipoPromocion As String, texto As String, ordenarPorDescripcion As Boolean, uso As String) As List(Of promocion_linea)
+        Return FillList(Of promocion_linea)("SELECT pl.* FROM promocion_linea pl JOIN promocion p ON p.id = pl.promocion_id WHERE p.tipo = @p0 AND pl.descripcion LIKE @p1 ORDER BY " & If(ordenarPorDescripcion, "pl.descripcion", "pl.id"),
+                                            ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn, tipoPromocion, "%" & texto & "%")
+    End Function
+
     Public ReadOnly Property vDescripcionLarga As String
         Get
             Dim valor = If(tipo.ToUpper = "PORCENTAJE", descuento.ToString("0.##") & "%", descuento.ToString("c"))
