@@ -21,6 +21,15 @@ Namespace My.Resources
         Friend ReadOnly Property EXITO_GUARDAR As String = "Los datos se guardaron correctamente."
 
 
+        ''' <summary>The page of GoogleControl (src/Resources/GoogleMapZonaPunto.html, embedded).</summary>
+        Friend ReadOnly Property GoogleMapZonaPunto As String
+            Get
+                Using r As New IO.StreamReader(GetType(Resources).Assembly.GetManifestResourceStream("modLogistica.GoogleMapZonaPunto.html"))
+                    Return r.ReadToEnd()
+                End Using
+            End Get
+        End Property
+
         Friend ReadOnly Property add As Drawing.Bitmap
             Get
                 Return Blanco()
@@ -40,6 +49,12 @@ Namespace My.Resources
         End Property
 
         Friend ReadOnly Property car_front As Drawing.Bitmap
+            Get
+                Return Blanco()
+            End Get
+        End Property
+
+        Friend ReadOnly Property car_front2_nortario As Drawing.Bitmap
             Get
                 Return Blanco()
             End Get
@@ -111,7 +126,7 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property house_ As Drawing.Bitmap
+        Friend ReadOnly Property house_32x32 As Drawing.Bitmap
             Get
                 Return Blanco()
             End Get

@@ -12,6 +12,7 @@ Public Class sucursal
     Public Property localidad_id As Integer
     Public Property latitud As Double
     Public Property longitud As Double
+    Public Property pic_icon As Byte()
 
     Private _Localidad As localidad
     Public ReadOnly Property Localidad As localidad

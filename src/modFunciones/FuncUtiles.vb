@@ -138,4 +138,12 @@ Public Class FuncUtiles
         Return ruta
     End Function
 
+    ''' <summary>The icon stored as a picture (the branch's pic_icon); Nothing when there is none.</summary>
+    Public Shared Function Bytes2Icon(bytes As Byte()) As Icon
+        If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
+        Using ms As New MemoryStream(bytes), bmp As New Bitmap(ms)
+            Return Icon.FromHandle(bmp.GetHicon())
+        End Using
+    End Function
+
 End Class

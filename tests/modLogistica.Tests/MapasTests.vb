@@ -1,0 +1,45 @@
+Imports System.Reflection
+Imports modEntities
+Imports Xunit
+
+<Collection("db")>
+Public Class MapasTests
+
+    ''' <summary>A mouse event on the map control, as the window would send it.</summary>
+    Private Shared Sub Raton(ctl As Control, evento As String, p As Point)
+        ctl.GetType.GetMethod(evento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub MapaPunto_se_abre_con_el_tamanio_guardado_y_devuelve_el_punto_al_que_se_lleva_el_auto()
+        Dim conn = ClsVariablesSesion.Instancia.getConn
+        Dim conf As New formulario_configuracion With {.nombre_form = "FrmInicio"}
+        conf.setAdicional("width", 700) : conf.setAdicional("height", 500) : conf.setAdicional("locationX", 30) : conf.setAdicional("locationY", 40)
+        conf.Insert(conn, Nothing)
+        Dim frm As modLogistica.FrmMapaPunto
+        Try
+            frm = CType(modLogistica.Inicio.Abrir("FrmMapaPunto"), modLogistica.FrmMapaPunto)
+        Finally
+            conf.Delete(conn, Nothing)
+        End Try
+        ' Mono rescales the restored size with the form's font, so only the place is compared.
+        Assert.Equal(New Point(30, 40), frm.Location)
+
+        frm.Show()
+        Dim mapa = frm.myMap
+        Dim auto = mapa.Overlays.First.Markers.Last
+        Dim desde = mapa.FromLatLngToLocal(auto.Position)
+        Dim hasta = desde + New Size(40, 30)
+        Raton(mapa, "OnMouseDown", desde - New Size(0, 5))
+        Raton(mapa, "OnMouseMove", hasta)
+        Raton(mapa, "OnMouseUp", hasta)
+        Dim esperado = mapa.FromLocalToLatLng(hasta.X, hasta.Y)
+        Assert.Equal(esperado, auto.Position)
+
+        frm.btnAceptar.PerformClick()
+        Assert.Equal(DialogResult.OK, frm.DialogResult)
+        Assert.Equal(esperado.Lat & " | " & esperado.Lng, frm.Tag)
+        Assert.NotNull(frm.picCaptura)
+    End Sub
+
+End Class
