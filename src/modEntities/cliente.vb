@@ -47,4 +47,16 @@ Public Class cliente
         End Set
     End Property
 
+    Private _lst_Telefono As List(Of telefono)
+    ''' <summary>The phones of the client's entity; set to Nothing to read them again.</summary>
+    Public Property lst_Telefono As List(Of telefono)
+        Get
+            If _lst_Telefono Is Nothing Then _lst_Telefono = Hijos(Of telefono)("entidad_id", If(entidad_id > 0, entidad_id, id))
+            Return _lst_Telefono
+        End Get
+        Set(value As List(Of telefono))
+            _lst_Telefono = value
+        End Set
+    End Property
+
 End Class

@@ -131,4 +131,55 @@ Public Class ExternosTests
         End Using
     End Sub
 
+    Private Function NuevaFactura(ptoVta As pto_vta, tipoFactura As String, nro As Integer, ParamArray lineas() As factura_linea) As factura
+        Dim e As New entidad With {.id = 1000000 + New Random().Next(9000000), .ApeyNom = "Cliente Web", .cuit = "20-12345678-6"}
+        e.Insert(conn, Nothing)
+        Dim f As New factura With {.entidad_id = e.id, .tipo = "B", .tipo_factura = tipoFactura, .pto_vta_id = If(ptoVta Is Nothing, 0, ptoVta.id), .nro_factura = $"0001-{nro:00000000}"}
+        f.Insert(conn, Nothing)
+        For Each l In lineas
+            l.factura_id = f.id
+            l.Insert(conn, Nothing)
+        Next
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Factura_electronica_recibe_su_CAE_con_los_totales_y_un_numero_salteado_se_rechaza()
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim pv As New pto_vta With {.nro = New Random().Next(1, 9999), .fe_web_service = True}
+        pv.Insert(conn, Nothing)
+        Dim fac = NuevaFactura(pv, "VENTA", 1, New factura_linea With {.cantidad = 1, .precio = 1210, .iva = 21}, New factura_linea With {.cantidad = 2, .precio = 50, .iva = 0})
+        Dim cae = modFiscal.ClsFacturaElectronica.Autorizar(fac)
+        Assert.Equal(14, cae.Length)
+        Assert.Equal(cae, factura.FillOne(Of factura)("SELECT * FROM factura WHERE id = @p0", conn, Nothing, fac.id).getAdicional("CAE"))
+        Dim rec = Recibido(FacturaElectronica.Registro.Carpeta, desde)
+        Assert.Contains($"pto_vta={pv.nro}", rec)
+        Assert.Contains("tipo=6" & vbCrLf & "numero=1", rec)
+        Assert.Contains("neto=1000.00" & vbCrLf & "iva=210.00" & vbCrLf & "exento=100.00" & vbCrLf & "total=1310.00", rec)
+        Dim nc = NuevaFactura(pv, "NOTA DE CREDITO", 5, New factura_linea With {.cantidad = 1, .precio = 100, .iva = 21})
+        Dim ex = Assert.Throws(Of Exception)(Function() modFiscal.ClsFacturaElectronica.Autorizar(nc))
+        Assert.Contains("no fue autorizado", ex.Message)
+    End Sub
+
+    <Fact>
+    Public Sub Despacho_de_factura_de_la_tienda_web_cambia_el_estado_de_su_orden()
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim fac = NuevaFactura(Nothing, "VENTA", 7)
+        Dim orden = "WEB-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Call New carrito With {.entidad_id = fac.entidad_id, .nro_comprobante = orden, .factura_id = fac.id, .fechahora = Date.Now}.Insert(conn, Nothing)
+        ClsZalritix.CambiarEstadoOrderDespachada(fac)
+        Assert.Contains($"orden={orden}{vbCrLf}estado=DESPACHADA{vbCrLf}comprobante=B 0001-00000007", Recibido(Zalritix.Registro.Carpeta, desde))
+    End Sub
+
+    <Fact>
+    Public Sub Delicoins_suma_por_la_venta_y_la_nota_de_credito_no_puede_quitar_mas_de_lo_ganado()
+        Dim fac = NuevaFactura(Nothing, "VENTA", 8, New factura_linea With {.cantidad = 1, .precio = 5000, .iva = 21})
+        Assert.Equal("", wsDelicoinsHelper.ActualizarDelicoins(fac))
+        Dim nc As New factura With {.entidad_id = fac.entidad_id, .tipo = "B", .tipo_factura = "NOTA DE CREDITO", .nro_factura = "0001-00000009"}
+        nc.lst_FacturaLinea = New List(Of factura_linea) From {New factura_linea With {.cantidad = 1, .precio = 9000}}
+        Assert.Contains("saldo insuficiente", wsDelicoinsHelper.ActualizarDelicoins(nc))
+        nc.lst_FacturaLinea(0).precio = 2000
+        Assert.Equal("", wsDelicoinsHelper.ActualizarDelicoins(nc))
+    End Sub
+
 End Class
