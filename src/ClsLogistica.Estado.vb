@@ -52,4 +52,77 @@ Partial Public Class ClsLogistica
         End Set
     End Property
 
+    Private _HojaDeRuta As hoja_ruta, _HojaRutaComprobante As hoja_ruta_comprobante, _ClienteSucursal As cliente_sucursal
+    Private _lstFacturaNoAsignadas As List(Of factura), _lstRemitos As List(Of remito), _lstHojaRuta As List(Of hoja_ruta)
+    Private _OrdenProduccion As orden_produccion
+
+    Public Property HojaDeRuta As hoja_ruta
+        Get
+            If _HojaDeRuta Is Nothing Then _HojaDeRuta = New hoja_ruta
+            Return _HojaDeRuta
+        End Get
+        Set(value As hoja_ruta)
+            _HojaDeRuta = value
+        End Set
+    End Property
+
+    Public Property HojaRutaComprobante As hoja_ruta_comprobante
+        Get
+            Return _HojaRutaComprobante
+        End Get
+        Set(value As hoja_ruta_comprobante)
+            _HojaRutaComprobante = value
+        End Set
+    End Property
+
+    Public Property ClienteSucursal As cliente_sucursal
+        Get
+            If _ClienteSucursal Is Nothing Then _ClienteSucursal = New cliente_sucursal
+            Return _ClienteSucursal
+        End Get
+        Set(value As cliente_sucursal)
+            _ClienteSucursal = value
+        End Set
+    End Property
+
+    Public Property lstFacturaNoAsignadas As List(Of factura)
+        Get
+            If _lstFacturaNoAsignadas Is Nothing Then _lstFacturaNoAsignadas = New List(Of factura)
+            Return _lstFacturaNoAsignadas
+        End Get
+        Set(value As List(Of factura))
+            _lstFacturaNoAsignadas = value
+        End Set
+    End Property
+
+    Public Property lstRemitos As List(Of remito)
+        Get
+            If _lstRemitos Is Nothing Then _lstRemitos = New List(Of remito)
+            Return _lstRemitos
+        End Get
+        Set(value As List(Of remito))
+            _lstRemitos = value
+        End Set
+    End Property
+
+    Public Property lstHojaRuta As List(Of hoja_ruta)
+        Get
+            If _lstHojaRuta Is Nothing Then _lstHojaRuta = New List(Of hoja_ruta)
+            Return _lstHojaRuta
+        End Get
+        Set(value As List(Of hoja_ruta))
+            _lstHojaRuta = value
+        End Set
+    End Property
+
+    Public Property OrdenProduccion As orden_produccion
+        Get
+            If _OrdenProduccion Is Nothing Then _OrdenProduccion = New orden_produccion With {.fecha = FechaHoy}
+            Return _OrdenProduccion
+        End Get
+        Set(value As orden_produccion)
+            _OrdenProduccion = value
+        End Set
+    End Property
+
 End Class

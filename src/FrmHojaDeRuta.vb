@@ -18,8 +18,8 @@ Public Class FrmHojaDeRuta
     Public Sub New()
         InitializeComponent()
         Cls.HojaDeRuta.EstadoFila = "N"
-        txtNumero.Text = ClsFunctions.CerosAIzq(Cls.HojaDeRuta.ReturnLastNro, 8, "0", True)
-        lblSucNro.Text = ClsFunctions.CerosAIzq(ClsVariablesSesion.Instancia.Sucursal.nro, 4, 0, True)
+        txtNumero.Text = FuncUtiles.CerosAIzq(Cls.HojaDeRuta.ReturnLastNro, 8, "0", True)
+        lblSucNro.Text = FuncUtiles.CerosAIzq(ClsVariablesSesion.Instancia.Sucursal.nro, 4, 0, True)
 
     End Sub
 
@@ -217,8 +217,8 @@ Public Class FrmHojaDeRuta
             Cls.HojaDeRuta = Nothing
             CargarBindings()
             Cls.HojaDeRuta.EstadoFila = "N"
-            txtNumero.Text = ClsFunctions.CerosAIzq(Cls.HojaDeRuta.ReturnLastNro, 8, "0", True)
-            lblSucNro.Text = ClsFunctions.CerosAIzq(ClsVariablesSesion.Instancia.Sucursal.nro, 4, 0, True)
+            txtNumero.Text = FuncUtiles.CerosAIzq(Cls.HojaDeRuta.ReturnLastNro, 8, "0", True)
+            lblSucNro.Text = FuncUtiles.CerosAIzq(ClsVariablesSesion.Instancia.Sucursal.nro, 4, 0, True)
 
         End If
     End Sub
@@ -229,7 +229,7 @@ Public Class FrmHojaDeRuta
     End Sub
 
     Private Sub txtNumero_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtNumero.KeyPress
-        e.KeyChar = contDecimal(sender, e.KeyChar, True, 2)
+        e.KeyChar = FuncUtiles.contDecimal(sender, e.KeyChar, True, 2)
     End Sub
 
     Private Sub txtNroFact_Leave(sender As Object, e As EventArgs) Handles txtNumero.Leave

@@ -38,11 +38,16 @@ Public Class producto
         End Get
     End Property
 
-    ''' <summary>The product's calculation rows (none are kept apart: the product's own IVA applies).</summary>
-    Public ReadOnly Property lstProductoCalculo As List(Of Object)
+    ''' <summary>The product's calculation rows for the session's company (the IVA applies from the product itself).</summary>
+    Private _lstProductoCalculo As List(Of producto_calculo)
+    Public Property lstProductoCalculo As List(Of producto_calculo)
         Get
-            Return New List(Of Object)
+            If _lstProductoCalculo Is Nothing Then _lstProductoCalculo = If(id > 0, producto_calculo.FillListByProductoIds(New List(Of Integer) From {id}, Conn, ClsVariablesSesion.Instancia.Empresa.id), New List(Of producto_calculo))
+            Return _lstProductoCalculo
         End Get
+        Set(value As List(Of producto_calculo))
+            _lstProductoCalculo = value
+        End Set
     End Property
 
     ''' <summary>The IVA rate of the product.</summary>

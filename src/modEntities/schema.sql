@@ -21,7 +21,7 @@ CREATE TABLE zona_punto (id INT NOT NULL, zona_id INT NOT NULL, latitud DOUBLE N
   FOREIGN KEY (zona_id) REFERENCES zona (id) ON DELETE CASCADE);
 CREATE TABLE cliente_sucursal (id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0, zona_id INT NOT NULL DEFAULT 0, nombre VARCHAR(150) NOT NULL DEFAULT '',
   direccion VARCHAR(200) NOT NULL DEFAULT '', radio DOUBLE NOT NULL DEFAULT 0, observaciones TEXT, orden_reparto INT NOT NULL DEFAULT 0,
-  latitud DOUBLE NOT NULL DEFAULT 0, longitud DOUBLE NOT NULL DEFAULT 0, json TEXT);
+  latitud DOUBLE NOT NULL DEFAULT 0, longitud DOUBLE NOT NULL DEFAULT 0, json TEXT, horario VARCHAR(100) NOT NULL DEFAULT '');
 CREATE TABLE pedido (id INT AUTO_INCREMENT PRIMARY KEY, cliente_sucursal_id INT NOT NULL DEFAULT 0);
 CREATE TABLE agenda_ruta (id INT AUTO_INCREMENT PRIMARY KEY, codigo VARCHAR(20) NOT NULL DEFAULT '', dias VARCHAR(100) NOT NULL DEFAULT '', inicio DATE NULL, fin DATE NULL,
   hora INT NOT NULL DEFAULT 0, vehiculo_id INT NOT NULL DEFAULT 0);
@@ -29,6 +29,26 @@ CREATE TABLE agenda_ruta_linea (id INT AUTO_INCREMENT PRIMARY KEY, agenda_ruta_i
   FOREIGN KEY (agenda_ruta_id) REFERENCES agenda_ruta (id) ON DELETE CASCADE);
 
 -- == hoja de ruta ==
+CREATE TABLE hoja_ruta (id INT AUTO_INCREMENT PRIMARY KEY, nro VARCHAR(20) NOT NULL DEFAULT '', fechahora DATETIME NULL, vehiculo_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0, chofer_id INT NOT NULL DEFAULT 0, usuario_responsable_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
+  despachada DATETIME NULL, descarga_validada DATETIME NULL, liquidada DATETIME NULL, adicionales TEXT);
+CREATE TABLE hoja_ruta_comprobante (id INT AUTO_INCREMENT PRIMARY KEY, hoja_ruta_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0,
+  nota_credito_id INT NOT NULL DEFAULT 0, recibo_id INT NOT NULL DEFAULT 0, cliente_sucursal_id INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT 'PENDIENTE', adicionales TEXT,
+  KEY (hoja_ruta_id), KEY (factura_id), KEY (remito_id));
+CREATE TABLE remito (id INT AUTO_INCREMENT PRIMARY KEY, num_remito VARCHAR(20) NOT NULL DEFAULT '', fecha DATETIME NULL, tipo VARCHAR(50) NOT NULL DEFAULT '',
+  pertenece VARCHAR(20) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0, sucursal_destino_id INT NOT NULL DEFAULT 0, entidad_destino_id INT NOT NULL DEFAULT 0,
+  cliente_sucursal_id INT NOT NULL DEFAULT 0, observaciones TEXT, anulado TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT);
+CREATE TABLE remito_linea (id INT AUTO_INCREMENT PRIMARY KEY, remito_id INT NOT NULL DEFAULT 0, factura_linea_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(500) NOT NULL DEFAULT '', cantidad DECIMAL(18,4) NOT NULL DEFAULT 0, faltante_acumulado DECIMAL(18,4) NOT NULL DEFAULT 0, bolsa VARCHAR(50) NOT NULL DEFAULT '',
+  fecha_entrega DATETIME NULL, KEY (remito_id), KEY (factura_linea_id));
+CREATE TABLE personal_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL DEFAULT '');
+CREATE TABLE personal (id INT NOT NULL PRIMARY KEY, personal_categoria_id INT NOT NULL DEFAULT 0, legajo VARCHAR(20) NOT NULL DEFAULT '', activo TINYINT(1) NOT NULL DEFAULT 1);
+CREATE TABLE proveedor (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0);
+CREATE TABLE producto_calculo (id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL DEFAULT 0, empresa_id INT NOT NULL DEFAULT 0, costo DECIMAL(18,4) NOT NULL DEFAULT 0,
+  margen DECIMAL(18,4) NOT NULL DEFAULT 0, iva DECIMAL(18,4) NOT NULL DEFAULT 0);
+CREATE TABLE pedido_linea (id INT AUTO_INCREMENT PRIMARY KEY, pedido_id INT NOT NULL DEFAULT 0, factura_linea_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(18,4) NOT NULL DEFAULT 0, entregado DECIMAL(18,4) NOT NULL DEFAULT 0);
+CREATE TABLE orden_produccion (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE NULL, observaciones TEXT);
 
 -- == liquidacion ==
 
@@ -191,6 +211,7 @@ CREATE TABLE comunicacion_linea (id INT AUTO_INCREMENT PRIMARY KEY, comunicacion
   valoracion VARCHAR(30) NOT NULL DEFAULT '', observaciones TEXT);
 
 -- == start rows ==
+INSERT INTO personal_categoria (nombre) VALUES ('CHOFER');
 INSERT INTO empresa (id, razonsocial, marca, condicion_iva, cuit) VALUES (1, 'Empresa de prueba S.A.', 'Prueba', 'RESPONSABLE INSCRIPTO', '30-00000000-0');
 INSERT INTO localidad (id, nombre) VALUES (1, 'Córdoba');
 INSERT INTO sucursal (id, empresa_id, entidad_id, nro, nombre, direccion, localidad_id, latitud, longitud) VALUES (1, 1, 0, 1, 'Casa central', 'Av. Colón 100', 1, -31.4135, -64.1811);
