@@ -33,7 +33,14 @@ Public Class HojaRutaTests
         Dim hr = NuevaHoja(New Date(2031, 3, 5))
         Dim cls As New ClsHojaRuta
         Assert.True(cls.ActualizarHojaRuta(hr, True))
-        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() Assert.False(cls.ActualizarHojaRuta(hr, False)))
+        Dim u = ClsVariablesSesion.Instancia.Usuario
+        u.superusuario = False
+        Dim vistos As List(Of String)
+        Try
+            vistos = Dialogos.Responder(DialogResult.OK, Sub() Assert.False(cls.ActualizarHojaRuta(hr, False)))
+        Finally
+            u.superusuario = True
+        End Try
         Assert.Contains(vistos, Function(v) v.Contains("RETORNAR HOJA DE RUTA"))
         Assert.True(hoja_ruta.FillListByFilters(hr.fechahora, hr.fechahora, New List(Of String) From {"despachadas"}, Conn()).Exists(Function(h) h.id = hr.id))
     End Sub
