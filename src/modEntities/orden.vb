@@ -10,6 +10,7 @@ Public Class orden
     Public Property fecha_compromiso As DateTime = Today
     Public Property observaciones As String = ""
     Public Property anulado As Boolean
+    Public Property facturada As Boolean
     Public Property sucursal_id As Integer
     Public Property cliente_id As Integer
     Public Property cliente_sucursal_id As Integer
@@ -221,6 +222,31 @@ Public Class orden
             Dim l = lst_OrdenLinea.OrderBy(Function(x) x.orden).FirstOrDefault
             Return If(l Is Nothing, "", l.Usuario.ApeyNom)
         End Get
+    End Property
+
+    ''' <summary>The quotes the order's lines come from.</summary>
+    Public ReadOnly Property vLstPresupuestos As List(Of presupuesto)
+        Get
+            Dim ids = lst_OrdenTrabajo.Where(Function(x) x.EstadoFila <> "D").Select(Function(x) x.presupuesto_linea_id).Concat(
+                      lst_OrdenProducto_stk.Where(Function(x) x.EstadoFila <> "D").Select(Function(x) x.presupuesto_linea_id)).Where(Function(x) x > 0).Distinct.ToList
+            Dim lineas = FillListIn(Of presupuesto_linea)("id", ids, Conn, Trn)
+            Return FillListIn(Of presupuesto)("id", lineas.Select(Function(x) x.presupuesto_id), Conn, Trn)
+        End Get
+    End Property
+
+    Private _vVehiculoEstado As vehiculo_estado
+    ''' <summary>The vehicle check-in of the order: the one its quotes are linked to (a new one for the vehicle when none).</summary>
+    Public Property vVehiculoEstado As vehiculo_estado
+        Get
+            If _vVehiculoEstado Is Nothing Then
+                Dim vep = vLstPresupuestos.Select(Function(p) p.VehiculoEstadoPresupuesto).FirstOrDefault(Function(x) x.vehiculo_estado_id > 0)
+                _vVehiculoEstado = If(vep Is Nothing, New vehiculo_estado With {.vehiculo_id = vehiculo_id}, vep.Vehiculo_estado)
+            End If
+            Return _vVehiculoEstado
+        End Get
+        Set(value As vehiculo_estado)
+            _vVehiculoEstado = value
+        End Set
     End Property
 
     Public ReadOnly Property vEquipoEstado As equipo_estado
