@@ -254,7 +254,7 @@ Public Class ClsVehiculo
         Try
             With Vehiculo
                 If .EstadoFila <> "D" Then
-                    Dim errorInstanciacion As New Exception("Error en la instanciación del objeto")
+                    Throw New Exception("Error en la instanciación del objeto")
                 ElseIf baja_logica = True Then
                     For Each item As cliente_vehiculo In .lstClienteVehiculo
                         item.baja = FechaHoy

@@ -296,9 +296,7 @@ Public Class FrmVehiculo
                 ' anio 2019 gives "01-01-2019", which is 1 January 2019.
                 dtpAnio.Value = System.DateTime.Parse("01-01-" & .anio)
             Else
-                ' A new vehicle starts at next year, the picker's maximum. dtpAnio_Validating
-                ' rejects any year after the current one, so the year has to be changed before
-                ' saving.
+                ' A new vehicle starts at next year, the picker's maximum (0KM).
                 dtpAnio.Value = System.DateTime.Parse("01-01-" & modEntities.ClsMain.FechaHoy.AddYears(1).Year)
             End If
 
@@ -364,7 +362,7 @@ Public Class FrmVehiculo
 
     Private Sub dtpAnio_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dtpAnio.Validating
         If dtpAnio.Enabled Then
-            If dtpAnio.Value.Year > modEntities.ClsMain.FechaHoy.Year Then
+            If dtpAnio.Value.Year > modEntities.ClsMain.FechaHoy.AddYears(1).Year Then
                 ErrorProvider1.SetError(sender, "Indique un año válido")
                 e.Cancel = True
             Else

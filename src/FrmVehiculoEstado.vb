@@ -5,6 +5,7 @@ Public Class FrmVehiculoEstado
     Private persistir As Boolean = True
     Private soloLectura As Boolean = False
     Private conFechas As Boolean = False
+    Private cargando As Boolean = False
 
     Public Sub New(ByVal Vehiculo As vehiculo, ByVal desde As Date, ByVal hasta As Date)
         MyBase.New()
@@ -130,10 +131,10 @@ Public Class FrmVehiculoEstado
                 End If
         End Select
 
-        Dim limite As Decimal = parametro.GetValor("LIMITE LEGAL PROFUNDIDAD", "1,6", "Límite de utilización legal a imprimir en la Vuelta al Auto.")
+        Dim limite As String = parametro.GetValor("LIMITE LEGAL PROFUNDIDAD", "1,6", "Límite de utilización legal a imprimir en la Vuelta al Auto.")
         If IsNumeric(limite) Then
             ' Math.Round on a Decimal rounds half to even, so 1.625 shows as 1.62mm.
-            lblLimiteLegal.Text = Math.Round(limite, 2) & "mm"
+            lblLimiteLegal.Text = Math.Round(CDec(Val(limite.Replace(",", "."))), 2) & "mm"
         Else
             lblLimiteLegal.Text = ""
         End If
@@ -149,7 +150,9 @@ Public Class FrmVehiculoEstado
             txtKmPromedio.Text = .km_promedio
 
             '/PNEUMATICOS
+            cargando = True
             MostrarAdicionalesControles()
+            cargando = False
         End With
     End Sub
 
@@ -287,6 +290,7 @@ Public Class FrmVehiculoEstado
     End Sub
 
     Private Sub txtPresRecomDI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPresRecomDI.TextChanged
+        If cargando Then Exit Sub
         ' Writing to txtPresRecomTI raises its own TextChanged, which copies on to TD. A value
         ' typed in DI therefore ends up in all five boxes, while one typed in TI reaches only TD.
         txtPresRecomDD.Text = txtPresRecomDI.Text
@@ -294,9 +298,11 @@ Public Class FrmVehiculoEstado
         txtPresRecomAux.Text = txtPresRecomDI.Text
     End Sub
     Private Sub txtPresRecomTI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPresRecomTI.TextChanged
+        If cargando Then Exit Sub
         txtPresRecomTD.Text = txtPresRecomTI.Text
     End Sub
     Private Sub txtMarcaDI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMarcaDI.TextChanged
+        If cargando Then Exit Sub
         ' Typing in DI overwrites any brand already entered for the other four tyres.
         txtMarcaDD.Text = txtMarcaDI.Text
         txtMarcaTI.Text = txtMarcaDI.Text

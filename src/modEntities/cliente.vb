@@ -59,4 +59,26 @@ Public Class cliente
         End Set
     End Property
 
+    Private _lstClienteVehiculo As List(Of cliente_vehiculo)
+    Public Property lstClienteVehiculo As List(Of cliente_vehiculo)
+        Get
+            If _lstClienteVehiculo Is Nothing Then _lstClienteVehiculo = Hijos(Of cliente_vehiculo)("cliente_id", id)
+            Return _lstClienteVehiculo
+        End Get
+        Set(value As List(Of cliente_vehiculo))
+            _lstClienteVehiculo = value
+        End Set
+    End Property
+
+    Private _lstClienteEquipo As List(Of cliente_equipo)
+    Public Property lstClienteEquipo As List(Of cliente_equipo)
+        Get
+            If _lstClienteEquipo Is Nothing Then _lstClienteEquipo = Hijos(Of cliente_equipo)("cliente_id", id)
+            Return _lstClienteEquipo
+        End Get
+        Set(value As List(Of cliente_equipo))
+            _lstClienteEquipo = value
+        End Set
+    End Property
+
 End Class
