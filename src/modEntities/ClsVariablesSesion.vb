@@ -38,10 +38,13 @@ Public Class ClsVariablesSesion
         End Get
     End Property
 
+    ''' <summary>MySqlTransaction keeps its connection after Commit/Rollback; only its private flag tells it is over.</summary>
+    Private Shared ReadOnly Abierta As Reflection.FieldInfo = GetType(MySqlTransaction).GetField("open", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
     ''' <summary>The open transaction, or Nothing once it was committed or rolled back.</summary>
     Public ReadOnly Property getTrn As MySqlTransaction
         Get
-            If _trn IsNot Nothing AndAlso _trn.Connection Is Nothing Then _trn = Nothing
+            If _trn IsNot Nothing AndAlso (_trn.Connection Is Nothing OrElse Not CBool(Abierta.GetValue(_trn))) Then _trn = Nothing
             Return _trn
         End Get
     End Property

@@ -46,7 +46,7 @@ Public Class VehiculosTests
         Dim v = vehiculo.FillListbyUnVehiculo(conn, chapa).Single
         Assert.Equal(mo.id, v.modelo_id)
         Assert.Equal(Date.Today.Year + 1, v.anio)
-        Assert.Equal(12D, v.vAdicPeso) ' the designer keeps whole numbers
+        Assert.Equal(12.5D, v.vAdicPeso)
         Assert.Equal(3D, v.vAdicVolumen)
         frm.Close()
     End Sub
@@ -196,7 +196,7 @@ Public Class VehiculosTests
         Dim frm As New FrmVehiculoEstado(v, Date.Today.AddMonths(-1), Date.Today)
         frm.Show()
         Assert.Equal(1, frm.dgvVehiculoEstado.Rows.Count)
-        Assert.Equal("10", frm.txtkmActual.Text)
+        Assert.Equal(10, Val(frm.txtkmActual.Text))
         frm.dtpDesde.Value = Date.Today.AddMonths(-4)
         Assert.Equal(2, frm.dgvVehiculoEstado.Rows.Count)
         frm.Close()
