@@ -163,10 +163,9 @@ Public Class GoogleControl
                     If l.Length > 0 Then
                         Dim zp As New zona_punto
                         l = Regex.Replace(l, "[\(\)]", "")
-                        ' The dot becomes a comma because CDbl parses with the current culture, so
-                        ' "-27.47" reads as -27.47 only where the comma is the decimal separator.
-                        zp.punto.latitud = CDbl(l.Substring(0, l.IndexOf(",")).Replace(".", ","))
-                        zp.punto.longitud = CDbl(l.Substring(l.IndexOf(",") + 1).Replace(".", ","))
+                        ' The page writes the numbers with a dot, whatever the machine's culture.
+                        zp.punto.latitud = Double.Parse(l.Substring(0, l.IndexOf(",")), Globalization.CultureInfo.InvariantCulture)
+                        zp.punto.longitud = Double.Parse(l.Substring(l.IndexOf(",") + 1), Globalization.CultureInfo.InvariantCulture)
                         lst.Add(zp)
                     End If
                 Next

@@ -76,6 +76,13 @@ Public Class cliente_sucursal
         End Set
     End Property
 
+    ''' <summary>The client's code: its id.</summary>
+    Public ReadOnly Property vClienteCodigo As Integer
+        Get
+            Return cliente_id
+        End Get
+    End Property
+
     Public ReadOnly Property vClienteAyN As String
         Get
             Return Cliente.ApeyNom

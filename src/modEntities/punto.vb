@@ -12,6 +12,15 @@ Public Class punto
         longitud = lng
     End Sub
 
+    ''' <summary>The latitude as a number literal of JavaScript (a dot for decimals, whatever the culture).</summary>
+    Public Function lat2string() As String
+        Return latitud.ToString(Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    Public Function lng2string() As String
+        Return longitud.ToString(Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     ''' <summary>The point lies inside the zone's polygon (ray casting over its vertices in order).</summary>
     Public Function inZona(z As zona) As Boolean
         Dim v = z.lstZonaPunto.Where(Function(zp) zp.EstadoFila <> "D").Select(Function(zp) zp.punto).ToList

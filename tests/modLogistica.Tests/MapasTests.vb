@@ -43,3 +43,21 @@ Public Class MapasTests
     End Sub
 
 End Class
+
+<Collection("db")>
+Public Class GoogleControlTests
+
+    <Fact>
+    Public Sub Zona_confirmada_toma_los_puntos_que_devuelve_la_pagina()
+        Dim z As New zona With {.nombre = "Z"}
+        z.lstZonaPunto = New List(Of zona_punto) From {New zona_punto With {.punto = New punto(-27.4, -58.8)}}
+        Dim ctl As New modLogistica.GoogleControl(z)
+        Dim frm As New Form
+        frm.Controls.Add(ctl)
+        ctl.Map_GetZona("(-27.47, -58.83)(-27.48, -58.845)(-27.5, -58.8)")
+        Assert.Equal({-27.47, -27.48, -27.5}, z.lstZonaPunto.Select(Function(zp) zp.punto.latitud))
+        Assert.Equal({-58.83, -58.845, -58.8}, z.lstZonaPunto.Select(Function(zp) zp.punto.longitud))
+        frm.Dispose()
+    End Sub
+
+End Class
