@@ -57,7 +57,7 @@ Partial Public Class FrmPresupuestoEquipo
             Me.ToolTip1.SetToolTip(btnBuscarCliente, "Quitar cliente")
             lblCliente.Text = Cls.Presupuesto.Cliente.ApeyNom
             lblCliente.Font = New Font(lblCliente.Font.FontFamily.Name, 8, FontStyle.Bold)
-            LinkLblTelefono.Text = CType(Cls.Presupuesto.Cliente, entidad).v_lstTelefonoPredeterminado
+            LinkLblTelefono.Text = Cls.Presupuesto.Cliente.v_lstTelefonoPredeterminado
             LinkLblTelefono.Font = New Font(lblCliente.Font.FontFamily.Name, 8, FontStyle.Bold)
             lblTitDatosCliente.Visible = False
             ' The account button only appears when the form is not shown modally and a client is

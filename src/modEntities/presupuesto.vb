@@ -150,6 +150,9 @@ Partial Public Class presupuesto
         End Set
     End Property
 
+    ''' <summary>The delivery orders made from the quote.</summary>
+    Public Property lstOrdenEntrega As New List(Of orden_entrega)
+
     Private _lst_PresupuestoCaracteristica As List(Of presupuesto_caracteristica)
     Public Property lst_PresupuestoCaracteristica As List(Of presupuesto_caracteristica)
         Get
@@ -216,6 +219,16 @@ Partial Public Class presupuesto
         Get
             Return Activas.Sum(Function(x) x.vTotalLinea)
         End Get
+    End Property
+
+    ''' <summary>The id of the quote's PDF kept by the photo web service (adicional "foto_id").</summary>
+    Public Property vFotoIdAdic As String
+        Get
+            Return getAdicional("foto_id")
+        End Get
+        Set(value As String)
+            setAdicional("foto_id", value)
+        End Set
     End Property
 
     Public ReadOnly Property vVencimientoAdic As String

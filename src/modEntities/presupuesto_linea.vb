@@ -87,6 +87,9 @@ Partial Public Class presupuesto_linea
         End Get
     End Property
 
+    ''' <summary>The stock units reserved for the line by ClsPresupuesto.CargarProductoStock.</summary>
+    Public Property v_lstProductoStock As New List(Of producto_stk)
+
     Partial Private Sub Reiniciar()
     End Sub
 

@@ -119,9 +119,9 @@ Public Class FuncUtiles
 
     ''' <summary>
     ''' Writes the grid's visible columns and rows to a file a spreadsheet opens (CSV, ';' separated, UTF-8),
-    ''' in the user's documents folder, and returns its path.
+    ''' in the user's documents folder, and returns its path; the file is named after titulo when one is given.
     ''' </summary>
-    Public Shared Function DataGridView2Excel(dgv As DataGridView) As String
+    Public Shared Function DataGridView2Excel(dgv As DataGridView, Optional titulo As String = "", Optional hoja As String = "", Optional extra As String = "") As String
         Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible AndAlso Not TypeOf c Is DataGridViewImageColumn).OrderBy(Function(c) c.DisplayIndex).ToList
         Dim campo = Function(v As Object) """" & CStr(If(v, "")).Replace("""", """""") & """"
         Dim sb As New Text.StringBuilder
@@ -133,7 +133,7 @@ Public Class FuncUtiles
         Dim carpeta = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         If String.IsNullOrEmpty(carpeta) Then carpeta = Path.GetTempPath
         Directory.CreateDirectory(carpeta)
-        Dim ruta = Path.Combine(carpeta, dgv.Name & "_" & Now.ToString("yyyyMMdd_HHmmss") & ".csv")
+        Dim ruta = Path.Combine(carpeta, If(String.IsNullOrWhiteSpace(titulo), dgv.Name, titulo) & "_" & Now.ToString("yyyyMMdd_HHmmss") & ".csv")
         File.WriteAllText(ruta, sb.ToString, New Text.UTF8Encoding(True))
         Return ruta
     End Function
