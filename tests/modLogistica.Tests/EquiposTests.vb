@@ -206,4 +206,24 @@ Public Class EquiposTests
         Assert.Throws(Of Exception)(Sub() cls.VincularEquipoCliente(False))
     End Sub
 
+    <Fact>
+    Public Sub Aviso_de_proximo_servicio_del_equipo_por_SMS()
+        Dim ent As New entidad With {.ApeyNom = "Entidad SMS"}
+        ent.Insert(conn, Nothing)
+        Call New telefono With {.entidad_id = ent.id, .cod_area = "0351", .numero = "154000111", .mensajes_default = True}.Insert(conn, Nothing)
+        Dim cli As New cliente With {.ApeyNom = ent.ApeyNom, .entidad_id = ent.id}
+        cli.Insert(conn, Nothing)
+        Dim eq = NuevoEquipo(cli)
+        Dim est As New equipo_estado With {.equipo_id = eq.id, .proximo_servicio = Date.Today.AddDays(3)}
+        est.Insert(conn, Nothing)
+        Dim cls As New ClsEquipo
+        cls.CargarListaEquipoProximoServicio(Date.Today, Date.Today.AddDays(5), "NO")
+        cls.lstSeleccionadosEquipoEstado = cls.lstFiltradosEquipoEstado.FindAll(Function(x) x.id = est.id)
+        cls.IniciarTrn()
+        cls.EnviarMensajesProximoServicio("SMS")
+        cls.gettrn.Commit()
+        Assert.Equal(cli.id, CInt(EntidadBase.Escalar("SELECT cliente_id FROM salutacion_linea WHERE equipo_estado_id = @p0", conn, Nothing, est.id)))
+        Assert.True(est.v_TieneAviso)
+    End Sub
+
 End Class

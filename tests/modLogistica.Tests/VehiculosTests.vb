@@ -230,4 +230,47 @@ Public Class VehiculosTests
         Assert.Throws(Of Exception)(Sub() cls.VincularVehiculoCliente(False))
     End Sub
 
+    Private Function ClienteConTelefono(Optional mensajesDefault As Boolean = True) As cliente
+        Dim ent As New entidad With {.ApeyNom = "Entidad SMS"}
+        ent.Insert(conn, Nothing)
+        Call New telefono With {.entidad_id = ent.id, .cod_area = "0351", .numero = "155" & New Random().Next(100000, 999999), .mensajes_default = mensajesDefault}.Insert(conn, Nothing)
+        Dim c As New cliente With {.ApeyNom = ent.ApeyNom, .entidad_id = ent.id}
+        c.Insert(conn, Nothing)
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub Aviso_de_proximo_servicio_por_SMS_registra_cada_envio()
+        Dim cli = ClienteConTelefono()
+        Dim v = NuevoVehiculo(cli)
+        Dim est As New vehiculo_estado With {.vehiculo_id = v.id, .km_promedio = 5000, .fechahora = Date.Today.AddDays(-50)}
+        est.Insert(conn, Nothing)
+        Dim cls As New ClsVehiculo
+        For i = 1 To 2
+            cls.CargarListaVehiculoProximoServicio(Date.Today.AddDays(10), Date.Today.AddDays(10))
+            cls.lstSeleccionadosVehiculoEstado = cls.lstFiltradosVehiculoEstado.FindAll(Function(x) x.id = est.id)
+            cls.IniciarTrn()
+            cls.EnviarMensajesProximoServicio("SMS")
+            cls.gettrn.Commit()
+        Next
+        Dim lineas = EntidadBase.LlenarTabla("SELECT * FROM salutacion_linea WHERE vehiculo_estado_id = @p0", conn, Nothing, est.id)
+        Assert.Equal(2, lineas.Rows.Count)
+        Assert.Equal(cli.id, CInt(lineas.Rows(0)("cliente_id")))
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM salutacion_categoria WHERE descripcion = 'AVISO PROXIMO SERVICIO'", conn, Nothing)))
+    End Sub
+
+    <Fact>
+    Public Sub Aviso_sin_telefono_elegido_no_envia_nada()
+        Dim v = NuevoVehiculo(ClienteConTelefono(False))
+        Dim est As New vehiculo_estado With {.vehiculo_id = v.id, .km_promedio = 1000}
+        est.Insert(conn, Nothing)
+        Dim cls As New ClsVehiculo
+        cls.lstSeleccionadosVehiculoEstado.Add(est)
+        Dim ex As Exception = Nothing
+        Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() ex = Record.Exception(Sub() cls.EnviarMensajesProximoServicio("SMS")))
+        Assert.Single(vistos) ' the phone picker
+        Assert.Contains("No se enviaron SMS", ex.Message)
+        Assert.Equal(0, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM salutacion_linea WHERE vehiculo_estado_id = @p0", conn, Nothing, est.id)))
+    End Sub
+
 End Class
