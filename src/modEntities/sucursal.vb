@@ -22,6 +22,14 @@ Public Class sucursal
         End Get
     End Property
 
+    ''' <summary>"Company - branch", as the maps label the branch.</summary>
+    Public ReadOnly Property v_EmpresaSucursal As String
+        Get
+            Dim e = empresa.FillById(empresa_id, ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn)
+            Return If(e Is Nothing, nombre, e.razonsocial & " - " & nombre)
+        End Get
+    End Property
+
     Public Overrides Function ToString() As String
         Return nombre
     End Function
