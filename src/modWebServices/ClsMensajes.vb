@@ -14,7 +14,7 @@ Public Class ClsMensajes
         Return If(texto.Length > LargoMaximo, texto.Substring(0, LargoMaximo), texto)
     End Function
 
-    Private Shared ReadOnly Property Remitente As String
+    Friend Shared ReadOnly Property Remitente As String
         Get
             Dim e = ClsVariablesSesion.Instancia.Empresa
             Return If(String.IsNullOrWhiteSpace(e.marca), e.razonsocial, e.marca)

@@ -182,4 +182,44 @@ Public Class ExternosTests
         Assert.Equal("", wsDelicoinsHelper.ActualizarDelicoins(nc))
     End Sub
 
+    ''' <summary>A sheet with one invoice to a client with an SMS phone and one to a client without.</summary>
+    Private Function HojaDespachada() As hoja_ruta
+        Dim v As New vehiculo With {.chapa = "AA001BB"} : v.Insert(conn, Nothing)
+        Dim hr As New hoja_ruta With {.nro = CStr(New Random().Next(100000, 999999)), .fechahora = Date.Now, .vehiculo_id = v.id, .chofer_id = 1}
+        hr.Insert(conn, Nothing)
+        Dim cs As New cliente_sucursal With {.direccion = "San Martin 450", .latitud = -31.4, .longitud = -64.2} : cs.Insert(conn, Nothing)
+        For Each conTel In {True, False}
+            Dim f = NuevaFactura(Nothing, "VENTA", If(conTel, 11, 12), New factura_linea With {.cantidad = 1, .precio = 800})
+            If conTel Then Call New telefono With {.entidad_id = f.entidad_id, .cod_area = "0351", .numero = "156112233", .mensajes_default = True}.Insert(conn, Nothing)
+            Call New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = f.id, .cliente_sucursal_id = cs.id}.Insert(conn, Nothing)
+        Next
+        Return hr
+    End Function
+
+    <Fact>
+    Public Sub SMS_compra_en_camino_llega_a_quien_tiene_telefono_y_nombra_a_los_demas()
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim hr = HojaDespachada()
+        Dim ex = Assert.Throws(Of Exception)(Sub() Call New sms_yugoo().EnviarSMSHojaRuta(hr))
+        Assert.Contains("No se pudo enviar el SMS a: Cliente Web", ex.Message)
+        Dim rec = Recibido(SmsGateway.Registro.Carpeta, desde)
+        Assert.Contains("telefono=351156112233", rec)
+        Assert.Contains($"su compra (B 0001-00000011) esta en camino. Hoja de ruta {hr.nro} del {Date.Today:dd/MM/yyyy}.", rec)
+        Assert.DoesNotContain("0001-00000012", rec)
+    End Sub
+
+    <Fact>
+    Public Sub Hoja_de_ruta_sube_al_ALRERO_con_sus_paradas_y_sin_paradas_se_rechaza()
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim hr = HojaDespachada()
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() Alrero.ClsAlrero.SubirHojaRutaAlrero(hr))
+        Assert.Contains(vistos, Function(x) x.Contains($"La hoja de ruta {hr.nro} se subió al ALRERO"))
+        Dim rec = Recibido(AlreroWS.Registro.Carpeta, desde)
+        Assert.Contains($"vehiculo=""AA001BB""", rec)
+        Assert.Contains("direccion=""San Martin 450"" latitud=""-31.4"" longitud=""-64.2""", rec)
+        Assert.Contains("<comprobante nro=""B 0001-00000012"" importe=""800.00"" />", rec)
+        hr.lstHojaRutaComprobante = New List(Of hoja_ruta_comprobante)
+        Assert.Throws(Of Exception)(Sub() Alrero.ClsAlrero.SubirHojaRutaAlrero(hr))
+    End Sub
+
 End Class
