@@ -26,7 +26,10 @@ Namespace Telerik.ReportViewer.WinForms
         Public Sub RefreshReport()
             Grilla.DataSource = Nothing
             If Report Is Nothing OrElse Report.DataSource Is Nothing Then Return
-            Grilla.DataSource = New BindingSource With {.DataSource = Report.DataSource}
+            Dim filas = Report.DataSource
+            ' A query is read once into a list (the grid reads a list or a table).
+            If TypeOf filas Is IEnumerable AndAlso Not TypeOf filas Is IList AndAlso Not TypeOf filas Is ComponentModel.IListSource Then filas = New ArrayList(CType(filas, IEnumerable).Cast(Of Object).ToList)
+            Grilla.DataSource = New BindingSource With {.DataSource = filas}
         End Sub
     End Class
 
