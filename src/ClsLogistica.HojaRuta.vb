@@ -9,6 +9,8 @@ Partial Public Class ClsLogistica
     ''' <summary>The sheet's documents in stop order, and the unassigned invoices of the zone (id 0: all) ordered by delivery date or by number.</summary>
     Public Sub CargarBindings(bgsAsignado As BindingSource, bgsNoAsignado As BindingSource, zona As zona, porFechaEntrega As Boolean)
         _zonaFiltro = zona
+        If bgsAsignado.Count > 0 Then bgsAsignado.Position = 0
+        If bgsNoAsignado.Count > 0 Then bgsNoAsignado.Position = 0
         bgsAsignado.DataSource = New SortList(Of hoja_ruta_comprobante)(HojaDeRuta.v_ComprobantesHojaRuta)
         bgsNoAsignado.DataSource = New SortList(Of factura)(Ordenar(FacturasDeLaZona(), porFechaEntrega))
     End Sub
@@ -29,6 +31,7 @@ Partial Public Class ClsLogistica
                                                Dim h = If(porFechaEntrega, f.vFechaEntrega, f.fecha).Hour
                                                Return h >= horaDesde AndAlso h <= horaHasta
                                            End Function).ToList
+        If bgs.Count > 0 Then bgs.Position = 0
         bgs.DataSource = New SortList(Of factura)(Ordenar(lst, porFechaEntrega))
     End Sub
 

@@ -108,7 +108,7 @@ Partial Public Class FrmAdmHojaDeRuta
     ' only if it is still unset.
     If Me.desde = Nothing Then
       Me.desde = Me.dtpDesdeHoja.Value
-      Me.hasta = Cls.LastDay(Me.dtpHastaHoja.Value.AddMonths(1))
+      Me.hasta = Cls.get_LastDay(Me.dtpHastaHoja.Value.AddMonths(1))
     End If
 
     Me.dtpDesdeHoja.Value = Me.desde

@@ -63,7 +63,7 @@ Public Class FrmAdmHojaRutaBasica
         btnAgregarHRVNL.Visible = cfg_Configuracion.Param_USA_REMITO_VNL
 
         ' Adding is offered if the user may open either of the two sheet editors.
-        btnAgregarNuevaHR.Visible = ClsPermisos.getPermisoForm(New FrmHojaDeRutaBasica()) OrElse ClsPermisos.getPermisoForm(New FrmHojaRutaGeolocalizacion(""))
+        btnAgregarNuevaHR.Visible = ClsPermisos.getPermisoForm(New FrmHojaDeRuta()) OrElse ClsPermisos.getPermisoForm(New FrmHojaRutaGeolocalizacion(""))
 
         ' Each status link is hidden when its state is not among the configured sheet states.
         If Not cfg_Configuracion.Param_ESTADOS_HOJA_RUTA.Contains("NUEVA") Then
@@ -252,7 +252,7 @@ Public Class FrmAdmHojaRutaBasica
 
                 ' Both editors may open one after the other; each one is shown only if the user
                 ' has permission for it.
-                FrmHR = New FrmHojaDeRutaBasica(CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta))
+                FrmHR = New FrmHojaDeRuta(CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta))
                 If ClsPermisos.getPermisoForm(FrmHR) Then
                     FrmHR.MdiParent = Nothing
                     FrmHR.ShowDialog()
@@ -267,8 +267,8 @@ Public Class FrmAdmHojaRutaBasica
     ''' reloaded afterwards.
     ''' </summary>
     Private Sub btnAgregarNuevaHR_Click(sender As Object, e As EventArgs) Handles btnAgregarNuevaHR.Click
-        If ClsPermisos.getPermisoForm(New FrmHojaDeRutaBasica) Then
-            Dim frmhr As Form = ClsPermisos.loadForm(New FrmHojaDeRutaBasica, True)
+        If ClsPermisos.getPermisoForm(New FrmHojaDeRuta) Then
+            Dim frmhr As Form = ClsPermisos.loadForm(New FrmHojaDeRuta, True)
             frmhr.MdiParent = Nothing
             frmhr.ShowDialog()
         End If

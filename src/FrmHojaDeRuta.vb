@@ -27,7 +27,7 @@ Public Class FrmHojaDeRuta
         InitializeComponent()
         Cls.HojaDeRuta = HojaDeRuta
         Cls.HojaDeRuta.EstadoFila = "U"
-        cbxChofer.SelectedValue = HojaDeRuta.usuario_id
+        cbxChofer.SelectedValue = HojaDeRuta.chofer_id
         cbxVehiculo.SelectedValue = HojaDeRuta.vehiculo_id
         cbxVehiculo.Enabled = False
         cbxChofer.Enabled = False
@@ -60,6 +60,10 @@ Public Class FrmHojaDeRuta
 
         End If
         cargarControles()
+        If Cls.HojaDeRuta.EstadoFila = "U" Then
+            cbxChofer.SelectedValue = Cls.HojaDeRuta.chofer_id
+            cbxVehiculo.SelectedValue = Cls.HojaDeRuta.vehiculo_id
+        End If
         ' Data must be loaded before the first CargarBindings.
         Cls.GetFacturas(Nothing, Nothing)
         dgvFactAsignados.DataSource = bgsLstAsignado
@@ -74,6 +78,7 @@ Public Class FrmHojaDeRuta
         dtpTurnoHastaHR.Value = dtHasta
         dtpTurnoDesde.Value = dtDesde
         dtpTurnoHasta.Value = dtHasta
+        If Cls.HojaDeRuta.EstadoFila = "U" Then dtpTurnoDesdeHR.Value = Cls.HojaDeRuta.fechahora : dtpTurnoHastaHR.Value = Cls.HojaDeRuta.vFechaHoraHRHastaAdic
     End Sub
 
     'CARGAR BINDINGS

@@ -2,7 +2,7 @@ Imports modEntities
 Imports Xunit
 
 <Collection("db")>
-Public Class HojaRutaTests
+Partial Public Class HojaRutaTests
 
     Private Shared ReadOnly Conn As Func(Of MySql.Data.MySqlClient.MySqlConnection) = Function() ClsVariablesSesion.Instancia.getConn
 
