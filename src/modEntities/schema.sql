@@ -221,3 +221,8 @@ INSERT INTO usuario (id, nombre, apellido, login, activo, superusuario, sucursal
 INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'LOGISTICA');
 INSERT INTO moneda (id, nombre, simbolo) VALUES (1, 'Pesos', '$');
 INSERT INTO carrito_estado_tipo (id, nombre, efecto) VALUES (1, 'Pagado', 'PAGADO'), (2, 'Facturado', 'FACTURADO'), (3, 'Sin Stock', 'SIN STOCK');
+-- Mail templates the route-sheet and order mails use (no screen of this module writes them).
+INSERT INTO salutacion_categoria (id, descripcion, adicionales) VALUES (1, 'MAIL PEDIDO EN CAMINO', '{"TIPO":"PEDIDO EN CAMINO"}'), (2, 'MAIL ORDEN DE TRABAJO', '{"TIPO":"ORDEN DE TRABAJO"}');
+INSERT INTO salutacion (empresa_id, usuario_id, salutacion_categoria_id, fecha_desde, fecha_hasta, asunto, texto) VALUES
+  (1, 1, 1, '2000-01-01', '2099-12-31', 'Su pedido está en camino', 'Hola [CLIENTE]: su compra [COMPROBANTE] del [FECHA COMPROBANTE] por $ [TOTAL] salió hoy [FECHA] hacia su domicilio.\n[EMPRESA] - [SUCURSAL]'),
+  (1, 1, 2, '2000-01-01', '2099-12-31', 'Orden de trabajo', 'Hola [CLIENTE]: le enviamos adjunta su orden de trabajo.\n[EMPRESA] - [SUCURSAL]');
