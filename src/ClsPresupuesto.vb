@@ -133,9 +133,9 @@ Public Class ClsPresupuesto
                         If .Cliente.lst_Cliente_sucursal IsNot Nothing Then
                             If .Cliente.lst_Cliente_sucursal.Count > 1 Then
 
-                                ' The picker appears only with more than one branch, and obj
+                                ' The picker appears only with more than one branch, and Value
                                 ' carries the chosen branch back through Tag.Value.
-                                Dim frm2 As New modFunciones.FrmGrillaConBuscador(.Cliente.lst_Cliente_sucursal.Select(Function(l) New With {l.nombre, l.direccion, l.vZonaNombre, .obj = l}).ToList, "Seleccione una Sucursal", False, False)
+                                Dim frm2 As New modFunciones.FrmGrillaConBuscador(.Cliente.lst_Cliente_sucursal.Select(Function(l) New With {l.nombre, l.direccion, l.vZonaNombre, .Value = l}).ToList, "Seleccione una Sucursal", False, False)
                                 ClsEstilo.AplicarEstilo(frm2, True, ClsVariablesSesion.Instancia)
                                 If frm2.ShowDialog = Windows.Forms.DialogResult.OK Then
 
@@ -144,9 +144,9 @@ Public Class ClsPresupuesto
                                     .cliente_sucursal_id = nuevaSuc.id
 
                                 End If
-                            ElseIf Cliente.lst_Cliente_sucursal.Count = 1 Then
+                            ElseIf .Cliente.lst_Cliente_sucursal.Count = 1 Then
 
-                                .cliente_sucursal_id = Cliente.lst_Cliente_sucursal.FirstOrDefault().id
+                                .cliente_sucursal_id = .Cliente.lst_Cliente_sucursal.FirstOrDefault().id
 
                             End If
                         End If

@@ -141,7 +141,7 @@ Public Class ClsPresupuesto
     Public Sub PersistirPresupuestoVehiculo()
         Dim conn = getConn, trn = gettrn
         With Presupuesto
-            If .Vehiculo.chapa.Trim.Length > 0 AndAlso (.Vehiculo.id > 0 OrElse .Vehiculo.vDatosCargados) Then
+            If .Vehiculo.chapa.Trim.Length > 0 AndAlso (.Vehiculo.id > 0 OrElse .Vehiculo.modelo_id > 0) Then
                 .Vehiculo.InsertUpdate(conn, trn)
                 .vehiculo_id = .Vehiculo.id
             End If
@@ -172,7 +172,10 @@ Public Class ClsPresupuesto
     Public Sub PersistirPresupuestoEquipo()
         Dim conn = getConn, trn = gettrn
         With Presupuesto
-            If .equipo_id = 0 AndAlso .Equipo.id > 0 Then .equipo_id = .Equipo.id
+            If .Equipo.codigo.Trim.Length > 0 AndAlso (.Equipo.id > 0 OrElse .Equipo.modelo_id > 0) Then
+                .Equipo.InsertUpdate(conn, trn)
+                .equipo_id = .Equipo.id
+            End If
             PersistirPresupuesto()
             If .equipo_id > 0 AndAlso .entidad_id > 0 AndAlso Not .Equipo.lstClienteEquipo.Exists(Function(x) x.cliente_id = .entidad_id AndAlso x.baja = presupuesto_caracteristica.FIN_ABIERTA) Then
                 Dim ce As New cliente_equipo With {.cliente_id = Presupuesto.entidad_id, .equipo_id = Presupuesto.equipo_id, .alta = FechaHora}
