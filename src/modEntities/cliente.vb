@@ -14,6 +14,22 @@ Public Class cliente
     Public Property lista_precio_id As Integer
     Public Property baja_cliente As DateTime = #1/1/1900#
 
+    Private _lstEntidadCaracteristica As List(Of entidad_caracteristica)
+    Public Property lstEntidadCaracteristica As List(Of entidad_caracteristica)
+        Get
+            If _lstEntidadCaracteristica Is Nothing Then _lstEntidadCaracteristica = Hijos(Of entidad_caracteristica)("entidad_id", If(entidad_id > 0, entidad_id, id))
+            Return _lstEntidadCaracteristica
+        End Get
+        Set(value As List(Of entidad_caracteristica))
+            _lstEntidadCaracteristica = value
+        End Set
+    End Property
+
+    ''' <summary>The client as its entity (the screens that take an entidad).</summary>
+    Public Shared Widening Operator CType(c As cliente) As entidad
+        Return If(c Is Nothing, Nothing, If(c.Entidad.id > 0, c.Entidad, New entidad With {.id = c.id, .ApeyNom = c.ApeyNom}))
+    End Operator
+
     Private _lst_Cliente_sucursal As List(Of cliente_sucursal)
     Public Property lst_Cliente_sucursal As List(Of cliente_sucursal)
         Get

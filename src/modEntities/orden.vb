@@ -133,6 +133,18 @@ Public Class orden
         End Set
     End Property
 
+    Private _lst_FacturaLinea As List(Of factura_linea)
+    ''' <summary>The invoice lines the order was billed on.</summary>
+    Public Property lst_FacturaLinea As List(Of factura_linea)
+        Get
+            If _lst_FacturaLinea Is Nothing Then _lst_FacturaLinea = PorColumna(Of factura_linea)("orden_id", id)
+            Return _lst_FacturaLinea
+        End Get
+        Set(value As List(Of factura_linea))
+            _lst_FacturaLinea = value
+        End Set
+    End Property
+
     Private _EquipoEstadoOrden As equipo_estado_operacion
     ''' <summary>The equipment state this order was taken with (a new, unsaved link when it has none).</summary>
     Public Property EquipoEstadoOrden As equipo_estado_operacion

@@ -109,6 +109,12 @@ Public Class orden_producto_stk
         End Get
     End Property
 
+    Public ReadOnly Property vDescripcionOriginal As String
+        Get
+            Return If(vProducto.descripcion, "")
+        End Get
+    End Property
+
     Public ReadOnly Property v_ProdCodBar As String
         Get
             Return If(vProducto.cod_bar, "")

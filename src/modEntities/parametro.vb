@@ -20,6 +20,13 @@ Public Class parametro
         Return Leer(nombre, valorDefecto, descripcion, sucursalId, acceso, "")
     End Function
 
+    ''' <summary>The dates a list opens with: from the parameter's months back (meses by default) to today.</summary>
+    Public Shared Sub GetBusquedaInicialDesdeHasta(ByRef desde As Date, ByRef hasta As Date, clave As String, Optional meses As Integer = 1)
+        Dim m = CInt(Val(GetValor("BUSQUEDA INICIAL MESES " & clave.Trim.ToUpper, meses, "Meses hacia atrás con que abre la búsqueda de " & clave & ".")))
+        hasta = ClsVariablesSesion.Instancia.FechaHoy
+        desde = hasta.AddMonths(-m)
+    End Sub
+
     Private Shared Function Leer(nombre As String, valorDefecto As Object, descripcion As String, sucursalId As Integer, acceso As ClsEnumerados.Acceso, grupos As String) As String
         nombre = nombre.Trim
         Dim conn = ClsVariablesSesion.Instancia.getConn

@@ -25,6 +25,12 @@ Public Class producto
         End Set
     End Property
 
+    Public ReadOnly Property vCodDesc As String
+        Get
+            Return (cod_bar & " " & descripcion).Trim
+        End Get
+    End Property
+
     Public ReadOnly Property v_CodigoBarra As String
         Get
             Return cod_bar

@@ -60,6 +60,9 @@ Public Class producto_stk
     End Property
 
     ''' <summary>The unit is in stock: not sold and its latest movement is an ingress.</summary>
+    ''' <summary>The amount of the unit a screen is taking (1).</summary>
+    Public Property cantidad As Decimal = 1
+
     Public ReadOnly Property es_producto_stk As Boolean
         Get
             Return True

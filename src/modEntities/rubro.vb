@@ -19,6 +19,13 @@ Public Class rubro
         End Set
     End Property
 
+    ''' <summary>The ids of the category line (the category itself).</summary>
+    Public ReadOnly Property lstLineaVerticalIds As List(Of Integer)
+        Get
+            Return If(id = 0, New List(Of Integer), New List(Of Integer) From {id})
+        End Get
+    End Property
+
     Public Class NombresRubro
         Public Const Notas_de_Credito As String = "NOTAS DE CREDITO"
     End Class

@@ -167,6 +167,7 @@ CREATE TABLE equipo_estado (id INT AUTO_INCREMENT PRIMARY KEY, equipo_id INT NOT
 CREATE TABLE equipo_estado_operacion (id INT AUTO_INCREMENT PRIMARY KEY, equipo_estado_id INT NOT NULL DEFAULT 0, presupuesto_id INT NOT NULL DEFAULT 0, orden_id INT NOT NULL DEFAULT 0);
 
 -- == ordenes ==
+CREATE TABLE entidad_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, caracteristica_id INT NOT NULL DEFAULT 0);
 CREATE TABLE orden (id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', fecha_hora DATETIME NOT NULL DEFAULT '1900-01-01',
   fecha_compromiso DATETIME NOT NULL DEFAULT '1900-01-01', observaciones TEXT, anulado TINYINT(1) NOT NULL DEFAULT 0, facturada TINYINT(1) NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
   cliente_id INT NOT NULL DEFAULT 0, cliente_sucursal_id INT NOT NULL DEFAULT 0, vehiculo_id INT NOT NULL DEFAULT 0, equipo_id INT NOT NULL DEFAULT 0,
