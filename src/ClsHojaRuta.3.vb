@@ -238,10 +238,11 @@ Partial Public Class ClsHojaRuta
         Next
         If lstRemitosLinea.Count > 0 Then
             ' One row per remito and bag. For example, three lines of remito 5 with bag 12 give
-            ' vBultos = 3 and RemProds = "RP12".
+            ' vNroBolsa = 3 and RemProds = "RP12".
             Return (From clave In lstRemitosLinea
                     Group By clave.remito_id, clave.vNroCodBolsa Into grupo = Group
-                    Select remito_id, vNroCodBolsa, IsAgregado = False, vBultos = grupo.Count, RemProds = "RP" & vNroCodBolsa).ToList()
+                    Select remito_id, vNroCodBolsa, vCargada = grupo.All(Function(l) l.vCargada), vNroBolsa = grupo.Count, RemProds = "RP" & vNroCodBolsa,
+                        vRemitoNro = grupo.First.Remito.num_remito, vRemitoEntidadDestinoNombre = grupo.First.Remito.EntidadDestino.ApeyNom, vRemitoDireccionDestino = grupo.First.Remito.EntidadDestino.direccion, vRemitoZona = grupo.First.Remito.ClienteSucursal.Zona.nombre).ToList()
         End If
         ' With no delivery-note lines, the empty remito_linea list is returned.
         Return lstRemitosLinea

@@ -173,7 +173,7 @@ Partial Public Class FrmAdmHojaDeRuta
                 ' without a remito (factura_id > 0 with remito_id = 0), and at least one pending
                 ' line.
                 btnIniciarCarga.Enabled = Not (.v_liquidada Or .v_despachada) AndAlso Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.factura_id > 0 AndAlso hrc.remito_id = 0) AndAlso .lstHojaRutaComprobante.Exists(Function(hrc) hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
-                btnModificarResp.Enabled = .lstHojaRutaComprobante.Exists(Function(hrc) (hrc.remito_id = 0) OrElse (hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0) AndAlso hrc.estado <> "NO ENTREGADO"))
+                btnModifUsuarioResp.Enabled = .lstHojaRutaComprobante.Exists(Function(hrc) (hrc.remito_id = 0) OrElse (hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0) AndAlso hrc.estado <> "NO ENTREGADO"))
                 If Not .v_liquidada Then
                     btnModificarHoja.Enabled = Not .v_despachada AndAlso Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
                     btnHojaCarga.Enabled = True

@@ -115,11 +115,11 @@ Partial Public Class FrmAdmHojaDeRuta
             ' the "MODIFICAR RESPONSABLE CARGA" permission through btnModificarResp.
             If CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante.Exists(Function(x) x.Remito.lst_RemitoLinea.Count > 0) Then
                 cbxUsuarioResp.Enabled = False
-                btnModificarHoja.Visible = True
-                btnModificarHoja.Image = My.Resources.Resources.lock
+                btnModificarResp.Visible = True
+                btnModificarResp.Image = My.Resources.Resources.lock
             Else
                 cbxUsuarioResp.Enabled = True
-                btnModificarHoja.Image = My.Resources.Resources.lock_open
+                btnModificarResp.Image = My.Resources.Resources.lock_open
             End If
 
         End If
@@ -189,7 +189,7 @@ Partial Public Class FrmAdmHojaDeRuta
 
     Private Sub btnModificarResp_Click(sender As Object, e As EventArgs) Handles btnModificarResp.Click
         If ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "MODIFICAR RESPONSABLE CARGA", True, "", "Creado dinamicamente, agregar descripcion") Then
-            btnModificarHoja.Image = My.Resources.Resources.lock_open
+            btnModificarResp.Image = My.Resources.Resources.lock_open
             cbxUsuarioResp.Enabled = True
         End If
     End Sub
@@ -207,7 +207,7 @@ Partial Public Class FrmAdmHojaDeRuta
                 Cls.IniciarTrn()
                 Try
                     With CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta)
-                        .usuario_responsable_id = CInt(cbxUsuarioResp.SelectedValue)
+                        .usuario_responsable_id = CInt(frm.Tag.id)
                         .InsertUpdate(ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn)
                     End With
                     Cls.gettrn.Commit()

@@ -5,7 +5,7 @@ Public Class hoja_ruta
     Inherits EntidadBase
 
     Public Property id As Integer
-    Public Property nro As String
+    Public Property nro As String = ""
     Public Property fechahora As DateTime
     Public Property vehiculo_id As Integer
     Public Property usuario_id As Integer
@@ -15,7 +15,7 @@ Public Class hoja_ruta
     Public Property despachada As DateTime?
     Public Property descarga_validada As DateTime?
     Public Property liquidada As DateTime?
-    Public Property adicionales As String
+    Public Property adicionales As String = ""
 
     Private _lstHojaRutaComprobante As List(Of hoja_ruta_comprobante)
     Public Property lstHojaRutaComprobante As List(Of hoja_ruta_comprobante)

@@ -12,7 +12,7 @@ Public Class hoja_ruta_comprobante
     Public Property recibo_id As Integer
     Public Property cliente_sucursal_id As Integer
     Public Property estado As String = "PENDIENTE"
-    Public Property adicionales As String
+    Public Property adicionales As String = ""
 
     Private _Hoja_ruta As hoja_ruta, _Factura As factura, _Nota_Credito As factura, _Remito As remito, _Recibo As recibo, _Cliente_sucursal As cliente_sucursal
     Public Property Hoja_ruta As hoja_ruta

@@ -4,5 +4,5 @@ Public Class orden_produccion
 
     Public Property id As Integer
     Public Property fecha As Date
-    Public Property observaciones As String
+    Public Property observaciones As String = ""
 End Class

@@ -6,7 +6,7 @@ Public Class personal
 
     Public Property id As Integer
     Public Property personal_categoria_id As Integer
-    Public Property legajo As String
+    Public Property legajo As String = ""
     Public Property activo As Boolean = True
 
     Private _Entidad As entidad

@@ -3,5 +3,5 @@ Public Class personal_categoria
     Inherits EntidadBase
 
     Public Property id As Integer
-    Public Property nombre As String
+    Public Property nombre As String = ""
 End Class

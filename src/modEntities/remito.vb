@@ -5,17 +5,17 @@ Public Class remito
     Inherits EntidadBase
 
     Public Property id As Integer
-    Public Property num_remito As String
+    Public Property num_remito As String = ""
     Public Property fecha As DateTime
-    Public Property tipo As String
-    Public Property pertenece As String
+    Public Property tipo As String = ""
+    Public Property pertenece As String = ""
     Public Property sucursal_id As Integer
     Public Property sucursal_destino_id As Integer
     Public Property entidad_destino_id As Integer
     Public Property cliente_sucursal_id As Integer
-    Public Property observaciones As String
+    Public Property observaciones As String = ""
     Public Property anulado As Boolean
-    Public Property adicionales As String
+    Public Property adicionales As String = ""
 
     Private _lst_RemitoLinea As List(Of remito_linea), _EntidadDestino As entidad, _ClienteSucursal As cliente_sucursal
     Private _ListaHojaRutaComprobante As List(Of hoja_ruta_comprobante), _Sucursal_destino As sucursal

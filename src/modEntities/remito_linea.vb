@@ -8,10 +8,10 @@ Public Class remito_linea
     Public Property remito_id As Integer
     Public Property factura_linea_id As Integer
     Public Property producto_id As Integer
-    Public Property descripcion As String
+    Public Property descripcion As String = ""
     Public Property cantidad As Decimal
     Public Property faltante_acumulado As Decimal
-    Public Property bolsa As String
+    Public Property bolsa As String = ""
     Public Property fecha_entrega As DateTime
 
     ''' <summary>A bag, by its code.</summary>
