@@ -38,6 +38,8 @@ Public Class ClsCampaniaComunicacion
             If copiaAlRemitente Then msg.Bcc.Add(remitente)
             msg.Subject = Completar(plantilla.asunto, ent, fac)
             msg.Body = Completar(plantilla.texto, ent, fac)
+            msg.SubjectEncoding = Text.Encoding.UTF8
+            msg.BodyEncoding = Text.Encoding.UTF8
             Dim n = 0
             For Each r In If(lstReportes, New List(Of Telerik.Reporting.Report))
                 n += 1

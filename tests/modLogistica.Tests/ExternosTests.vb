@@ -44,7 +44,7 @@ Public Class ExternosTests
     <Fact>
     Public Sub Mail_pedido_en_camino_llega_a_la_carpeta_con_la_plantilla_llenada_con_la_factura()
         Dim carpeta = CarpetaMail()
-        Dim pl = Plantilla("PEDIDO EN CAMINO", "Su pedido esta en camino", "Hola [CLIENTE], su compra [COMPROBANTE] por $ [TOTAL] sale hoy [FECHA].")
+        Dim pl = Plantilla("PEDIDO EN CAMINO", "Su pedido esta en camino", "Hola [CLIENTE], su compra [COMPROBANTE] por $ [TOTAL] salió hoy [FECHA].")
         Dim ent = Cliente("juan@example.com")
         Dim fac As New factura With {.entidad_id = ent.id, .tipo = "B", .nro_factura = "0001-00000042"}
         fac.Insert(conn, Nothing)
@@ -53,8 +53,9 @@ Public Class ExternosTests
         ClsCampaniaComunicacion.EnviarPlantilla(fac.entidad_id, "PEDIDO EN CAMINO", Nothing, Nothing, seEnvio, False, fac, False, 0)
         Assert.True(seEnvio)
         Dim eml = File.ReadAllText(Directory.GetFiles(carpeta).Single)
-        Assert.Contains("juan@example.com", eml)
-        Assert.Contains($"Hola {ent.ApeyNom}, su compra B 0001-00000042 por $ {3000D:N2} sale hoy {Date.Today:dd/MM/yyyy}.", eml)
+        Assert.Contains("To: juan@example.com", eml)
+        Dim cuerpo = Text.Encoding.UTF8.GetString(Convert.FromBase64String(eml.Substring(eml.IndexOf(vbCrLf & vbCrLf)).Trim))
+        Assert.Contains($"Hola {ent.ApeyNom}, su compra B 0001-00000042 por $ {3000D:N2} salió hoy {Date.Today:dd/MM/yyyy}.", cuerpo)
         Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM salutacion_linea WHERE salutacion_id = @p0 AND cliente_id = @p1", conn, Nothing, pl.id, ent.id)))
     End Sub
 
