@@ -119,7 +119,7 @@ Public Class FrmPresupuestoVehiculo
                     ' Lines are repriced from the current job price or product sale price. Lines
                     ' with neither keep their stored price.
                     If x.trabajo_precio_id <> 0 Then
-                        x.precio = x.TrabajoPrecio.precio
+                        x.precio = x.TrabajoPrecio.precio_vta
                     ElseIf x.producto_id <> 0 Then
                         x.precio = x.Producto.vPrecioVta
                     End If

@@ -173,7 +173,7 @@ Partial Public Class FrmPresupuestoEquipo
                     ' A nonzero id counts as true. Job lines are repriced from their job price, so
                     ' the copy uses current prices rather than the old ones.
                     If pl.trabajo_precio_id Then
-                        pl.precio = pl.TrabajoPrecio.precio
+                        pl.precio = pl.TrabajoPrecio.precio_vta
                     ElseIf pl.producto_id Then
                         ' The price list must be set before reading vPrecioVta so the product is
                         ' priced for this customer. This requires Cliente to be loaded.
