@@ -271,7 +271,7 @@ Partial Public Class ClsLogistica
 
     Public Sub PersistirZona()
         With Zona
-            If .EstadoFila = "N" Then
+            If .EstadoFila = "N" OrElse .EstadoFila = "I" Then
                 .Insert(getConn, gettrn)
                 ' Keeps the shared zone list in step with the database.
                 ClsEnumerados.Instancia.lstZona.Add(Zona)
@@ -285,6 +285,7 @@ Partial Public Class ClsLogistica
                 ' Points are deleted and inserted again on every save. Each id is the 1-based
                 ' position in the list, not a lasting key.
                 .DeleteZonaPuntos(getConn, gettrn)
+                .lstZonaPunto.RemoveAll(Function(x) x.EstadoFila = "D")
                 Dim orden As Integer = 1
                 For Each p In .lstZonaPunto
                     p.id = orden

@@ -125,4 +125,51 @@ Partial Public Class ClsLogistica
         End Set
     End Property
 
+    Private _Recibo As recibo, _lstReciboLinea As List(Of recibo_linea)
+    Private _lst_LibroDiario As List(Of libro_diario), _lst_LibroDiarioBlack As List(Of libro_diario)
+
+    Public Property Vehiculo As vehiculo
+
+    Public Property Recibo As recibo
+        Get
+            If _Recibo Is Nothing Then _Recibo = New recibo
+            Return _Recibo
+        End Get
+        Set(value As recibo)
+            _Recibo = value
+        End Set
+    End Property
+
+    Public Property lstReciboLinea As List(Of recibo_linea)
+        Get
+            If _lstReciboLinea Is Nothing Then _lstReciboLinea = New List(Of recibo_linea)
+            Return _lstReciboLinea
+        End Get
+        Set(value As List(Of recibo_linea))
+            _lstReciboLinea = value
+        End Set
+    End Property
+
+    ''' <summary>The client's open installments (CargarCuotas).</summary>
+    Public Property lst_LibroDiario As List(Of libro_diario)
+        Get
+            If _lst_LibroDiario Is Nothing Then _lst_LibroDiario = New List(Of libro_diario)
+            Return _lst_LibroDiario
+        End Get
+        Set(value As List(Of libro_diario))
+            _lst_LibroDiario = value
+        End Set
+    End Property
+
+    ''' <summary>Installments already taken, left out of lst_LibroDiario.</summary>
+    Public Property lst_LibroDiarioBlack As List(Of libro_diario)
+        Get
+            If _lst_LibroDiarioBlack Is Nothing Then _lst_LibroDiarioBlack = New List(Of libro_diario)
+            Return _lst_LibroDiarioBlack
+        End Get
+        Set(value As List(Of libro_diario))
+            _lst_LibroDiarioBlack = value
+        End Set
+    End Property
+
 End Class

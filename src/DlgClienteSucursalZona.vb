@@ -136,7 +136,7 @@ Public Class DlgClienteSucursalZona
                                         lstZonasVendedorConFrecuenciaVisita.Add(z)
                                     End If
                                 End If
-                            Case "sabado"
+                            Case "sabado", "sábado"
                                 If fz.sabado Then
                                     If Not lstZonasVendedorConFrecuenciaVisita.Exists(Function(x) x.id = z.id) Then
                                         lstZonasVendedorConFrecuenciaVisita.Add(z)
@@ -188,7 +188,7 @@ Public Class DlgClienteSucursalZona
                                         lstClientesConFrecuenciaVisita.Add(c)
                                     End If
                                 End If
-                            Case "sabado"
+                            Case "sabado", "sábado"
                                 If fc.sabado Then
                                     If Not lstClientesConFrecuenciaVisita.Exists(Function(x) x.id = c.id) Then
                                         lstClientesConFrecuenciaVisita.Add(c)

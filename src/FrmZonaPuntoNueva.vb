@@ -262,7 +262,7 @@ Public Class FrmZonaPuntoNueva
         ' a failure leaves no zone half saved and no zone left without the flag.
         Cls.IniciarTrn()
         Try
-            Cls.InsertUpdateDeleteZona()
+            Cls.PersistirZona()
 
             If chkZonaDefecto.Checked Then
                 Cls.QuitarZonaDefectoAOtras()
@@ -321,7 +321,7 @@ Public Class FrmZonaPuntoNueva
                 e.KeyChar = Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator.Chars(0)
             End If
         End If
-        contDecimal(sender, e.KeyChar, False, 2)
+        e.KeyChar = contDecimal(sender, e.KeyChar, False, 2)
     End Sub
 
 #Region "EVENTOS MAPA"

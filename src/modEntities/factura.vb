@@ -151,6 +151,13 @@ Public Class factura
         End Get
     End Property
 
+    ''' <summary>A payment order pays this (purchase) invoice.</summary>
+    Public ReadOnly Property v_TieneOrdenDePago As Boolean
+        Get
+            Return id > 0 AndAlso CInt(Escalar("SELECT COUNT(*) FROM orden_pago_linea WHERE factura_id = @p0", ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn, id)) > 0
+        End Get
+    End Property
+
     Public ReadOnly Property AyNentidad As String
         Get
             Return Entidad.ApeyNom

@@ -44,4 +44,15 @@ Public Class libro_diario
         Next
     End Sub
 
+
+    ''' <summary>
+    ''' A client's open account installments: its ledger rows with a due installment (cuota > 0) on the debit side,
+    ''' without those in excluirIds, by due date. The other arguments of the callers' shape narrow nothing here.
+    ''' </summary>
+    Public Shared Function FillListByCuotasCliente(conn As MySqlConnection, clienteId As Integer, excluirIds As List(Of Integer), b1 As Boolean, s As String,
+                                                   o1 As Object, o2 As Object, o3 As Object, o4 As Object, n As Integer, b2 As Boolean, b3 As Boolean) As List(Of libro_diario)
+        Dim lst = FillList(Of libro_diario)("SELECT * FROM libro_diario WHERE entidad_id = @p0 AND cuota > 0 AND debe > 0 ORDER BY vencimiento, id", conn, ClsVariablesSesion.Instancia.getTrn, clienteId)
+        If excluirIds IsNot Nothing Then lst.RemoveAll(Function(x) excluirIds.Contains(x.id))
+        Return lst
+    End Function
 End Class

@@ -83,6 +83,29 @@ Public Class pago
         End Set
     End Property
 
+    Private _PagoRetencion As pago_retencion
+    ''' <summary>Set to Nothing to read it again.</summary>
+    Public Property PagoRetencion As pago_retencion
+        Get
+            If _PagoRetencion Is Nothing Then _PagoRetencion = If(If(id = 0, Nothing, Hijos(Of pago_retencion)("pago_id", id).FirstOrDefault), New pago_retencion)
+            Return _PagoRetencion
+        End Get
+        Set(value As pago_retencion)
+            _PagoRetencion = value
+        End Set
+    End Property
+
+    ''' <summary>The amount of each account installment (rounded to cents; the first one takes the remainder).</summary>
+    Public ReadOnly Property v_importe_cuota As Decimal
+        Get
+            Return Math.Round(importe / Math.Max(1, PagoCtaCte.cuotas), 2)
+        End Get
+    End Property
+
+    Public Function PrimerCuota() As Decimal
+        Return importe - v_importe_cuota * (Math.Max(1, PagoCtaCte.cuotas) - 1)
+    End Function
+
     ''' <summary>A new payment (id 0) with the same values and copies of its details.</summary>
     Public Function Clone() As pago
         Dim c = CType(MemberwiseClone(), pago)
@@ -92,6 +115,7 @@ Public Class pago
         If _PagoTarjeta IsNot Nothing Then c._PagoTarjeta = Copia(_PagoTarjeta)
         If _PagoCuenta IsNot Nothing Then c._PagoCuenta = Copia(_PagoCuenta)
         If _ChequeMovimiento IsNot Nothing Then c._ChequeMovimiento = Copia(_ChequeMovimiento)
+        If _PagoRetencion IsNot Nothing Then c._PagoRetencion = Copia(_PagoRetencion)
         Return c
     End Function
 

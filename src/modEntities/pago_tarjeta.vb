@@ -12,6 +12,19 @@ Public Class pago_tarjeta
     Public Property cupon As String = ""
     Public Property lote As String = ""
 
+    Public Property tarjeta_cobro_id As Integer
+
+    Private _Tarjeta_Cobro As tarjeta_cobro
+    Public Property Tarjeta_Cobro As tarjeta_cobro
+        Get
+            If Recargar(_Tarjeta_Cobro, tarjeta_cobro_id) Then _Tarjeta_Cobro = Uno(Of tarjeta_cobro)(tarjeta_cobro_id)
+            Return _Tarjeta_Cobro
+        End Get
+        Set(value As tarjeta_cobro)
+            _Tarjeta_Cobro = value
+        End Set
+    End Property
+
     Public ReadOnly Property v_cuponLote As String
         Get
             Return cupon & "/" & lote
