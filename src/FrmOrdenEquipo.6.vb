@@ -161,7 +161,7 @@ Partial Public Class FrmOrdenEquipo
     Private Function permiteSinEquipo(sender As Object) As Boolean
         ' The configurable confirmation applies only when equipment data is not loaded and a
         ' client is set. In every other case the generic question below is asked.
-        If Not Cls.Orden.Equipo.vDatosCargados And DirectCast((Cls.Orden.Cliente), entidad).id > 0 Then
+        If Not Cls.Orden.Equipo.vDatosCargados And CType((Cls.Orden.Cliente), entidad).id > 0 Then
             Dim pLocationMsg As New Point
             pLocationMsg = New Point
             ' The dialog is placed next to the equipment box, 25 to the right and 60 below.

@@ -14,7 +14,7 @@ Public Class FuncUtiles
     End Class
 
     ''' <summary>The value padded on the left to the length with the fill character (zeros by default).</summary>
-    Public Shared Function CerosAIzq(valor As Object, largo As Integer, Optional relleno As Object = "0", Optional recortar As Boolean = False) As String
+    Public Shared Function CerosAIzq(valor As Object, Optional largo As Integer = 8, Optional relleno As Object = "0", Optional recortar As Boolean = False) As String
         Dim s = CStr(If(valor, "")).Trim
         Dim c = CStr(If(relleno, "0"))
         Return s.PadLeft(largo, If(c.Length > 0, c(0), "0"c))
