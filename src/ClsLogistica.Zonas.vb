@@ -49,4 +49,25 @@ Partial Public Class ClsLogistica
         lstClienteSucursal = cliente_sucursal.FillListByTextoZona(If(texto, "").Trim, CInt(If(zonaId, 0)), getConn, gettrn)
     End Sub
 
+#Region "Combos (ClsLogistica.3.vb holds these too; it stays out of the build until ClsLogistica.4/.5, which it calls, join: then delete this region)"
+    ''' <summary>A "TODAS" zone (id 0) and the active zones.</summary>
+    Public Function getZonas() As List(Of zona)
+        Dim lst As New List(Of zona) From {New zona With {.nombre = "TODAS", .descripcion = "(TODAS)"}}
+        lst.AddRange(ClsEnumerados.Instancia.lstZona)
+        Return lst
+    End Function
+
+    Public Function getChoferesVacio() As List(Of usuario)
+        Return getChoferes(True)
+    End Function
+
+    ''' <summary>The active users with the role "CHOFER", after a blank one (id 0) when asked.</summary>
+    Public Function getChoferes(Optional agregarVacio As Boolean = False) As List(Of usuario)
+        Dim lst As New List(Of usuario)
+        If agregarVacio Then lst.Add(New usuario With {.nombre = " "})
+        lst.AddRange(ClsEnumerados.Instancia.lst_Usuario.FindAll(Function(x) x.activo AndAlso x.lst_UsuarioRol.Exists(Function(ur) ur.Rol.nombre = "CHOFER")))
+        Return lst
+    End Function
+#End Region
+
 End Class

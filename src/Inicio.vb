@@ -16,7 +16,15 @@ Public Module Inicio
         "FrmAdmTramites", "FrmZonas", "DlgZona", "FrmAgendaRuta", "FrmMapaPunto", "FrmFrecuenciaVisita", "ClsControlarEstCarrito"}
 
     ''' <summary>Entries that are not opened by their plain constructor: a job, or a screen that needs a pick first.</summary>
-    Friend ReadOnly Acciones As New Dictionary(Of String, Func(Of Form))
+    Friend ReadOnly Acciones As New Dictionary(Of String, Func(Of Form)) From {
+        {"FrmFrecuenciaVisita", AddressOf FrecuenciaVisitaSucursal}}
+
+    ''' <summary>FrmFrecuenciaVisita in branch mode, for the branch picked with DlgClienteSucursal (Nothing when none is picked).</summary>
+    Private Function FrecuenciaVisitaSucursal() As Form
+        Dim dlg As New DlgClienteSucursal
+        If dlg.ShowDialog() <> DialogResult.OK OrElse dlg.Tag Is Nothing Then Return Nothing
+        Return New FrmFrecuenciaVisita With {.listaClienteSucursal = New List(Of cliente_sucursal) From {CType(dlg.Tag, cliente_sucursal)}}
+    End Function
 
     Public Function Main(args As String()) As Integer
         Application.EnableVisualStyles()

@@ -36,6 +36,31 @@ Public Class ZonasTests
     End Sub
 
     <Fact>
+    Public Sub FrmZonas_alta_modificacion_y_baja_de_una_zona()
+        Dim c = Cod()
+        Using frm As New FrmZonas(ClsVariablesSesion.Instancia)
+            frm.Show()
+            frm.btnNuevo.PerformClick()
+            frm.txtNombre.Text = "Norte" : frm.txtCodigo.Text = c : frm.txtDescripcion.Text = "Barrio norte" : frm.txtImporte.Text = "15"
+            frm.chkZonaDefecto.Checked = True
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
+            Assert.Equal(15D, CDec(Campo("SELECT importe FROM zona WHERE codigo = @p0", c)))
+            Dim z = ClsEnumerados.Instancia.lstZona.Find(Function(x) x.codigo = c)
+            Assert.True(z.vEsZonaDefecto)
+
+            frm.txtbuscar.Text = c : frm.btnBuscar.PerformClick()
+            frm.btnEditar.PerformClick()
+            frm.txtNombre.Text = "Norte 2"
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
+            Assert.Equal("Norte 2", Campo("SELECT nombre FROM zona WHERE codigo = @p0", c))
+
+            frm.txtbuscar.Text = c : frm.btnBuscar.PerformClick()
+            Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEliminar.PerformClick())
+            Assert.Equal(0L, CLng(Campo("SELECT COUNT(*) FROM zona WHERE codigo = @p0", c)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Zona_por_defecto_se_quita_a_las_otras()
         Dim otra = NuevaZona()
         otra.setAdicional("zona_defecto", "1") : otra.Update(conn, Nothing)
@@ -46,6 +71,84 @@ Public Class ZonasTests
         cls.QuitarZonaDefectoAOtras()
         cls.gettrn.Commit()
         Assert.DoesNotContain("""zona_defecto"":""1""", CStr(Campo("SELECT adicionales FROM zona WHERE id = @p0", otra.id)))
+    End Sub
+
+    <Fact>
+    Public Sub FrmZonaPuntoNueva_dibuja_el_poligono_y_guarda_la_zona_con_sus_vertices()
+        Dim c = Cod()
+        Dim z As zona = Nothing
+        Using frm As New FrmZonaPuntoNueva
+            frm.Show()
+            frm.txtNombre.Text = "Sur" : frm.txtCodigo.Text = c
+            For Each p In {New Point(10, 10), New Point(200, 10), New Point(100, 150)}
+                Raton(frm.myMap, "OnMouseDown", MouseButtons.Right, p.X, p.Y)
+                Raton(frm.myMap, "OnMouseUp", MouseButtons.Right, p.X, p.Y)
+            Next
+            Dialogos.Responder(DialogResult.Yes, Sub() frm.btnAceptar.PerformClick())
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+            z = CType(frm.Tag, zona)
+        End Using
+        Assert.Equal(3L, CLng(Campo("SELECT COUNT(*) FROM zona_punto WHERE zona_id = (SELECT id FROM zona WHERE codigo = @p0)", c)))
+
+        ' Editing it again replaces the vertices instead of adding to them.
+        Using frm As New FrmZonaPuntoNueva(z)
+            frm.Show()
+            frm.btnUndo.PerformClick()
+            Dialogos.Responder(DialogResult.Yes, Sub() frm.btnAceptar.PerformClick())
+        End Using
+        Assert.Equal(2L, CLng(Campo("SELECT COUNT(*) FROM zona_punto WHERE zona_id = @p0", z.id)))
+    End Sub
+
+    <Fact>
+    Public Sub DlgZona_desactiva_una_zona_y_la_muestra_con_las_bajas()
+        Dim z = NuevaZona()
+        Using dlg As New DlgZona(ClsVariablesSesion.Instancia)
+            dlg.Show()
+            dlg.txtZonaBusqueda.Text = z.nombre
+            Assert.Equal(1, dlg.dgvZona.Rows.Count)
+            Dialogos.Responder(DialogResult.Yes, Sub() dlg.btnBajaZona.PerformClick())
+            Assert.True(dlg.chkVerBajas.Checked)
+            Assert.Equal(1, dlg.dgvZona.Rows.Count)
+        End Using
+        Assert.False(IsDBNull(Campo("SELECT baja FROM zona WHERE id = @p0", z.id)))
+    End Sub
+
+    <Fact>
+    Public Sub FrmFrecuenciaVisita_guarda_la_frecuencia_de_la_zona_y_la_vuelve_a_leer()
+        Dim vendedor = NuevoUsuario("VENDEDOR")
+        Dim chofer = NuevoUsuario("CHOFER")
+        Dim z = NuevaZona(vendedor.id)
+        Using frm As New FrmFrecuenciaVisita(z, True)
+            frm.Show()
+            frm.cbxRepartidor.SelectedValue = chofer.id
+            frm.chkLunesPreventa.Checked = True : frm.chkSabadoReparto.Checked = True
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        End Using
+        Dim leida = EntidadBase.FillOne(Of zona)("SELECT * FROM zona WHERE id = @p0", conn, Nothing, z.id)
+        Assert.Equal(chofer.id, leida.usuario_chofer_id)
+        Using frm As New FrmFrecuenciaVisita(leida, True)
+            frm.Show()
+            Assert.True(frm.chkLunesPreventa.Checked)
+            Assert.True(frm.chkSabadoReparto.Checked)
+            Assert.False(frm.chkLunesReparto.Checked)
+            Assert.Equal(vendedor.id, CInt(frm.cbxPreventista.SelectedValue))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FrmFrecuenciaVisita_de_sucursal_desde_el_inicio()
+        Dim cs As New cliente_sucursal With {.nombre = "Sucursal " & Cod(), .zona_id = NuevaZona().id}
+        cs.Insert(conn, Nothing)
+        Dim sinElegir As Form = Nothing
+        Dialogos.Responder(DialogResult.Cancel, Sub() sinElegir = Inicio.Abrir("FrmFrecuenciaVisita"))
+        Assert.Null(sinElegir)
+        Using frm As New FrmFrecuenciaVisita With {.listaClienteSucursal = New List(Of cliente_sucursal) From {cs}}
+            frm.Show()
+            frm.chkMartesPreventa.Checked = True
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        End Using
+        Dim json = CStr(Campo("SELECT json FROM cliente_sucursal WHERE id = @p0", cs.id))
+        Assert.Contains("""martes"":true", json)
     End Sub
 
     <Fact>
@@ -71,6 +174,26 @@ Public Class ZonasTests
     End Sub
 
     <Fact>
+    Public Sub DlgClienteSucursal_busca_por_nombre_y_zona()
+        Dim z = NuevaZona()
+        Dim nombre = "Kiosco " & Cod()
+        For Each zid In {z.id, 0}
+            Dim cs As New cliente_sucursal With {.nombre = nombre, .direccion = "Calle 1", .zona_id = zid}
+            cs.Insert(conn, Nothing)
+        Next
+        Using dlg As New DlgClienteSucursal
+            dlg.Show()
+            dlg.txtStrBusqueda.Text = nombre
+            dlg.btnBuscar.PerformClick()
+            Assert.Equal(2, dlg.dgvClienteSucursal.Rows.Count)
+            dlg.cbxZona.SelectedValue = z.id
+            dlg.btnBuscar.PerformClick()
+            Assert.Equal(1, dlg.dgvClienteSucursal.Rows.Count)
+            Assert.Equal(z.v_CodNombre, CType(dlg.dgvClienteSucursal.Rows(0).DataBoundItem, cliente_sucursal).vZonaNombre)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DlgClienteSucursalZona_lista_zonas_y_sucursales_del_dia_incluido_el_sabado()
         Dim u = NuevoUsuario("VENDEDOR")
         Dim z = NuevaZona(u.id)
@@ -84,6 +207,33 @@ Public Class ZonasTests
             Assert.Equal(1, dlg.dgvZonas.Rows.Count)
             Assert.Equal(1, dlg.dgvClientes.Rows.Count)
             Assert.Equal(Color.DarkOliveGreen, dlg.dgvClientesZonas.Rows(0).DefaultCellStyle.BackColor)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FrmAgendaRuta_alta_de_agenda_con_sus_lineas_y_choque_de_horario()
+        Dim z = NuevaZona()
+        Dim v As New vehiculo With {.chapa = Cod(), .pertenece = "PROPIO"}
+        v.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lstVehiculo = Nothing
+        Dim c = Cod()
+        Using frm As New FrmAgendaRuta(ClsVariablesSesion.Instancia)
+            frm.Show()
+            Dim cls = CType(GetType(FrmAgendaRuta).GetField("Cls", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), ClsLogistica)
+            frm.btoNuevo.PerformClick()
+            frm.txtCodigo.Text = c
+            frm.chkLstDias.SetItemChecked(0, True) : frm.chkLstDias.SetItemChecked(2, True)
+            frm.cbxVechiculos.SelectedValue = v.id
+            cls.AgendaRuta.lstAgendaRutaLinea.Add(New agenda_ruta_linea With {.Zona = z, .zona_id = z.id, .horario = #1900-01-01 10:30:00#})
+            CType(GetType(FrmAgendaRuta).GetField("bsAgendaRutaLinea", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), BindingSource).ResetBindings(False)
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btoGuardar.PerformClick())
+            Assert.Equal("LUNES,MIÉRCOLES", Campo("SELECT dias FROM agenda_ruta WHERE codigo = @p0", c))
+            Assert.Equal(1L, CLng(Campo("SELECT COUNT(*) FROM agenda_ruta_linea l JOIN agenda_ruta a ON a.id = l.agenda_ruta_id WHERE a.codigo = @p0", c)))
+
+            ' Another agenda may not visit the same zone at the same time on a shared day.
+            cls.AgendaRuta = Nothing
+            Assert.Contains(c, cls.VerificarZonaHorarioDuplicado("MIÉRCOLES,VIERNES", z, #2000-05-05 10:30:00#))
+            Assert.Equal("", cls.VerificarZonaHorarioDuplicado("VIERNES", z, #2000-05-05 10:30:00#))
         End Using
     End Sub
 
