@@ -45,6 +45,12 @@ Public Class DlgProductoExistencias
         Buscar()
     End Sub
 
+    ''' <summary>The quote screens' call: the session, the text, multiple, the equipment, only with stock, the deposit, prices, the client's list, the vehicle and the document.</summary>
+    Public Sub New(sesion As ClsVariablesSesion, texto As String, multiple As Boolean, equipo As equipo, soloConStock As Boolean, a As Boolean, b As Boolean, deposito As Object,
+                   mostrarPrecios As Boolean, lista_precio_id As Integer, vehiculo As vehiculo, comprobante As String)
+        Me.New(Nothing, multiple, texto, soloConStock, deposito, mostrarPrecios, False, a, b, False, 0, vehiculo, False, False, equipo, lista_precio_id, False, False, comprobante, False)
+    End Sub
+
     Private Sub Buscar()
         Dim conn = ClsVariablesSesion.Instancia.getConn, trn = ClsVariablesSesion.Instancia.getTrn
         Dim t = "%" & txtBuscar.Text.Trim & "%"
