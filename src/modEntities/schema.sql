@@ -229,7 +229,7 @@ INSERT INTO provincia (id, nombre) VALUES (1, 'Córdoba');
 INSERT INTO localidad (id, nombre, provincia_id) VALUES (1, 'Córdoba', 1);
 INSERT INTO sucursal (id, empresa_id, entidad_id, nro, nombre, direccion, localidad_id, latitud, longitud) VALUES (1, 1, 0, 1, 'Casa central', 'Av. Colón 100', 1, -31.4135, -64.1811);
 INSERT INTO usuario (id, nombre, apellido, login, activo, superusuario, sucursal_id, roles) VALUES (1, 'Admin', 'Sistema', 'admin', 1, 1, 1, 'ADMINISTRADOR');
-INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'LOGISTICA');
+INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'LOGISTICA'), (1, 'FrmFrecuenciaVisita');
 INSERT INTO moneda (id, nombre, simbolo) VALUES (1, 'Pesos', '$');
 INSERT INTO carrito_estado_tipo (id, nombre, efecto) VALUES (1, 'Pagado', 'PAGADO'), (2, 'Facturado', 'FACTURADO'), (3, 'Sin Stock', 'SIN STOCK');
 -- Mail templates the route-sheet and order mails use (no screen of this module writes them).

@@ -100,12 +100,14 @@ Public Class ZonasTests
     End Sub
 
     <Fact>
-    Public Sub DlgZona_desactiva_una_zona_y_la_muestra_con_las_bajas()
+    Public Sub DlgZona_abre_frecuencias_y_desactiva_una_zona_que_sigue_con_las_bajas()
         Dim z = NuevaZona()
         Using dlg As New DlgZona(ClsVariablesSesion.Instancia)
             dlg.Show()
             dlg.txtZonaBusqueda.Text = z.nombre
             Assert.Equal(1, dlg.dgvZona.Rows.Count)
+            Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() dlg.btnFrecuenciaVisitas.PerformClick())
+            Assert.DoesNotContain(vistos, Function(t) t.Contains("permiso"))
             Dialogos.Responder(DialogResult.Yes, Sub() dlg.btnBajaZona.PerformClick())
             Assert.True(dlg.chkVerBajas.Checked)
             Assert.Equal(1, dlg.dgvZona.Rows.Count)
