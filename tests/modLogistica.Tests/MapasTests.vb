@@ -42,6 +42,24 @@ Public Class MapasTests
         Assert.NotNull(frm.picCaptura)
     End Sub
 
+    <Fact>
+    Public Sub Mapa_dibuja_la_zona_desde_sus_puntos_como_lo_abre_DlgZona()
+        Dim suc = ClsVariablesSesion.Instancia.Sucursal
+        Dim z As New zona With {.id = 1, .nombre = "Centro", .color = "FFFF0000"}
+        z.lstZonaPunto = {New punto(suc.latitud, suc.longitud), New punto(suc.latitud + 0.003, suc.longitud + 0.002), New punto(suc.latitud + 0.001, suc.longitud - 0.003)}.Select(Function(p) New zona_punto With {.punto = p}).ToList
+        Dim frm As New modLogistica.FrmMapa
+        frm.Show()
+        frm.CargarZona(z)
+
+        Dim capa = frm.myMap.Overlays.Single
+        Assert.Equal(z.lstZonaPunto.Select(Function(zp) New GMap.NET.PointLatLng(zp.punto.latitud, zp.punto.longitud)), capa.Polygons.Single.Points)
+        Assert.Equal(3, capa.Markers.Count)
+        Dim centro = frm.myMap.FromLatLngToLocal(New GMap.NET.PointLatLng(suc.latitud + 0.0013, suc.longitud - 0.0003))
+        Dim img = CType(frm.myMap.ToImage(), Bitmap)
+        Assert.NotEqual(frm.myMap.BackColor.ToArgb, img.GetPixel(centro.X, centro.Y).ToArgb)
+        frm.Close()
+    End Sub
+
 End Class
 
 <Collection("db")>
