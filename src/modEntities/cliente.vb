@@ -44,7 +44,10 @@ Public Class cliente
     Private _Entidad As entidad
     Public Property Entidad As entidad
         Get
-            If Recargar(_Entidad, entidad_id) Then _Entidad = Uno(Of entidad)(entidad_id)
+            If Recargar(_Entidad, If(entidad_id = 0, id, entidad_id)) Then
+                _Entidad = Uno(Of entidad)(If(entidad_id = 0, id, entidad_id))
+                If _Entidad.id = 0 Then _Entidad = New entidad With {.id = id, .ApeyNom = ApeyNom}
+            End If
             Return _Entidad
         End Get
         Set(value As entidad)

@@ -85,6 +85,17 @@ Public Class factura_linea
         End Set
     End Property
 
+    Private _PresupuestoLinea As presupuesto_linea
+    Public Property PresupuestoLinea As presupuesto_linea
+        Get
+            If Recargar(_PresupuestoLinea, presupuesto_linea_id) Then _PresupuestoLinea = Uno(Of presupuesto_linea)(presupuesto_linea_id)
+            Return _PresupuestoLinea
+        End Get
+        Set(value As presupuesto_linea)
+            _PresupuestoLinea = value
+        End Set
+    End Property
+
     Private _lst_CredDeb As List(Of cred_deb)
     ''' <summary>The credit/debit links made against this line.</summary>
     Public Property lst_CredDeb As List(Of cred_deb)

@@ -9,6 +9,7 @@ Public Class pedido_linea
     Public Property factura_linea_id As Integer
     Public Property producto_id As Integer
     Public Property cantidad As Decimal
+    Public Property precio As Decimal
     ''' <summary>How much of the line went out on delivery notes.</summary>
     Public Property entregado As Decimal
 
