@@ -186,6 +186,7 @@ Public Class ClsControlarEstCarrito
                     .moneda_id = 1
                     .cantidad = ln.cantidad
                     .producto_id = ln.producto_id
+                    .trabajo_precio_id = ln.trabajo_precio_id
 
                     .setAdicional(factura_linea.vNombreAdicPorcInteres, 0)
                     .setAdicional(factura_linea.vNombreAdicImporteFinanciado, 0)

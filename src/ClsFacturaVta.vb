@@ -210,7 +210,7 @@ Public Class ClsFacturaVta
             Dim vServId As String = parametro.GetValor("ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE", 3, "Identificador del servicio que vamos a utilizar para facturar el presupuesto al cliente del tramite (por Ej. Seguros)")
             Dim servFacturaPres As New servicio
 
-            servFacturaPres = ClsEnumerados.Instancia.lstServicio.Find(Function(x) x.id = vServId)
+            servFacturaPres = If(ClsEnumerados.Instancia.lstServicio.Find(Function(x) x.id = vServId), New servicio)
 
             ' An id of 0 means the service is not configured, so this aborts before any line is
             ' added.
@@ -240,7 +240,7 @@ Public Class ClsFacturaVta
             Dim formaPago As forma_pago = MyBase.Presupuesto.Forma_pago
             If formaPago.id = 0 Then
                 ' Fallback is cash in currency 1.
-                formaPago = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.tipo.ToUpper = "EFECTIVO" And x.moneda_id = 1)
+                formaPago = If(ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.tipo.ToUpper = "EFECTIVO" And x.moneda_id = 1), New forma_pago)
             End If
 
             If formaPago.id > 0 Then
@@ -982,7 +982,7 @@ Public Class ClsFacturaVta
                         Next
                     End If
 
-                    oel.cantidad = flx.cantidad
+                    If clone_oel.cantidad > 0 Then oel.cantidad = flx.cantidad
 
                 End If
                 ' Lines for serialized stock with a deposit are cancelled whole, without a split.

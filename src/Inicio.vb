@@ -17,7 +17,11 @@ Public Module Inicio
 
     ''' <summary>Entries that are not opened by their plain constructor: a job, or a screen that needs a pick first.</summary>
     Friend ReadOnly Acciones As New Dictionary(Of String, Func(Of Form)) From {
-        {"FrmFrecuenciaVisita", AddressOf FrecuenciaVisitaSucursal}}
+        {"FrmFrecuenciaVisita", AddressOf FrecuenciaVisitaSucursal},
+        {"ClsControlarEstCarrito", Function()
+                                       Call New ClsControlarEstCarrito().controlar()
+                                       Return Nothing
+                                   End Function}}
 
     ''' <summary>FrmFrecuenciaVisita in branch mode, for the branch picked with DlgClienteSucursal (Nothing when none is picked).</summary>
     Private Function FrecuenciaVisitaSucursal() As Form

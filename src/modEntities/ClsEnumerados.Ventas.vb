@@ -34,17 +34,6 @@ Partial Public Class ClsEnumerados
         End Set
     End Property
 
-    Private _lst_Rubro As List(Of rubro)
-    Public Property lst_Rubro As List(Of rubro)
-        Get
-            If _lst_Rubro Is Nothing Then _lst_Rubro = EntidadBase.FillList(Of rubro)("SELECT * FROM rubro ORDER BY descripcion", ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn)
-            Return _lst_Rubro
-        End Get
-        Set(value As List(Of rubro))
-            _lst_Rubro = value
-        End Set
-    End Property
-
     Private _lstServicio As List(Of servicio)
     Public Property lstServicio As List(Of servicio)
         Get

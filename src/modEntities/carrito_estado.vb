@@ -22,6 +22,12 @@ Public Class carrito_estado
         End Set
     End Property
 
+    ''' <summary>States are a history: each insert writes a new row, also when the object was read from one.</summary>
+    Public Overrides Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+        id = 0
+        Return MyBase.Insert(conn, trn)
+    End Function
+
     ''' <summary>The current states of the carts whose current state is paid.</summary>
     Public Shared Function FillListByEstadoPagado(conn As MySqlConnection) As List(Of carrito_estado)
         Return FillList(Of carrito_estado)("SELECT ce.* FROM carrito_estado ce JOIN carrito_estado_tipo t ON t.id = ce.carrito_estado_tipo_id " &

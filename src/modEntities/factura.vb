@@ -164,6 +164,16 @@ Public Class factura
         End Get
     End Property
 
+    ''' <summary>1 once the document's points were moved at the web shop.</summary>
+    Public Property vDelicoinsActualizadosAdic As Integer
+        Get
+            Return CInt(Val(getAdicional("delicoins_actualizados")))
+        End Get
+        Set(value As Integer)
+            setAdicional("delicoins_actualizados", value)
+        End Set
+    End Property
+
     ''' <summary>Forgets the loaded relations so they are read again.</summary>
     Public Sub Refresh()
         _lst_FacturaLinea = Nothing : _lst_Pago = Nothing : _lst_FacturaImpuesto = Nothing

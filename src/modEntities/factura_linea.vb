@@ -1,6 +1,6 @@
 Imports MySql.Data.MySqlClient
 
-''' <summary>A line of a sales document. precio is the final unit price (IVA included); bonificacion and iva are percentages.</summary>
+''' <summary>A line of a sales document. precio is the final unit price (IVA included), bonificacion the discount of the whole line and iva a percentage.</summary>
 Public Class factura_linea
     Inherits EntidadBase
 
@@ -82,6 +82,17 @@ Public Class factura_linea
         End Get
         Set(value As trabajo_precio)
             _TrabajoPrecio = value
+        End Set
+    End Property
+
+    Private _Orden As orden
+    Public Property Orden As orden
+        Get
+            If Recargar(_Orden, orden_id) Then _Orden = Uno(Of orden)(orden_id)
+            Return _Orden
+        End Get
+        Set(value As orden)
+            _Orden = value
         End Set
     End Property
 
@@ -180,7 +191,7 @@ Public Class factura_linea
 
     Public ReadOnly Property v_bonificacion As Decimal
         Get
-            Return Math.Round(v_SubtotalSinBonificacion * bonificacion / 100D, 2)
+            Return bonificacion
         End Get
     End Property
 

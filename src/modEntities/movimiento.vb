@@ -38,6 +38,17 @@ Public Class movimiento
         End Set
     End Property
 
+    Private _Orden_linea As orden_linea
+    Public Property Orden_linea As orden_linea
+        Get
+            If Recargar(_Orden_linea, orden_linea_id) Then _Orden_linea = Uno(Of orden_linea)(orden_linea_id)
+            Return _Orden_linea
+        End Get
+        Set(value As orden_linea)
+            _Orden_linea = value
+        End Set
+    End Property
+
     ''' <summary>Moves the movement one second later, so it sorts after the ones written at the same time.</summary>
     Public Sub IncrementarSegundos(conn As MySqlConnection, trn As MySqlTransaction)
         fechahora = fechahora.AddSeconds(1)

@@ -64,6 +64,13 @@ Public Class orden_trabajo
         End Set
     End Property
 
+    ''' <summary>The agreed price in pesos (prices are kept in pesos).</summary>
+    Public ReadOnly Property vPrecioPactadoPesos As Decimal
+        Get
+            Return precio_pactado
+        End Get
+    End Property
+
     Public ReadOnly Property vAnulado As Boolean
         Get
             Return anulado > #1/1/1900#

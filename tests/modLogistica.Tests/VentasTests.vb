@@ -1,0 +1,146 @@
+Imports modEntities
+Imports Xunit
+
+<Collection("db")>
+Public Class VentasTests
+
+    Private ReadOnly Property Conn As MySql.Data.MySqlClient.MySqlConnection
+        Get
+            Return ClsVariablesSesion.Instancia.getConn
+        End Get
+    End Property
+
+    Private Function Escalar(sql As String, ParamArray p() As Object) As Object
+        Return EntidadBase.Escalar(sql, Conn, Nothing, p)
+    End Function
+
+    ''' <summary>A paid online cart of one product, paid in cash, sold from the online point of sale.</summary>
+    Private Function CarritoPagado(precio As Decimal, cantidad As Decimal) As carrito
+        Dim ent As New entidad With {.ApeyNom = "Cliente web", .iva = "CONSUMIDOR FINAL"}
+        ent.Insert(Conn, Nothing)
+        Dim pv As New pto_vta With {.nro = 7, .sucursal_id = 1, .conciliado = True}
+        pv.Insert(Conn, Nothing)
+        EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID PUNTO DE VENTA ONLINE'", Conn, Nothing)
+        EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('ID PUNTO DE VENTA ONLINE', @p0, 0)", Conn, Nothing, pv.id)
+        Dim prod As New producto With {.descripcion = "Caja de bombones", .cod_bar = "BOM1", .iva = 21, .costo = 40}
+        prod.Insert(Conn, Nothing)
+        Dim fp As New forma_pago With {.nombre = "Efectivo web", .tipo = "EFECTIVO"}
+        fp.Insert(Conn, Nothing)
+        Dim c As New carrito With {.entidad_id = ent.id, .sucursal_id = 1, .fechahora = Now, .tipo = "WEB"}
+        c.Insert(Conn, Nothing)
+        Call New carrito_linea With {.carrito_id = c.id, .producto_id = prod.id, .precio = precio, .cantidad = cantidad}.Insert(Conn, Nothing)
+        Call New carrito_forma_pago With {.carrito_id = c.id, .forma_pago_id = fp.id, .importe = precio * cantidad}.Insert(Conn, Nothing)
+        Call New carrito_estado With {.carrito_id = c.id, .fechahora = Now, .carrito_estado_tipo_id = carrito_estado_tipo.getIdEfecto("PAGADO")}.Insert(Conn, Nothing)
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub ElLoteFacturaLosCarritosPagadosYLosMarcaFacturados()
+        Dim c = CarritoPagado(121, 2)
+        ' The batch appends its log to the user's desktop folder.
+        Dim escritorio = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory, Environment.SpecialFolderOption.DoNotVerify)
+        IO.Directory.CreateDirectory(escritorio)
+
+        Inicio.Acciones("ClsControlarEstCarrito")()
+
+        c = carrito.FillById(Conn, c.id).First
+        Assert.True(c.factura_id > 0)
+        Dim f = factura.FillById(c.factura_id, Conn)
+        Assert.Equal(c.nro_comprobante, f.nro_factura)
+        Assert.StartsWith("0007-", f.nro_factura)
+        Assert.Equal("B", f.tipo)
+        Assert.Equal(242D, f.v_TotalFactura)
+        Assert.Equal(242D, f.lst_Pago.Sum(Function(x) x.importe))
+        Assert.Equal("FACTURADO", CStr(Escalar("SELECT t.efecto FROM carrito_estado e JOIN carrito_estado_tipo t ON t.id = e.carrito_estado_tipo_id WHERE e.carrito_id = @p0 ORDER BY e.id DESC LIMIT 1", c.id)))
+        Assert.Equal(2D, CDec(Escalar("SELECT SUM(l.cantidad) FROM orden_entrega o JOIN orden_entrega_linea l ON l.orden_entrega_id = o.id WHERE o.nro_factura = @p0", f.nro_factura)))
+        ' The entry balances: cash against revenue and IVA.
+        Assert.Equal(CDec(Escalar("SELECT SUM(debe) FROM libro_diario WHERE proceso_id = @p0", f.proceso_id)), CDec(Escalar("SELECT SUM(haber) FROM libro_diario WHERE proceso_id = @p0", f.proceso_id)))
+        Assert.Empty(carrito_estado.FillListByEstadoPagado(Conn).FindAll(Function(x) x.carrito_id = c.id))
+        Assert.Contains("Se realizó la factura correspondiente al carrito " & c.id, IO.File.ReadAllText(IO.Path.Combine(escritorio, "log_facturacion_carritos.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub LaFacturaDeOrdenesSupervisadasSeGuardaYEntregaLasOrdenes()
+        Dim ent As New entidad With {.ApeyNom = "Taller cliente"}
+        ent.Insert(Conn, Nothing)
+        Call New cliente With {.id = ent.id, .entidad_id = ent.id, .ApeyNom = ent.ApeyNom}.Insert(Conn, Nothing)
+        Dim tp As New trabajo_precio With {.nro_trabajo = "T-ACE", .descripcion = "Cambio de aceite", .costo = 300, .precio_vta = 1000}
+        tp.Insert(Conn, Nothing)
+        Dim o As New orden With {.nro_orden = "OT-" & ent.id, .fecha_hora = Now, .sucursal_id = 1, .cliente_id = ent.id}
+        o.Insert(Conn, Nothing)
+        Call New orden_trabajo With {.orden_id = o.id, .trabajo_precio_id = tp.id, .precio_pactado = 1210, .observacion = "Cambio de aceite"}.Insert(Conn, Nothing)
+        Call New orden_linea With {.orden_id = o.id, .estado = "SUPERVISADA", .orden = 1, .fechahora = Now, .sucursal_id = 1}.Insert(Conn, Nothing)
+        Dim pv As New pto_vta With {.nro = 9, .sucursal_id = 1, .conciliado = True}
+        pv.Insert(Conn, Nothing)
+
+        Dim cls As New ClsFacturaVta
+        cls.lstOrden = New List(Of orden) From {o}
+        cls.CargarFacturaOrdenesVehiculos(True)
+        With cls.Factura
+            .pto_vta_id = pv.id : .tipo = "B" : .usuario_id = 1 : .fecha = Today
+            .nro_factura = "0009-" & .ReturnLastNro(1, "B", True, pv.id).ToString("00000000")
+        End With
+        cls.IniciarTrn()
+        cls.PersistirFacturaVenta(False)
+        cls.gettrn.Commit()
+
+        Dim f = factura.FillById(cls.Factura.id, Conn)
+        Assert.Contains("O.T. Nro: " & o.nro_orden, f.observacion)
+        Dim fl = Assert.Single(f.lst_FacturaLinea)
+        Assert.Equal(1210D, fl.precio)
+        Assert.Equal(1000D, fl.costo) ' without USA COSTOS TRABAJOS a work costs its sale price
+        Assert.Equal(o.id, fl.orden_id)
+        Assert.True(CBool(Escalar("SELECT facturada FROM orden WHERE id = @p0", o.id)))
+        Assert.Equal("ENTREGADA", CStr(Escalar("SELECT estado FROM orden_linea WHERE orden_id = @p0 ORDER BY orden DESC LIMIT 1", o.id)))
+    End Sub
+
+    <Fact>
+    Public Sub ElPresupuestoDeUnTramiteSeFacturaConElServicioConfigurado()
+        Dim ent As New entidad With {.ApeyNom = "Asegurado"}
+        ent.Insert(Conn, Nothing)
+        Call New cliente With {.id = ent.id, .entidad_id = ent.id, .ApeyNom = ent.ApeyNom}.Insert(Conn, Nothing)
+        Dim srv As New servicio With {.nombre = "Trámite de seguro", .iva = 10.5D}
+        srv.Insert(Conn, Nothing)
+        EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE'", Conn, Nothing)
+        EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE', @p0, 0)", Conn, Nothing, srv.id)
+        ClsEnumerados.Instancia.lstServicio = Nothing
+        Dim fp As New forma_pago With {.nombre = "Cuenta corriente", .tipo = "CTA CTE"}
+        fp.Insert(Conn, Nothing)
+        Dim p As New presupuesto With {.entidad_id = ent.id, .forma_pago_id = fp.id, .observaciones = "Siniestro 15", .fechahora = Now}
+        p.Insert(Conn, Nothing)
+        Call New presupuesto_linea With {.presupuesto_id = p.id, .cantidad = 2, .precio = 500, .descripcion = "Gestoría"}.Insert(Conn, Nothing)
+        Dim pv As New pto_vta With {.nro = 11, .sucursal_id = 1, .conciliado = True}
+        pv.Insert(Conn, Nothing)
+
+        Dim cls As New ClsFacturaVta With {.Presupuesto = p}
+        cls.Factura.vencimiento = Today.AddDays(30)
+        cls.PresupuestoDeTramiteClienteAFactura()
+        With cls.Factura
+            .pto_vta_id = pv.id : .tipo = "B" : .usuario_id = 1 : .fecha = Today
+            .nro_factura = "0011-" & .ReturnLastNro(1, "B", True, pv.id).ToString("00000000")
+        End With
+        cls.IniciarTrn()
+        cls.PersistirFacturaVenta(False)
+        cls.gettrn.Commit()
+
+        Dim f = factura.FillById(cls.Factura.id, Conn)
+        Assert.Equal(ent.id, f.entidad_id)
+        Assert.Contains("Siniestro 15", f.observacion)
+        Dim fl = Assert.Single(f.lst_FacturaLinea)
+        Assert.Equal(srv.id, fl.servicio_id)
+        Assert.Equal(10.5D, fl.iva)
+        Dim pg = Assert.Single(f.lst_Pago)
+        Assert.Equal(1000D, pg.importe)
+        Assert.Equal(Today.AddDays(30), pg.PagoCtaCte.vencimiento)
+    End Sub
+
+    <Fact>
+    Public Sub SinServicioConfiguradoElPresupuestoNoSeFactura()
+        EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE'", Conn, Nothing)
+        EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE', '999999', 0)", Conn, Nothing)
+        Dim cls As New ClsFacturaVta With {.Presupuesto = New presupuesto}
+        Dim ex = Assert.Throws(Of Exception)(Sub() cls.PresupuestoDeTramiteClienteAFactura())
+        Assert.StartsWith("Falta configurar el servicio", ex.Message)
+    End Sub
+
+End Class
