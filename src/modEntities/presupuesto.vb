@@ -300,10 +300,4 @@ Partial Public Class presupuesto
         Return FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE id = @p0", conn, trn, id)
     End Function
 
-    Public ReadOnly Property Forma_pago As forma_pago
-        Get
-            Return PorId(Of forma_pago)(forma_pago_id)
-        End Get
-    End Property
-
 End Class

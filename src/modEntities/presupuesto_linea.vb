@@ -99,13 +99,4 @@ Partial Public Class presupuesto_linea
         Return l
     End Function
 
-    ''' <summary>The code of the line's work or product.</summary>
-    Public ReadOnly Property v_Codigo As String
-        Get
-            If trabajo_precio_id > 0 Then Return PorId(Of trabajo_precio)(trabajo_precio_id).nro_trabajo
-            If producto_id > 0 Then Return PorId(Of producto)(producto_id).cod_bar
-            Return ""
-        End Get
-    End Property
-
 End Class
