@@ -13,12 +13,6 @@ Partial Public Class cfg_Configuracion
         End Get
     End Property
 
-    Public Shared ReadOnly Property Param_PRODUCTO_CANTIDAD_CON_DECIMALES As String
-        Get
-            Return parametro.GetValor("PRODUCTO CANTIDAD CON DECIMALES", "NO", "SI=Las cantidades de productos admiten decimales.")
-        End Get
-    End Property
-
     Public Shared ReadOnly Property Param_IVA_VENTA_POR_DEFECTO As Decimal
         Get
             Return CDec(Val(parametro.GetValor("IVA VENTA POR DEFECTO", "21", "Porcentaje de IVA de las ventas por defecto.")))
