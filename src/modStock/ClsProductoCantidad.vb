@@ -1,14 +1,7 @@
 Imports modEntities
 
 ''' <summary>Stock of the products that are counted by quantity (not serialized): producto_cantidad per deposit and its movements.</summary>
-Public Class ClsProductoCantidad
-    Inherits ClsMain
-
-    Public Shared ReadOnly Property UsaProductoCantidadDecimales As Boolean
-        Get
-            Return cfg_Configuracion.Param_PRODUCTO_CANTIDAD_CON_DECIMALES = "SI"
-        End Get
-    End Property
+Partial Public Class ClsProductoCantidad
 
     ''' <summary>
     ''' Adds (tipo "INGRESO") or takes out (tipo "EGRESO") each quantity in its deposit and records a movement of state
