@@ -155,6 +155,7 @@ Public Class FrmHojaRuta
             ' shows the stored visits.
             If Resultado Then
                 Cls.HojaDeRuta.lstHojaRutaComprobante.Add(Cls.HojaRutaComprobante)
+                If bgsHojaRutaLineas.DataSource Is Nothing Then bgsHojaRutaLineas.DataSource = New SortList(Of hoja_ruta_comprobante)(Cls.HojaDeRuta.lstHojaRutaComprobante)
                 bgsHojaRutaLineas.ResetBindings(False)
                 ' This moves the position to the new visit, which is now the last line.
                 bgsHojaRutaLineas.MoveLast()
