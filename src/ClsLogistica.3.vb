@@ -46,7 +46,7 @@ Partial Public Class ClsLogistica
             ' rest are matched by whether the destination coordinates fall inside the zone.
             If comprobanteRemito.cliente_sucursal_id > 0 Then
 
-              If zona.lstClienteSucursal.Exists(Function(cs) cs.cliente_sucursal_id = comprobanteRemito.cliente_sucursal_id) Then lstRemitoAux.Add(comprobanteRemito)
+              If zona.lstClienteSucursal.Exists(Function(cs) cs.id = comprobanteRemito.cliente_sucursal_id) Then lstRemitoAux.Add(comprobanteRemito)
             Else
               Dim ptoRemito As punto = New punto(comprobanteRemito.Sucursal_destino.latitud, comprobanteRemito.Sucursal_destino.longitud)
               If ptoRemito.inZona(zona) Then lstRemitoAux.Add(comprobanteRemito)
@@ -61,7 +61,7 @@ Partial Public Class ClsLogistica
 
             ' Invoices without a customer branch never match a specific zone.
             If comprobanteFactura.cliente_sucursal_id > 0 Then
-              If zona.lstClienteSucursal.Exists(Function(cs) cs.cliente_sucursal_id = comprobanteFactura.cliente_sucursal_id) Then lstFacturaAux.Add(comprobanteFactura)
+              If zona.lstClienteSucursal.Exists(Function(cs) cs.id = comprobanteFactura.cliente_sucursal_id) Then lstFacturaAux.Add(comprobanteFactura)
             End If
 
           Next

@@ -8,7 +8,6 @@ Imports modStock
 Imports modVentas
 Imports modVentas.ClsVentaVariables
 Imports modEntities.ClsEnumerados.ModoEntregaEnum
-Imports modEntities.parametro
 Imports modFunciones.FuncUtiles
 Imports modWebServices.wsDelicoinsHelper
 Imports System.EventArgs
@@ -82,7 +81,7 @@ Partial Public Class ClsLogistica
                     ' Payments are reversed: amount negated, surcharge and interest cleared. Any
                     ' payment not on account moves to the client advance method, which must exist
                     ' or the save fails.
-                    .lst_Pago = hrc.Factura.lst_Pago
+                    .lst_Pago = hrc.Factura.lst_Pago.Select(Function(p) p.Clone).ToList
 
                     For Each pagoNC As pago In .lst_Pago
                         pagoNC.importe *= -1

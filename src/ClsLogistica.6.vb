@@ -9,7 +9,7 @@ Imports modPermisos
 Partial Public Class ClsLogistica
     Inherits ClsMain
 
-    Dim ClsCobr As modTesoreria.ClsCobranzas
+    Dim ClsCobr As New modTesoreria.ClsCobranzas
 
     Private Sub SaveReciboHojaRuta(ptoVtaConciliado As pto_vta, ptoVtaNoConciliado As pto_vta)
 

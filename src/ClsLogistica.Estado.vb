@@ -52,6 +52,45 @@ Partial Public Class ClsLogistica
         End Set
     End Property
 
+    ''' <summary>Settlement: the credit note being saved, the invoice and credit link being edited, and the invoice lines dragged to the credit note.</summary>
+    Private _FacturaNC As factura, _Factura As factura, _CredDebito As cred_deb, _lstFacturaLineaANotaCredito As List(Of factura_linea)
+    Public Property FacturaNC As factura
+        Get
+            If _FacturaNC Is Nothing Then _FacturaNC = New factura
+            Return _FacturaNC
+        End Get
+        Set(value As factura)
+            _FacturaNC = value
+        End Set
+    End Property
+    Public Property Factura As factura
+        Get
+            If _Factura Is Nothing Then _Factura = New factura
+            Return _Factura
+        End Get
+        Set(value As factura)
+            _Factura = value
+        End Set
+    End Property
+    Public Property CredDebito As cred_deb
+        Get
+            If _CredDebito Is Nothing Then _CredDebito = New cred_deb
+            Return _CredDebito
+        End Get
+        Set(value As cred_deb)
+            _CredDebito = value
+        End Set
+    End Property
+    Public Property lstFacturaLineaANotaCredito As List(Of factura_linea)
+        Get
+            If _lstFacturaLineaANotaCredito Is Nothing Then _lstFacturaLineaANotaCredito = New List(Of factura_linea)
+            Return _lstFacturaLineaANotaCredito
+        End Get
+        Set(value As List(Of factura_linea))
+            _lstFacturaLineaANotaCredito = value
+        End Set
+    End Property
+
     Private _HojaDeRuta As hoja_ruta, _HojaRutaComprobante As hoja_ruta_comprobante, _ClienteSucursal As cliente_sucursal
     Private _lstFacturaNoAsignadas As List(Of factura), _lstRemitos As List(Of remito), _lstHojaRuta As List(Of hoja_ruta)
     Private _OrdenProduccion As orden_produccion

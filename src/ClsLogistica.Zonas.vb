@@ -8,11 +8,10 @@ Partial Public Class ClsLogistica
         ClsEnumerados.Instancia.lst_Usuario = Nothing
         ClsEnumerados.Instancia.lstZonaTodas = Nothing
         Dim activos = ClsEnumerados.Instancia.lst_UsuariosActivos
-        ' Emptied first: a grid under Mono keeps a row position past the end of a shorter new list.
-        bsUsuarios.DataSource = Nothing : bsVendedores.DataSource = Nothing : bsZonasNoAsignadas.DataSource = Nothing
         bsUsuarios.DataSource = activos.FindAll(Function(u) u.lst_Zona.Count = 0)
         bsVendedores.DataSource = activos.FindAll(Function(u) u.lst_Zona.Count > 0)
         bsZonasNoAsignadas.DataSource = ClsEnumerados.Instancia.lstZonaTodas.FindAll(Function(z) z.usuario_id = 0 AndAlso Not z.vEsBaja)
+        bsUsuarios.ResetBindings(False) : bsVendedores.ResetBindings(False) : bsZonasNoAsignadas.ResetBindings(False)
     End Sub
 
     ''' <summary>"N" makes Usuario the salesperson of Zona, "D" takes the zone from them; in its own transaction.</summary>
@@ -49,26 +48,5 @@ Partial Public Class ClsLogistica
     Public Sub BuscarClienteSucursal(texto As String, zonaId As Object)
         lstClienteSucursal = cliente_sucursal.FillListByTextoZona(If(texto, "").Trim, CInt(If(zonaId, 0)), getConn, gettrn)
     End Sub
-
-#Region "Combos (ClsLogistica.3.vb holds these too; it stays out of the build until ClsLogistica.4/.5, which it calls, join: then delete this region)"
-    ''' <summary>A "TODAS" zone (id 0) and the active zones.</summary>
-    Public Function getZonas() As List(Of zona)
-        Dim lst As New List(Of zona) From {New zona With {.nombre = "TODAS", .descripcion = "(TODAS)"}}
-        lst.AddRange(ClsEnumerados.Instancia.lstZona)
-        Return lst
-    End Function
-
-    Public Function getChoferesVacio() As List(Of usuario)
-        Return getChoferes(True)
-    End Function
-
-    ''' <summary>The active users with the role "CHOFER", after a blank one (id 0) when asked.</summary>
-    Public Function getChoferes(Optional agregarVacio As Boolean = False) As List(Of usuario)
-        Dim lst As New List(Of usuario)
-        If agregarVacio Then lst.Add(New usuario With {.nombre = " "})
-        lst.AddRange(ClsEnumerados.Instancia.lst_Usuario.FindAll(Function(x) x.activo AndAlso x.lst_UsuarioRol.Exists(Function(ur) ur.Rol.nombre = "CHOFER")))
-        Return lst
-    End Function
-#End Region
 
 End Class

@@ -23,6 +23,7 @@ Public Class FrmNotaCreditoCantidad
 
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().
         Cls.CredDebito = CredDeb
+        Linea = CredDeb.Cred_Deb_Linea
 
         elegirDeposito = elegirDep
         CantidadDecimales = cfg_Configuracion.Param_PRODUCTO_CANTIDAD_CON_DECIMALES

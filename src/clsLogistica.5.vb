@@ -257,7 +257,6 @@ Partial Public Class ClsLogistica
             progressForm.Refresh()
             ' Several vouchers can share one receipt, so each receipt id is persisted only once.
             If Not lstReciboYaGuardado.Exists(Function(x) x.id = hojacomp.Recibo.id) Then
-                lstReciboYaGuardado.Add(hojacomp.Recibo)
                 ' Receipts with no lines, or with only zero amounts, are skipped.
                 If hojacomp.Recibo.lst_ReciboLinea.Count > 0 And hojacomp.Recibo.lst_ReciboLinea.Exists(Function(x) x.importe <> 0) Then
 
@@ -292,6 +291,7 @@ Partial Public Class ClsLogistica
                         ClsCobr.Recibo.lst_Pago.Add(pago)
                     Next
                     ClsCobr.PersistirCobranza(True)
+                    lstReciboYaGuardado.Add(hojacomp.Recibo)
                 End If
             End If
         Next

@@ -112,6 +112,9 @@ Public Class factura_linea
     Public Property lst_CredDeb As List(Of cred_deb)
         Get
             If _lst_CredDeb Is Nothing Then _lst_CredDeb = Hijos(Of cred_deb)("factura_linea_id", id)
+            ' The credit pending on this line (CredDeb, not yet saved) travels in the list too.
+            _lst_CredDeb.RemoveAll(Function(x) x.id = 0 AndAlso x.cred_deb_linea_id = 0 AndAlso x IsNot _CredDeb)
+            If _CredDeb IsNot Nothing AndAlso _CredDeb.id = 0 AndAlso _CredDeb.factura_linea_id = id AndAlso id > 0 AndAlso Not _lst_CredDeb.Contains(_CredDeb) Then _lst_CredDeb.Add(_CredDeb)
             Return _lst_CredDeb
         End Get
         Set(value As List(Of cred_deb))

@@ -15,7 +15,7 @@ Public Class pto_vta
     Private _Sucursal As sucursal
     Public Property Sucursal As sucursal
         Get
-            If Recargar(_Sucursal, sucursal_id) Then _Sucursal = Uno(Of sucursal)(sucursal_id)
+            If Recargar(_Sucursal, sucursal_id) Then _Sucursal = If(sucursal_id = ClsVariablesSesion.Instancia?.Sucursal?.id, ClsVariablesSesion.Instancia.Sucursal, Uno(Of sucursal)(sucursal_id))
             Return _Sucursal
         End Get
         Set(value As sucursal)

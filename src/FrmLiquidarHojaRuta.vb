@@ -1,0 +1,119 @@
+Imports modEntities
+Imports modReportes
+
+''' <summary>
+''' Settlement tab of FrmAdmLiqHojaRuta: the receipts of the sheet's stops (ClsFilaRecibo rows), the payment method
+''' given to the receipts picked (ClsFilaFormaPagoRecibo rows) and "Liquidar", which saves the receipts and the
+''' responsible of what stays on account and stamps the sheet settled (ClsLogistica.PersistirLiquidarHojaRuta);
+''' a settled sheet prints instead.
+''' </summary>
+Public Class FrmLiquidarHojaRuta
+    Inherits Form
+
+    Friend WithEvents dgvRecibos As New DataGridView With {.Dock = DockStyle.Fill, .AutoGenerateColumns = False, .AllowUserToAddRows = False, .ReadOnly = True}
+    Friend WithEvents dgvFormaPago As New DataGridView With {.Dock = DockStyle.Bottom, .Height = 150, .AutoGenerateColumns = False, .AllowUserToAddRows = False}
+    Friend WithEvents chkAgrupado As New CheckBox With {.Text = "Agrupar por recibo", .Checked = True, .Dock = DockStyle.Top}
+    Friend WithEvents cbxFormaPago As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "nombre", .Dock = DockStyle.Bottom}
+    Friend WithEvents btnAplicarFormaPago As New Button With {.Text = "Aplicar forma de pago a los recibos marcados", .Dock = DockStyle.Bottom}
+    Friend WithEvents btnLiquidar As New Button With {.Text = "Liquidar", .Dock = DockStyle.Bottom}
+    Private ReadOnly Cls As ClsLogistica
+    Private _filtro As List(Of hoja_ruta_comprobante)
+
+    Public Sub New(sesion As ClsVariablesSesion, cls As ClsLogistica)
+        Me.Cls = cls
+        Text = "Liquidación"
+        For Each c In {"descripcion", "importe", "vDetalleFormasDePago", "vSaldoCtaCte"}
+            dgvRecibos.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = c, .HeaderText = c})
+        Next
+        dgvFormaPago.Columns.Add(New DataGridViewCheckBoxColumn With {.DataPropertyName = "Seleccionado", .HeaderText = ""})
+        For Each c In {"vCliente", "vComprobantes", "vTotal", "vFormaPagoActual"}
+            dgvFormaPago.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = c, .HeaderText = c, .ReadOnly = True})
+        Next
+        cbxFormaPago.DataSource = ClsEnumerados.Instancia.Formas_Pago.FindAll(Function(f) f.tipo.ToUpper <> "CTA CTE")
+        Controls.AddRange({dgvRecibos, chkAgrupado, dgvFormaPago, cbxFormaPago, btnAplicarFormaPago, btnLiquidar})
+        If cls.HojaDeRuta.v_liquidada Then
+            btnLiquidar.Text = "Imprimir"
+            btnAplicarFormaPago.Enabled = False
+        Else
+            cls.CargarRecibosAutomaticamente()
+        End If
+        Mostrar()
+    End Sub
+
+    ''' <summary>The receipts of the stops shown (all, or those filtered).</summary>
+    Private Function Recibos() As List(Of recibo)
+        Dim lst = ClsLogistica.RecibosDeLaHoja(Cls.HojaDeRuta, False)
+        For Each h In Cls.HojaDeRuta.lstHojaRutaComprobante.Where(Function(x) x.factura_id > 0 AndAlso x.Recibo.lst_ReciboLinea.Count > 0)
+            If Not lst.Exists(Function(r) r Is h.Recibo OrElse (r.id > 0 AndAlso r.id = h.Recibo.id)) Then lst.Add(h.Recibo)
+        Next
+        If _filtro IsNot Nothing Then
+            Dim ids = _filtro.Select(Function(h) h.factura_id).ToList
+            lst = lst.FindAll(Function(r) r.lst_ReciboLinea.Exists(Function(l) ids.Contains(l.factura_id)))
+        End If
+        Return lst
+    End Function
+
+    Private Sub Mostrar()
+        Dim lst = Recibos()
+        dgvRecibos.DataSource = ClsFilaRecibo.ArmarFilas(lst, chkAgrupado.Checked, If(Cls.HojaDeRuta.v_liquidada, Nothing, Cls.HojaDeRuta))
+        dgvFormaPago.DataSource = ClsFilaFormaPagoRecibo.ArmarFilas(lst.FindAll(Function(r) r.id = 0))
+    End Sub
+
+    Public Sub MostrarComprobantesFiltrados(lst As List(Of hoja_ruta_comprobante))
+        _filtro = lst
+        Mostrar()
+    End Sub
+
+    Private Sub chkAgrupado_CheckedChanged(sender As Object, e As EventArgs) Handles chkAgrupado.CheckedChanged
+        Mostrar()
+    End Sub
+
+    ''' <summary>Each receipt marked is paid in full with the payment method chosen.</summary>
+    Private Sub btnAplicarFormaPago_Click(sender As Object, e As EventArgs) Handles btnAplicarFormaPago.Click
+        Dim fp = TryCast(cbxFormaPago.SelectedItem, forma_pago)
+        dgvFormaPago.EndEdit()
+        If fp Is Nothing Then Exit Sub
+        For Each fila In CType(dgvFormaPago.DataSource, List(Of ClsFilaFormaPagoRecibo)).FindAll(Function(f) f.Seleccionado)
+            fila.Recibo.lst_Pago.RemoveAll(Function(p) p.id = 0)
+            fila.Recibo.lst_Pago.Add(New pago With {.forma_pago_id = fp.id, .Forma_pago = fp, .importe = fila.vTotal})
+        Next
+        Mostrar()
+    End Sub
+
+    Private Sub btnLiquidar_Click(sender As Object, e As EventArgs) Handles btnLiquidar.Click
+        If Cls.HojaDeRuta.v_liquidada Then
+            Dim frmReporte As New FrmConsultaReports
+            Dim rpt As New rptHojaRutaLiquidar(ClsVariablesSesion.Instancia)
+            rpt.CargarDatos(Cls.HojaDeRuta)
+            frmReporte.ReportViewer1.Report = rpt
+            frmReporte.ReportViewer1.RefreshReport()
+            frmReporte.Show()
+            Exit Sub
+        End If
+        Dim ptos = ClsEnumerados.Instancia.lstPtoVtaSucursal
+        Dim ptoConc = If(ptos.Find(Function(p) p.conciliado), ptos.FirstOrDefault), ptoNoConc = If(ptos.Find(Function(p) Not p.conciliado), ptos.FirstOrDefault)
+        Dim efectivo = ClsEnumerados.Instancia.Formas_Pago.Find(Function(f) f.nombre = "EFECTIVO")
+        If ptoConc Is Nothing OrElse efectivo Is Nothing Then
+            MessageBox.Show("Falta el punto de venta de la sucursal o la forma de pago EFECTIVO.", "Liquidación", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        ' A receipt with no payment method chosen is collected in cash.
+        For Each r In Recibos().FindAll(Function(x) x.id = 0 AndAlso x.lst_Pago.Count = 0)
+            r.lst_Pago.Add(New pago With {.forma_pago_id = efectivo.id, .Forma_pago = efectivo, .importe = r.lst_ReciboLinea.Where(Function(l) l.EstadoFila <> "D").Sum(Function(l) l.importe)})
+        Next
+        Cls.IniciarTrn()
+        Try
+            Cls.PersistirLiquidarHojaRuta(ptoConc, ptoNoConc)
+            Cls.gettrn.Commit()
+        Catch ex As Exception
+            Cls.gettrn.Rollback()
+            MessageBox.Show("Ha ocurrido un error al intentar guardar los datos." & vbNewLine & ex.Message, "Error")
+            Exit Sub
+        End Try
+        btnLiquidar.Text = "Imprimir"
+        btnAplicarFormaPago.Enabled = False
+        If TypeOf Tag Is FrmAdmLiqHojaRuta Then CType(Tag, FrmAdmLiqHojaRuta).cargarTotales()
+        Mostrar()
+        MessageBox.Show("La Hoja de Ruta se ha liquidado con éxito.", "Hoja de Ruta", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+    End Sub
+End Class

@@ -1,0 +1,7 @@
+Partial Public Class entidad
+    Public ReadOnly Property AyN As String
+        Get
+            Return ApeyNom
+        End Get
+    End Property
+End Class

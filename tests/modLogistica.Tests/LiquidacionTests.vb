@@ -1,0 +1,149 @@
+Imports modEntities
+Imports Xunit
+
+<Collection("db")>
+Public Class LiquidacionTests
+
+    Private Shared Function Conn() As MySql.Data.MySqlClient.MySqlConnection
+        Return ClsVariablesSesion.Instancia.getConn
+    End Function
+    Private Shared Function Escalar(sql As String, ParamArray p() As Object) As Decimal
+        Dim v = EntidadBase.Escalar(sql, Conn, Nothing, p)
+        Return If(v Is Nothing OrElse IsDBNull(v), 0D, CDec(v))
+    End Function
+
+    ''' <summary>A dispatched sheet with one invoice on account: 3 units at 100 of a product, for a client.</summary>
+    Private Shared Function HojaConFactura() As hoja_ruta
+        Dim c = Conn()
+        If Escalar("SELECT COUNT(*) FROM pto_vta WHERE sucursal_id = 1") = 0 Then Call New pto_vta With {.nro = 3, .sucursal_id = 1, .conciliado = True}.Insert(c, Nothing)
+        For Each fp In {New forma_pago With {.nombre = "EFECTIVO", .tipo = "EFECTIVO", .cuenta_id = 11}, New forma_pago With {.nombre = "CTA CTE", .tipo = "CTA CTE", .cuenta_id = 12}}
+            If Escalar("SELECT COUNT(*) FROM forma_pago WHERE nombre = @p0", fp.nombre) = 0 Then fp.Insert(c, Nothing)
+        Next
+        If Escalar("SELECT COUNT(*) FROM deposito") = 0 Then Call New deposito With {.nombre = "Central", .sucursal_id = 1}.Insert(c, Nothing)
+        If Escalar("SELECT COUNT(*) FROM caracteristica WHERE tipo = 'MOTIVO NOTA DE CREDITO'") = 0 Then Call New caracteristica With {.tipo = "MOTIVO NOTA DE CREDITO", .descripcion = "Roto"}.Insert(c, Nothing)
+        With ClsEnumerados.Instancia
+            .Formas_Pago = Nothing : .lst_Deposito = Nothing : .lstCaracteristica = Nothing : .lstPtoVtaSucursal = Nothing
+        End With
+        Dim ent As New entidad With {.ApeyNom = "Almacén Liquidado"}
+        ent.Insert(c, Nothing)
+        Dim prod As New producto With {.descripcion = "Yerba 1kg", .cod_bar = "YER1", .precio = 100}
+        prod.Insert(c, Nothing)
+        Dim pto = ClsEnumerados.Instancia.lstPtoVtaSucursal.First
+        Dim f As New factura With {.entidad_id = ent.id, .sucursal_id = 1, .usuario_id = 1, .pto_vta_id = pto.id, .tipo = "B", .conciliado = True, .nro_factura = "0003-" & Guid.NewGuid.ToString("N").Substring(0, 8)}
+        f.Insert(c, Nothing)
+        Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .descripcion = prod.descripcion, .cantidad = 3, .precio = 100}.Insert(c, Nothing)
+        Call New pago With {.factura_id = f.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "CTA CTE").id, .importe = 300}.Insert(c, Nothing)
+        Dim hr = HojaRutaTests.NuevaHoja(Date.Today, "D"c)
+        Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = f.id}
+        hrc.Insert(c, Nothing)
+        Return EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", c, Nothing, hr.id)
+    End Function
+
+    ''' <summary>While the action runs, the credit-quantity dialog that opens is filled with the quantity and accepted.</summary>
+    Private Shared Sub DevolviendoCantidad(cantidad As Decimal, accion As Action)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each frm In Application.OpenForms.OfType(Of FrmNotaCreditoCantidad).Where(Function(x) x.Visible).ToList
+                                   frm.txtCantidad.Text = cantidad.ToString
+                                   frm.btnAceptar.PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            accion()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Liquidar_una_hoja_guarda_nota_de_credito_recibo_stock_y_asiento_y_la_imprime()
+        Dim hr = HojaConFactura()
+        Dim f = hr.lstHojaRutaComprobante.First.Factura
+        Dim frm As New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        ' One unit of the line comes back: the line is picked and dropped on the credit grid.
+        frm.dgvLineasComprobante.Rows(0).Selected = True
+        Dim mouseDown = frm.GetType.GetMethod("dgvLineasComprobante_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        mouseDown.Invoke(frm, {frm.dgvLineasComprobante, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)})
+        Dim drop = frm.GetType.GetMethod("dgvLineasNotaCredito_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        DevolviendoCantidad(1, Sub() drop.Invoke(frm, {frm.dgvLineasNotaCredito, New DragEventArgs(Nothing, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}))
+        Assert.Equal(1, frm.dgvLineasNotaCredito.RowCount)
+        ' The receipt collects what is left: 300 less the 100 returned.
+        Assert.Equal(200D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("liquidado con éxito"))
+
+        Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
+        Dim nc = CInt(Escalar("SELECT nota_credito_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id))
+        Assert.Equal(-100D, Escalar("SELECT SUM(precio * cantidad) FROM factura_linea WHERE factura_id = @p0", nc))
+        Assert.Equal(1D, Escalar("SELECT COUNT(*) FROM cred_deb d JOIN factura_linea l ON l.id = d.factura_linea_id WHERE l.factura_id = @p0", f.id))
+        Assert.Equal(1D, Escalar("SELECT SUM(cantidad) FROM producto_cantidad WHERE producto_id = @p0", f.lst_FacturaLinea.First.producto_id))
+        Assert.True(Escalar("SELECT COUNT(*) FROM libro_diario WHERE proceso_id = (SELECT proceso_id FROM factura WHERE id = @p0)", nc) > 0)
+        Assert.Equal(200D, Escalar("SELECT SUM(rl.importe) FROM recibo_linea rl WHERE rl.factura_id = @p0", f.id))
+        Assert.Equal(200D, Escalar("SELECT SUM(p.importe) FROM pago p JOIN recibo_linea rl ON rl.recibo_id = p.recibo_id WHERE rl.factura_id = @p0", f.id))
+        Assert.Equal("ENTREGADO", CStr(EntidadBase.Escalar("SELECT estado FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", Conn, Nothing, hr.id)))
+
+        ' Settled, the same button prints the settlement.
+        Assert.Equal("Imprimir", frm.btnAceptar.Text)
+        frm.btnAceptar.PerformClick()
+        Dim rpt = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Assert.IsType(Of modReportes.rptHojaRutaLiquidar)(rpt.ReportViewer1.Report)
+        rpt.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Descargar_y_liquidar_desde_la_administracion_de_la_liquidacion()
+        Dim hr = HojaConFactura()
+        Dim f = hr.lstHojaRutaComprobante.First.Factura
+        Dim frm As New FrmAdmLiqHojaRuta(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        ' Settlement waits for the unloading.
+        Dialogos.Responder(DialogResult.OK, Sub() frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion)
+        Assert.Same(frm.tbpDescarga, frm.tbcAdmHojaRuta.SelectedTab)
+
+        Dim desc = frm.tabDescargar
+        desc.dgvLineas.Rows(0).Selected = True
+        DevolviendoCantidad(2, Sub() desc.btnDevolver.PerformClick())
+        Dialogos.Responder(DialogResult.OK, Sub() desc.btnGuardar.PerformClick())
+        Assert.True(frm.activaLiquidar)
+        Assert.Equal((-200D).ToString("c"), frm.lblTotalNotaCredito.Text.Trim)
+        Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND descarga_validada IS NOT NULL", hr.id) = 1)
+        Dim nc = CInt(Escalar("SELECT nota_credito_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id))
+        Assert.Equal(-200D, Escalar("SELECT SUM(precio * cantidad) FROM factura_linea WHERE factura_id = @p0", nc))
+
+        frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion
+        Dim liq = frm.tabLiquidar
+        Assert.NotNull(liq)
+        frm.txtFacturaNro.Text = f.nro_factura
+        frm.btnBuscar.PerformClick()
+        Assert.Equal(100D, CType(liq.dgvRecibos.Rows(0).DataBoundItem, ClsFilaRecibo).importe)
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() liq.btnLiquidar.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("liquidado con éxito"))
+        Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
+        Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)
+        Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM pago WHERE recibo_id = @p0", reciboId))
+        Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM recibo_linea WHERE recibo_id = @p0 AND factura_id = @p1", reciboId, f.id))
+        Assert.Equal("Imprimir", liq.btnLiquidar.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Una_factura_que_no_paga_queda_en_cuenta_corriente_sin_recibo()
+        Dim hr = HojaConFactura()
+        Dim frm As New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        CType(frm.dgvComprobantes.Rows(0).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = True
+        Dim clic = frm.GetType.GetMethod("dgvComprobante_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
+        Assert.Equal(0D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+        Assert.Equal((0D).ToString("c"), frm.lblTotalRendir.Text.Trim)
+        Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
+        Assert.Equal(0D, Escalar("SELECT COUNT(*) FROM recibo_linea WHERE factura_id = @p0", hr.lstHojaRutaComprobante.First.factura_id))
+        frm.Close()
+    End Sub
+
+End Class
