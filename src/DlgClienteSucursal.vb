@@ -49,7 +49,7 @@ Public Class DlgClienteSucursal
         ' on the map.
         If Cls.lstClienteSucursal.Count >= 100 Then
             Cls.lstClienteSucursal = Cls.lstClienteSucursal.Take(100).ToList
-            Me.lbl.Text = "Se encontraron mas de 100 sucursales. Por cuestiones de performance se muestran solo 50. Por favor, ajuste los parametros de busqueda"
+            Me.lbl.Text = "Se encontraron mas de 100 sucursales. Por cuestiones de performance se muestran solo 100. Por favor, ajuste los parametros de busqueda"
             Me.lbl.ForeColor = Color.Red
         Else
             Me.lbl.Text = Cls.lstClienteSucursal.Count & " Sucursales encontradas"
@@ -58,6 +58,7 @@ Public Class DlgClienteSucursal
 
         Me.dgvClienteSucursal.DataSource = Cls.lstClienteSucursal
 
+        Me.CapaSucursales.Clear()
         Me.DibujarCapaSucursales()
     End Sub
 

@@ -30,6 +30,7 @@ Public Class DlgClienteSucursalZona
     Private Sub DlgClienteSucursalZona_Load(sender As Object, e As EventArgs) Handles Me.Load
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
         dgvClientesZonas.AutoGenerateColumns = False
+        dgvZonas.AutoGenerateColumns = False : dgvClientes.AutoGenerateColumns = False
         ' Adds any branch that has an order but was not in the visit list, so every ordered branch
         ' appears. It is added once per id even when it has several orders.
         For Each p In lstPedidos

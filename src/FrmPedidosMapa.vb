@@ -294,7 +294,7 @@ Public Class FrmPedidosMapa
         lstZonasEnGrilla = New List(Of zona)()
         ' Polygons are drawn from these zone objects. Their vSeleccionada flags decide which zones
         ' appear on the map.
-        lstZonasEnGrilla = (From z In ClsEnumerados.Instancia.lstZona Select z Order By z.nombre).ToList
+        lstZonasEnGrilla = (From z In ClsEnumerados.Instancia.lstZonaTodas Select z Order By z.nombre).ToList
 
         bgsPedidos = New BindingSource
         lstPedidosEnGrilla = New List(Of pedido)
@@ -473,7 +473,7 @@ Public Class FrmPedidosMapa
                             If frec.jueves Then cnt += 1
                         Case "viernes"
                             If frec.viernes Then cnt += 1
-                        Case "sabado"
+                        Case "sábado"
                             If frec.sabado Then cnt += 1
                         Case Else
                     End Select

@@ -98,6 +98,16 @@ Public Class zona
         End Set
     End Property
 
+    ''' <summary>All the customer branches of the zone, also those given low (read anew on each use).</summary>
+    Public ReadOnly Property lstClienteSucursalTodos As List(Of cliente_sucursal)
+        Get
+            Return cliente_sucursal.FillListByZona(id, True, ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn)
+        End Get
+    End Property
+
+    ''' <summary>The zone is ticked on a screen (its polygon is drawn).</summary>
+    Public Property vSeleccionada As Boolean
+
     Public Sub DeleteZonaPuntos(conn As MySqlConnection, trn As MySqlTransaction)
         Ejecutar("DELETE FROM zona_punto WHERE zona_id = @p0", conn, trn, id)
     End Sub

@@ -192,6 +192,8 @@ Public Class ZonasTests
             dlg.btnBuscar.PerformClick()
             Assert.Equal(1, dlg.dgvClienteSucursal.Rows.Count)
             Assert.Equal(z.v_CodNombre, CType(dlg.dgvClienteSucursal.Rows(0).DataBoundItem, cliente_sucursal).vZonaNombre)
+            ' The map shows only this search: the branch and its zone's centre.
+            Assert.Equal(2, dlg.myMap.Overlays.First.Markers.Count)
         End Using
     End Sub
 
