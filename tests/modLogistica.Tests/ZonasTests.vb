@@ -100,12 +100,17 @@ Public Class ZonasTests
     End Sub
 
     <Fact>
-    Public Sub DlgZona_abre_frecuencias_y_desactiva_una_zona_que_sigue_con_las_bajas()
+    Public Sub DlgZona_muestra_elige_abre_frecuencias_y_desactiva_una_zona()
         Dim z = NuevaZona()
         Using dlg As New DlgZona(ClsVariablesSesion.Instancia)
             dlg.Show()
             dlg.txtZonaBusqueda.Text = z.nombre
             Assert.Equal(1, dlg.dgvZona.Rows.Count)
+            dlg.btnZonas.PerformClick()
+            Assert.Contains(z.nombre, dlg.frmZonas.lblTitulo.Text)
+            dlg.btnZonas.PerformClick()
+            dlg.btnAceptar.PerformClick()
+            Assert.Equal(z.id, CType(dlg.Tag, zona).id)
             Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() dlg.btnFrecuenciaVisitas.PerformClick())
             Assert.DoesNotContain(vistos, Function(t) t.Contains("permiso"))
             Dialogos.Responder(DialogResult.Yes, Sub() dlg.btnBajaZona.PerformClick())
@@ -215,7 +220,7 @@ Public Class ZonasTests
     End Sub
 
     <Fact>
-    Public Sub FrmAgendaRuta_alta_de_agenda_con_sus_lineas_y_choque_de_horario()
+    Public Sub FrmAgendaRuta_alta_choque_de_horario_y_baja_de_agenda()
         Dim z = NuevaZona()
         Dim v As New vehiculo With {.chapa = Cod(), .pertenece = "PROPIO"}
         v.Insert(conn, Nothing)
@@ -238,6 +243,10 @@ Public Class ZonasTests
             cls.AgendaRuta = Nothing
             Assert.Contains(c, cls.VerificarZonaHorarioDuplicado("MIÉRCOLES,VIERNES", z, #2000-05-05 10:30:00#))
             Assert.Equal("", cls.VerificarZonaHorarioDuplicado("VIERNES", z, #2000-05-05 10:30:00#))
+
+            frm.dgvAgendaRuta.CurrentCell = frm.dgvAgendaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, agenda_ruta).codigo = c).Cells(0)
+            Dialogos.Responder(DialogResult.Yes, Sub() frm.btoEliminar.PerformClick())
+            Assert.Equal(0L, CLng(Campo("SELECT COUNT(*) FROM agenda_ruta WHERE codigo = @p0", c)))
         End Using
     End Sub
 
