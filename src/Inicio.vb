@@ -18,6 +18,7 @@ Public Module Inicio
     ''' <summary>Entries that are not opened by their plain constructor: a job, or a screen that needs a pick first.</summary>
     Friend ReadOnly Acciones As New Dictionary(Of String, Func(Of Form)) From {
         {"FrmFrecuenciaVisita", AddressOf FrecuenciaVisitaSucursal},
+        {"FrmAdmOrdenesTrabajo", Function() New FrmAdmOrdenesTrabajoVenta},
         {"ClsControlarEstCarrito", Function()
                                        Call New ClsControlarEstCarrito().controlar()
                                        Return Nothing

@@ -12,7 +12,6 @@ Partial Public Class FrmAdmOrdenesTrabajo
 
     Protected Friend WithEvents btnOrdFacturaOtroCli_PruebaV As ToolStripMenuItem
 
-    Protected ClsEst As New ClsEstilo
 
     Public Sub New(mostrarCostos As Boolean)
 

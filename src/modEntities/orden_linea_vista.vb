@@ -1,5 +1,5 @@
 ''' <summary>
-''' One row of an order's lines as the screens show them: equal lines (same job or product, price,
+''' One row of an order's lines as the screens show them (OrdenTrabajo / OrdenProducto: the first grouped line, an empty one on rows of the other kind): equal lines (same job or product, price,
 ''' discount, text, promotion, quote and void state) are grouped; lstOT / lstOP hold the grouped lines.
 ''' </summary>
 Public Class orden_linea_vista
@@ -9,13 +9,13 @@ Public Class orden_linea_vista
 
     Public ReadOnly Property OrdenTrabajo As orden_trabajo
         Get
-            Return lstOT.FirstOrDefault
+            Return If(lstOT.FirstOrDefault, New orden_trabajo)
         End Get
     End Property
 
     Public ReadOnly Property OrdenProducto As orden_producto_stk
         Get
-            Return lstOP.FirstOrDefault
+            Return If(lstOP.FirstOrDefault, New orden_producto_stk)
         End Get
     End Property
 

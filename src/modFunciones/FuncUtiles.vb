@@ -4,9 +4,9 @@ Imports System.IO
 ''' <summary>Small helpers shared by the screens: padding, numeric keys, combos, dates, images, progress and export.</summary>
 Public Class FuncUtiles
 
-    ''' <summary>An id and a text, for the lists that fill combos.</summary>
+    ''' <summary>An id (a number or a text) and a text, for the lists that fill combos.</summary>
     Public Class datoCadena
-        Public Property id As Integer
+        Public Property id As Object
         Public Property valor As String
         Public Overrides Function ToString() As String
             Return valor

@@ -710,9 +710,9 @@ Public Class ClsServicios
         p.lstPresupuestoLinea = New List(Of presupuesto_linea)
         For Each f In Orden.getSourceLineasOrden().Where(Function(x) x.anulado <= dbCOLUMNS.FechaVacia)
             Dim pl As New presupuesto_linea With {.cantidad = f.cantidad, .precio = f.precio, .descuento = f.descuento, .descripcion = f.descripcion, .EstadoFila = "I",
-                                                  .trabajo_precio_id = If(f.OrdenTrabajo Is Nothing, 0, f.OrdenTrabajo.trabajo_precio_id),
-                                                  .producto_id = If(f.OrdenProducto Is Nothing, 0, f.OrdenProducto.vProducto.id),
-                                                  .promocion_linea_id = If(f.OrdenTrabajo Is Nothing, f.OrdenProducto.promocion_linea_id, f.OrdenTrabajo.promocion_linea_cliente_id)}
+                                                  .trabajo_precio_id = f.OrdenTrabajo.trabajo_precio_id,
+                                                  .producto_id = If(f.lstOP.Any, f.OrdenProducto.vProducto.id, 0),
+                                                  .promocion_linea_id = If(f.lstOT.Any, f.OrdenTrabajo.promocion_linea_cliente_id, f.OrdenProducto.promocion_linea_id)}
             pl.Presupuesto = p
             p.lstPresupuestoLinea.Add(pl)
         Next
