@@ -166,4 +166,67 @@ Public Class VentasTests
         End Using
     End Sub
 
+    Private Function FacturaGuardada(cantidad As Decimal, depositoId As Integer) As factura
+        Dim ent As New entidad With {.ApeyNom = "Cliente NC"}
+        ent.Insert(Conn, Nothing)
+        Dim prod As New producto With {.descripcion = "Maceta", .cod_bar = "MAC"}
+        prod.Insert(Conn, Nothing)
+        Dim f As New factura With {.entidad_id = ent.id, .sucursal_id = 1, .usuario_id = 1, .tipo = "B", .nro_factura = "0001-" & ent.id, .conciliado = True}
+        f.Insert(Conn, Nothing)
+        Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .cantidad = cantidad, .precio = 100, .deposito_id = depositoId}.Insert(Conn, Nothing)
+        Return factura.FillById(f.id, Conn)
+    End Function
+
+    <Fact>
+    Public Sub LaNotaDeCreditoSeGuardaVinculadaYReingresaElProducto()
+        Dim dep As New deposito With {.nombre = "Recepción", .sucursal_id = 1}
+        dep.Insert(Conn, Nothing)
+        ClsEnumerados.Instancia.lst_Deposito = Nothing
+        EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'DEPOSITO RECEPCION PRODUCTOS'", Conn, Nothing)
+        EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('DEPOSITO RECEPCION PRODUCTOS', @p0, 1)", Conn, Nothing, dep.id)
+        Dim orig = FacturaGuardada(5, dep.id)
+        Dim lo = orig.lst_FacturaLinea.First
+
+        Dim nc = orig.Clone
+        nc.tipo_factura = "NOTA DE CREDITO" : nc.nro_factura = "0001-NC" & orig.id
+        Dim ncl = lo.Clone
+        ncl.cantidad = 2 : ncl.CredDeb = New cred_deb With {.Factura_linea = lo}
+        nc.lst_FacturaLinea = New List(Of factura_linea) From {ncl}
+        nc.lst_Pago = New List(Of pago)
+        Dim cls As New ClsFacturaVta With {.Factura = nc}
+        cls.IniciarTrn()
+        cls.PersistirNotaCredito()
+        cls.gettrn.Commit()
+
+        Dim guardada = factura.FillById(cls.Factura.id, Conn)
+        Assert.Equal("NOTA DE CREDITO", guardada.tipo_factura)
+        Assert.True(guardada.proceso_id > 0)
+        Dim cd = Assert.Single(cred_deb.FillList(Of cred_deb)("SELECT * FROM cred_deb WHERE factura_linea_id = @p0", Conn, Nothing, lo.id))
+        Assert.Equal(guardada.lst_FacturaLinea.Single.id, cd.cred_deb_linea_id)
+        Assert.Equal(2D, producto_cantidad.FillByProductoDeposito(lo.producto_id, dep.id, Conn).cantidad)
+    End Sub
+
+    <Theory>
+    <InlineData(2, 3, 2)>
+    <InlineData(5, 0, 5)>
+    Public Sub AnularLineasDeEntregaDeLoAcreditadoDejaAbiertoElResto(acreditado As Decimal, queda As Decimal, anulado As Decimal)
+        Dim f = FacturaGuardada(5, 0)
+        Dim fl = f.lst_FacturaLinea.First
+        Dim oe As New orden_entrega With {.entidad_id = f.entidad_id, .sucursal_id = 1, .nro_orden = "0001-X" & f.id, .estado = "NUEVA", .fechahora = Now}
+        oe.Insert(Conn, Nothing)
+        Dim oel As New orden_entrega_linea With {.orden_entrega_id = oe.id, .factura_linea_id = fl.id, .producto_id = fl.producto_id, .cantidad = 5}
+        oel.Insert(Conn, Nothing)
+
+        fl.cantidad = acreditado
+        Dim cls As New ClsFacturaVta With {.Factura = f}
+        cls.IniciarTrn()
+        cls.AnularOrdenesEntregaLineas()
+        cls.gettrn.Commit()
+
+        Dim lineas = orden_entrega_linea.FillListByFacturaLineaIds({fl.id}, Conn)
+        Assert.Equal(anulado, lineas.Single(Function(x) x.vEstaAnulada).cantidad)
+        Assert.Equal(queda, lineas.Where(Function(x) Not x.vEstaAnulada).Sum(Function(x) x.cantidad))
+        Assert.Equal(queda = 0, orden_entrega.FillListByIds({oe.id}, Conn).Single.vEstaAnulada)
+    End Sub
+
 End Class
