@@ -227,6 +227,7 @@ Public Class VentasTests
         Assert.Equal(anulado, lineas.Single(Function(x) x.vEstaAnulada).cantidad)
         Assert.Equal(queda, lineas.Where(Function(x) Not x.vEstaAnulada).Sum(Function(x) x.cantidad))
         Assert.Equal(queda = 0, orden_entrega.FillListByIds({oe.id}, Conn).Single.vEstaAnulada)
+    End Sub
 
     <Fact>
     Public Sub ElMapaDePedidosCuentaPedidosYVisitasDelVendedor()
