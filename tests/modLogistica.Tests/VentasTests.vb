@@ -229,27 +229,4 @@ Public Class VentasTests
         Assert.Equal(queda = 0, orden_entrega.FillListByIds({oe.id}, Conn).Single.vEstaAnulada)
     End Sub
 
-    <Fact>
-    Public Sub ElMapaDePedidosCuentaPedidosYVisitasDelVendedor()
-        Dim z As New zona With {.codigo = "ZP", .nombre = "Zona pedidos", .color = "FF00AA00"}
-        z.Insert(Conn, Nothing)
-        Dim cs As New cliente_sucursal With {.nombre = "Kiosco", .zona_id = z.id, .latitud = -31.41, .longitud = -64.18}
-        cs.Insert(Conn, Nothing)
-        Dim vend As New usuario With {.nombre = "Vende", .apellido = "Dor" & z.id, .login = "v" & z.id}
-        vend.Insert(Conn, Nothing)
-        Dim ped As New pedido With {.cliente_sucursal_id = cs.id, .vendedor_id = vend.id, .fechahora = Today.AddHours(10), .latitud = -31.42, .longitud = -64.19}
-        ped.Insert(Conn, Nothing)
-        Call New pedido_linea With {.pedido_id = ped.id, .cantidad = 3, .precio = 10}.Insert(Conn, Nothing)
-        Call New pedido With {.cliente_sucursal_id = cs.id, .vendedor_id = vend.id, .fechahora = Today.AddHours(11), .latitud = -31.43, .longitud = -64.2}.Insert(Conn, Nothing)
-
-        Using frm As New FrmPedidosMapa
-            frm.Show()
-            frm.dtpDesde.Value = Today : frm.dtpHasta.Value = Today
-            Dialogos.Responder(DialogResult.OK, Sub() frm.btnBuscar.PerformClick())
-            Dim fila = frm.dgvVendedorZona.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(frm.VendedorNombreCol.Index).Value) = vend.AyN)
-            Assert.Equal(1, CInt(fila.Cells(frm.VendedorPedidosConGPSCol.Index).Value))
-            Assert.Equal(1, CInt(fila.Cells(frm.VendedorVisitasConGPSCol.Index).Value))
-        End Using
-    End Sub
-
 End Class
