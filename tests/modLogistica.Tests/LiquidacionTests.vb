@@ -39,21 +39,35 @@ Public Class LiquidacionTests
         Return EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", c, Nothing, hr.id)
     End Function
 
-    ''' <summary>While the action runs, the credit-quantity dialog that opens is filled with the quantity and accepted.</summary>
-    Private Shared Sub DevolviendoCantidad(cantidad As Decimal, accion As Action)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each frm In Application.OpenForms.OfType(Of FrmNotaCreditoCantidad).Where(Function(x) x.Visible).ToList
-                                   frm.txtCantidad.Text = cantidad.ToString
-                                   frm.btnAceptar.PerformClick()
-                               Next
-                           End Sub
-        t.Start()
+    ''' <summary>While the action runs, each modal dialog of type T that opens is filled and accepted by the step given.</summary>
+    Private Shared Sub Aceptando(Of T As Form)(paso As Action(Of T), accion As Action)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each frm In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible AndAlso x.Modal).ToList
+                                    paso(frm)
+                                Next
+                            End Sub
+        tm.Start()
         Try
             accion()
         Finally
-            t.Dispose()
+            tm.Dispose()
         End Try
+    End Sub
+
+    Private Shared Sub DevolviendoCantidad(cantidad As Decimal, accion As Action)
+        Aceptando(Of FrmNotaCreditoCantidad)(Sub(f)
+                                                 f.txtCantidad.Text = cantidad.ToString
+                                                 f.btnAceptar.PerformClick()
+                                             End Sub, accion)
+    End Sub
+
+    ''' <summary>The form's handlers of the line grid's mouse-down and of the credit grid's drop: the first line dragged to the credit note.</summary>
+    Private Shared Sub ArrastrarLineaANotaCredito(frm As FrmHojaRutaLiquidar, cantidad As Decimal)
+        frm.dgvLineasComprobante.Rows(0).Selected = True
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        frm.GetType.GetMethod("dgvLineasComprobante_MouseDown", flags).Invoke(frm, {frm.dgvLineasComprobante, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)})
+        DevolviendoCantidad(cantidad, Sub() frm.GetType.GetMethod("dgvLineasNotaCredito_DragDrop", flags).Invoke(frm, {frm.dgvLineasNotaCredito, New DragEventArgs(Nothing, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}))
     End Sub
 
     <Fact>
@@ -63,11 +77,7 @@ Public Class LiquidacionTests
         Dim frm As New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia)
         frm.Show()
         ' One unit of the line comes back: the line is picked and dropped on the credit grid.
-        frm.dgvLineasComprobante.Rows(0).Selected = True
-        Dim mouseDown = frm.GetType.GetMethod("dgvLineasComprobante_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        mouseDown.Invoke(frm, {frm.dgvLineasComprobante, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)})
-        Dim drop = frm.GetType.GetMethod("dgvLineasNotaCredito_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        DevolviendoCantidad(1, Sub() drop.Invoke(frm, {frm.dgvLineasNotaCredito, New DragEventArgs(Nothing, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}))
+        ArrastrarLineaANotaCredito(frm, 1)
         Assert.Equal(1, frm.dgvLineasNotaCredito.RowCount)
         ' The receipt collects what is left: 300 less the 100 returned.
         Assert.Equal(200D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
@@ -143,6 +153,54 @@ Public Class LiquidacionTests
         Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
         Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
         Assert.Equal(0D, Escalar("SELECT COUNT(*) FROM recibo_linea WHERE factura_id = @p0", hr.lstHojaRutaComprobante.First.factura_id))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Quitar_la_nota_de_credito_y_sumar_y_quitar_cuotas_del_recibo()
+        Dim hr = HojaConFactura()
+        Dim f = hr.lstHojaRutaComprobante.First.Factura
+        Call New libro_diario With {.entidad_id = f.entidad_id, .cuenta_id = 12, .debe = 50, .cuota = 1, .cuotas = 1, .comprobante = "B 0003-00000099", .vencimiento = Date.Today}.Insert(Conn, Nothing)
+        Dim frm As New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        ArrastrarLineaANotaCredito(frm, 1)
+        frm.dgvLineasNotaCredito.CurrentCell = frm.dgvLineasNotaCredito.Rows(0).Cells(1)
+        frm.btnEliminar.PerformClick()
+        Assert.Equal(0, frm.dgvLineasNotaCredito.RowCount)
+        Assert.Equal(300D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+
+        Aceptando(Of modTesoreria.DlgCuotasCliente)(Sub(d)
+                                                       d.dgvCuotas.SelectAll()
+                                                       d.btnAceptar.PerformClick()
+                                                   End Sub, Sub() frm.btnAgregarReciboLinea.PerformClick())
+        Assert.Equal(2, frm.dgvReciboLinea.RowCount)
+        Assert.Equal(50D, CDec(frm.dgvReciboLinea.Rows(1).Cells("colImporte").Value))
+        frm.dgvReciboLinea.CurrentCell = frm.dgvReciboLinea.Rows(1).Cells(1)
+        frm.btnQuitarReciboLinea.PerformClick()
+        Assert.Equal(1, frm.dgvReciboLinea.RowCount)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Un_pedido_agregado_en_la_liquidacion_es_una_parada_mas_con_su_recibo()
+        Dim hr = HojaConFactura()
+        Dim cli As New cliente With {.ApeyNom = "Kiosco " & Guid.NewGuid.ToString("N").Substring(0, 6)}
+        cli.Insert(Conn, Nothing)
+        Dim frm As New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        Aceptando(Of modVentas.FrmPedido)(Sub(p)
+                                             p.cbxCliente.SelectedItem = CType(p.cbxCliente.DataSource, List(Of cliente)).Find(Function(x) x.id = cli.id)
+                                             p.cbxProducto.SelectedIndex = 0
+                                             p.txtCantidad.Text = "2"
+                                             p.txtPrecio.Text = "40"
+                                             p.btnAceptar.PerformClick()
+                                         End Sub, Sub() frm.btnAgregarPedido.PerformClick())
+        Assert.Equal(2, frm.dgvComprobantes.RowCount)
+        Dim fId = CInt(Escalar("SELECT MAX(factura_id) FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id))
+        Assert.Equal(80D, Escalar("SELECT SUM(precio * cantidad) FROM factura_linea WHERE factura_id = @p0", fId))
+        Assert.Equal(80D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+        Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        Assert.Equal(80D, Escalar("SELECT SUM(importe) FROM recibo_linea WHERE factura_id = @p0", fId))
         frm.Close()
     End Sub
 
