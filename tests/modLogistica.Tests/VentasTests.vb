@@ -229,4 +229,20 @@ Public Class VentasTests
         Assert.Equal(queda = 0, orden_entrega.FillListByIds({oe.id}, Conn).Single.vEstaAnulada)
     End Sub
 
+    <Fact>
+    Public Sub ElPresupuestoFacturadoQuedaMarcadoConLaFactura()
+        If Not ClsEnumerados.Instancia.lstCaracteristica.Exists(Function(x) x.tipo = "PRESUPUESTO.FACTURADO") Then
+            Call New caracteristica With {.tipo = "PRESUPUESTO.FACTURADO", .descripcion = "Facturado"}.Insert(Conn, Nothing)
+            ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        End If
+        Dim p As New presupuesto With {.fechahora = Now}
+        p.Insert(Conn, Nothing)
+        Dim cls As New ClsFacturaVta With {.Presupuesto = p}
+        cls.Factura.nro_factura = "0001-00000077"
+        cls.IniciarTrn()
+        cls.UpdatePresupuestoFacturado()
+        cls.gettrn.Commit()
+        Assert.Equal("Factura Nro.: 0001-00000077", CStr(Escalar("SELECT observacion_inicio FROM presupuesto_caracteristica WHERE presupuesto_id = @p0", p.id)))
+    End Sub
+
 End Class
