@@ -183,6 +183,7 @@ Public Class FrmFrecuenciaVisita
                 If ex Is Nothing Then
                     Me.Tag = (CType(cbxClienteSucursal.SelectedItem, modEntities.cliente_sucursal))
                     MessageBox.Show("La nueva frecuencia ha sido creada con éxito", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Me.DialogResult = DialogResult.OK
                     Me.Close()
                 Else
                     ' On failure the form stays open, so the user can retry or cancel.

@@ -151,17 +151,16 @@ Public Class FrmZonaPuntoNueva
         Next
     End Sub
     Private Sub PintarZona(colorZona As Color)
-        ' Nothing changes when the first overlay has no polygon yet, and that includes the button
-        ' colour.
+        ' The polygon is painted once it exists; the button keeps the colour chosen before that too.
         If myMap.Overlays.First.Polygons.Count > 0 Then
             ' The fill uses the translucent version from ConvertToRbg and the stroke uses the
             ' opaque colour. btnColor.FlatAppearance.BorderColor keeps the opaque colour, and
             ' redraw, drag, the colour dialog and save all read it from there.
             myMap.Overlays.First.Polygons.First.Fill = New SolidBrush(ConvertToRbg(ColorTranslator.ToHtml(colorZona)))
             myMap.Overlays.First.Polygons.First.Stroke = New Pen(colorZona)
-            btnColor.BackColor = ConvertToRbg(ColorTranslator.ToHtml(colorZona))
-            btnColor.FlatAppearance.BorderColor = colorZona
         End If
+        btnColor.BackColor = ConvertToRbg(ColorTranslator.ToHtml(colorZona))
+        btnColor.FlatAppearance.BorderColor = colorZona
 
     End Sub
     Private Sub ReDibujarZona()

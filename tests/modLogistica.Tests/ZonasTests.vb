@@ -89,6 +89,7 @@ Public Class ZonasTests
             z = CType(frm.Tag, zona)
         End Using
         Assert.Equal(3L, CLng(Campo("SELECT COUNT(*) FROM zona_punto WHERE zona_id = (SELECT id FROM zona WHERE codigo = @p0)", c)))
+        Assert.Equal("FF808080", Campo("SELECT color FROM zona WHERE codigo = @p0", c))
 
         ' Editing it again replaces the vertices instead of adding to them.
         Using frm As New FrmZonaPuntoNueva(z)
@@ -130,6 +131,7 @@ Public Class ZonasTests
             frm.cbxRepartidor.SelectedValue = chofer.id
             frm.chkLunesPreventa.Checked = True : frm.chkSabadoReparto.Checked = True
             Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
         End Using
         Dim leida = EntidadBase.FillOne(Of zona)("SELECT * FROM zona WHERE id = @p0", conn, Nothing, z.id)
         Assert.Equal(chofer.id, leida.usuario_chofer_id)
