@@ -193,6 +193,7 @@ Partial Public Class ClsLogistica
             ' then deleted. Every row is stamped "PENDIENTE", whatever its previous state.
             If hojaComprobante.id = 0 AndAlso hojaComprobante.EstadoFila <> "D" Then hojaComprobante.Insert(Me.getConn, Me.gettrn)
             If hojaComprobante.id <> 0 And hojaComprobante.EstadoFila = "D" Then hojaComprobante.Delete(Me.getConn, Me.gettrn)
+            If hojaComprobante.id <> 0 AndAlso hojaComprobante.EstadoFila = "U" Then hojaComprobante.Update(Me.getConn, Me.gettrn)
 
             ' Remito and Factura are read on every row, so both must be set even when the row
             ' refers to only one of them.

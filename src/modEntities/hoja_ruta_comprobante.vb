@@ -70,8 +70,10 @@ Public Class hoja_ruta_comprobante
         End Set
     End Property
 
+    ''' <summary>Sets an extra value; a stored row becomes modified ("U").</summary>
     Public Sub setAdicional(nombre As String, valor As Object)
         adicionales = adicional.setValor(adicionales, nombre, If(TypeOf valor Is Date, CDate(valor).ToString("yyyy-MM-dd HH:mm:ss"), valor))
+        If id > 0 AndAlso EstadoFila = "N" Then EstadoFila = "U"
     End Sub
 
     ''' <summary>The stop's position on the sheet (extra value "nro_orden"), 0 when unset.</summary>

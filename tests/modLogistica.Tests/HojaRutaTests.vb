@@ -153,4 +153,280 @@ Partial Public Class HojaRutaTests
         frm.Close()
     End Sub
 
+
+
+    <Fact>
+    Public Sub Nueva_hoja_de_ruta_con_una_factura_pendiente_se_guarda()
+        Dim f = NuevaFactura()
+        Dim frm As New FrmHojaDeRuta()
+        frm.Show()
+        Dim fila = frm.dgvFactNoAsignados.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = f.id)
+        frm.dgvFactNoAsignados.CurrentCell = fila.Cells(0)
+        frm.btnAsignar.PerformClick()
+        Assert.Equal(1, frm.dgvFactAsignados.RowCount)
+        Dim nro = frm.lblSucNro.Text & "-" & frm.txtNumero.Text
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("se guardó correctamente"))
+        Dim hr = EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE nro = @p0", Conn(), Nothing, nro)
+        Dim hrc = hr.lstHojaRutaComprobante.Single
+        Assert.Equal(f.id, hrc.factura_id)
+        Assert.Equal("PENDIENTE", hrc.estado)
+        Assert.Equal(1, hrc.vOrdenAdic)
+        frm.Close()
+    End Sub
+
+
+    <Fact>
+    Public Sub Modificar_hoja_cambia_sus_comprobantes_y_conserva_chofer_y_horario()
+        Dim chofer As New usuario With {.nombre = "Chofer", .apellido = Guid.NewGuid.ToString("N").Substring(0, 6), .login = "ch", .roles = "CHOFER", .sucursal_id = 1}
+        chofer.Insert(Conn(), Nothing)
+        ClsEnumerados.Instancia.lst_Usuario = Nothing
+        Dim f1 = NuevaFactura(), f2 = NuevaFactura()
+        Dim hr = NuevaHoja(Date.Today)
+        hr.chofer_id = chofer.id
+        hr.fechahora = Date.Today.AddHours(14)
+        hr.setAdicional("hora_hasta", Date.Today.AddHours(18))
+        hr.Update(Conn(), Nothing)
+        Dim f3 = NuevaFactura()
+        For Each par In {Tuple.Create(f1, 1), Tuple.Create(f3, 2)}
+            Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = par.Item1.id}
+            hrc.setAdicional("nro_orden", par.Item2)
+            hrc.Insert(Conn(), Nothing)
+        Next
+        Dim frm As New FrmHojaDeRuta(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id), True)
+        frm.Show()
+        frm.dgvFactAsignados.CurrentCell = frm.dgvFactAsignados.Rows(0).Cells(0)
+        frm.btnEliminar.PerformClick()
+        frm.dgvFactNoAsignados.CurrentCell = frm.dgvFactNoAsignados.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = f2.id).Cells(0)
+        frm.btnAsignar.PerformClick()
+        Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        Dim guardada = hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id)
+        Assert.Equal({f3.id, f2.id}, guardada.lstHojaRutaComprobante.OrderBy(Function(x) x.vOrdenAdic).Select(Function(x) x.factura_id).ToArray)
+        Assert.Equal({1, 2}, guardada.lstHojaRutaComprobante.Select(Function(x) x.vOrdenAdic).OrderBy(Function(x) x).ToArray)
+        Assert.Equal(chofer.id, guardada.chofer_id)
+        Assert.Equal(14, guardada.fechahora.Hour)
+        Assert.Equal(18, guardada.vFechaHoraHRHastaAdic.Hour)
+        frm.Close()
+    End Sub
+
+
+    ''' <summary>A new sheet of today whose one stop is an invoice with a delivery note of three lines: two in bag B1, one in B2.</summary>
+    Friend Shared Function HojaConBolsas() As hoja_ruta
+        Dim f = NuevaFactura()
+        Dim r As New remito With {.num_remito = "0001-" & Guid.NewGuid.ToString("N").Substring(0, 8), .entidad_destino_id = f.entidad_id, .cliente_sucursal_id = f.cliente_sucursal_id, .sucursal_id = 1}
+        r.Insert(Conn(), Nothing)
+        For Each b In {"B1", "B1", "B2"}
+            Call New remito_linea With {.remito_id = r.id, .cantidad = 1, .bolsa = b, .descripcion = "Producto"}.Insert(Conn(), Nothing)
+        Next
+        Dim hr = NuevaHoja(Date.Today)
+        Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = f.id, .remito_id = r.id, .cliente_sucursal_id = f.cliente_sucursal_id}
+        hrc.setAdicional("nro_orden", 1)
+        hrc.Insert(Conn(), Nothing)
+        Return hr
+    End Function
+
+
+    Private Shared Function AbrirAdm(hr As hoja_ruta) As FrmAdmHojaDeRuta
+        Dim frm = CType(Inicio.Abrir("FrmAdmHojaDeRuta"), FrmAdmHojaDeRuta)
+        frm.Show()
+        Dim fila = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id)
+        frm.dgvHojaRuta.CurrentCell = fila.Cells(0)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub Administrar_hojas_filtra_despachadas_y_muestra_comprobantes_y_bolsas()
+        Dim nueva = HojaConBolsas(), despachada = NuevaHoja(Date.Today, "D"c)
+        Dim frm = AbrirAdm(nueva)
+        Assert.Equal(1, frm.dgvComprobantesHoja.RowCount)
+        Assert.Equal({"B1", "B2"}, frm.dgvDetalle.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(frm.colNroCodBolsa.Index).Value)).ToArray)
+        Llamar(frm, "lklDespachadas_LinkClicked", Nothing, Nothing)
+        Dim ids = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, hoja_ruta).id).ToList
+        Assert.Contains(despachada.id, ids)
+        Assert.DoesNotContain(nueva.id, ids)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Cargar_camion_por_bolsas_guarda_entregas_y_responsable_y_despacha()
+        Dim hr = HojaConBolsas()
+        Dim frm = AbrirAdm(hr)
+        frm.btnIniciarCarga.PerformClick()
+        frm.cbxUsuarioResp.SelectedValue = 1
+        Dim escanear = Sub(codigo As String)
+                           frm.txtBuscarBolsa.Text = codigo
+                           Llamar(frm, "txtBuscarBolsa_KeyPress", frm.txtBuscarBolsa, New KeyPressEventArgs(ChrW(Keys.Enter)))
+                       End Sub
+        escanear("b1")
+        escanear("B1")
+        Assert.Equal("* La bolsa ya se encuentra cargada.", frm.lblProdNoEncontrado.Text)
+        Dim vistos = Dialogos.Responder(DialogResult.No, Sub() frm.btnGuardarCarga.PerformClick())
+        Assert.Empty(vistos)
+        Dim lineas = remito_linea.FillListByRemitoIds(New List(Of Integer) From {hr.lstHojaRutaComprobante(0).remito_id}, Conn())
+        Assert.Equal(2, lineas.Where(Function(l) l.vCargada).Count)
+        Assert.Equal(1, hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).usuario_responsable_id)
+        frm.Close()
+        frm = AbrirAdm(hr)
+        frm.btnIniciarCarga.PerformClick()
+        escanear("B2")
+        vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnGuardarCarga.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("¿Desea despachar la Hoja de Ruta?"))
+        Assert.True(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Despachar_desde_el_menu_y_hoja_de_carga()
+        Dim hr = HojaConBolsas()
+        For Each l In remito_linea.FillListByRemitoIds(New List(Of Integer) From {hr.lstHojaRutaComprobante(0).remito_id}, Conn())
+            l.fecha_entrega = Now : l.Update(Conn(), Nothing)
+        Next
+        Dim frm = AbrirAdm(hr)
+        Llamar(frm, "cmsHojaRuta_Opening", Nothing, New ComponentModel.CancelEventArgs)
+        Assert.True(frm.btnDespacharHR.Enabled)
+        frm.btnDespacharHR.PerformClick()
+        Assert.True(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        frm.btnHojaCarga.PerformClick()
+        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Dim dt = CType(rep.ReportViewer1.Report.DataSource, DataTable)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal(2D, CDec(dt.Rows(0)("cantidad")))
+        rep.Close()
+        frm.Close()
+    End Sub
+
+
+
+
+
+    Private Shared Sub CargarTodo(hr As hoja_ruta)
+        For Each l In remito_linea.FillListByRemitoIds(New List(Of Integer) From {hr.lstHojaRutaComprobante(0).remito_id}, Conn())
+            l.fecha_entrega = Now : l.Update(Conn(), Nothing)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Sacar_una_bolsa_del_camion()
+        Dim hr = HojaConBolsas()
+        CargarTodo(hr)
+        Dim frm = AbrirAdm(hr)
+        frm.btnIniciarCarga.PerformClick()
+        frm.cbxUsuarioResp.SelectedValue = 1
+        Dim fila = frm.dgvDetalle.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(frm.colNroCodBolsa.Index).Value) = "B1")
+        frm.dgvDetalle.CurrentCell = fila.Cells(frm.colNroCodBolsa.Index)
+        fila.Selected = True
+        frm.btnDescargarBolsa.PerformClick()
+        Dialogos.Responder(DialogResult.No, Sub() frm.btnGuardarCarga.PerformClick())
+        Dim lineas = remito_linea.FillListByRemitoIds(New List(Of Integer) From {hr.lstHojaRutaComprobante(0).remito_id}, Conn())
+        Assert.Equal({"B2"}, lineas.Where(Function(l) l.vCargada).Select(Function(l) l.bolsa).ToArray)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Retornar_hoja_despachada_y_subirla_al_ALRERO_a_mano()
+        Dim hr = HojaConBolsas()
+        CargarTodo(hr)
+        hr.UpdateDespachada(True)
+        Dim frm = AbrirAdm(hr)
+        Llamar(frm, "cmsHojaRuta_Opening", Nothing, New ComponentModel.CancelEventArgs)
+        Assert.Equal("Retornar HR", frm.btnDespacharHR.Text)
+        frm.btnDespacharHR.PerformClick()
+        Assert.False(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        frm.dgvHojaRuta.CurrentCell = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.SubirHojaDeRutaToolStripMenuItem.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("se subió al ALRERO"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Reportes_de_comprobantes_devoluciones_y_liquidacion()
+        Dim hr = HojaConBolsas()
+        Dim hrc = hr.lstHojaRutaComprobante(0)
+        Dim nc As New factura With {.entidad_id = hrc.Factura.entidad_id, .tipo_factura = "NOTA DE CREDITO", .sucursal_id = 1, .nro_factura = "0001-NC" & hr.id}
+        nc.Insert(Conn(), Nothing)
+        Call New factura_linea With {.factura_id = nc.id, .descripcion = "Producto", .cantidad = 1, .precio = 100}.Insert(Conn(), Nothing)
+        hrc.nota_credito_id = nc.id
+        hrc.Update(Conn(), Nothing)
+        Dim frm = AbrirAdm(hr)
+        Dim filas = Function(boton As ToolStripItem) As DataTable
+                        boton.PerformClick()
+                        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+                        rep.Close()
+                        Return CType(rep.ReportViewer1.Report.DataSource, DataTable)
+                    End Function
+        Assert.Equal(hrc.Factura.vNroComprobante, filas(frm.btnHojaComprobantes).Rows(0)("comprobante"))
+        Assert.Equal(1D, CDec(filas(frm.btnProductosDevueltos).Rows(0)("cantidad")))
+        Assert.Equal("100.00", CStr(filas(frm.btnComprobanteLiquidacionHR).Rows(0)("devuelto")).Replace(",", "."))
+        frm.Close()
+    End Sub
+
+
+    <Fact>
+    Public Sub Nueva_y_modificar_abren_el_armado_de_la_hoja()
+        Dim hr = HojaConBolsas()
+        Dim frm = AbrirAdm(hr)
+        Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnNuevaHR.PerformClick())
+        Assert.Contains(vistos, Function(v) v.StartsWith(New FrmHojaDeRuta().Text))
+        vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnModificarHoja.PerformClick())
+        Assert.Contains(vistos, Function(v) v.StartsWith(New FrmHojaDeRuta().Text))
+        frm.Close()
+    End Sub
+
+
+    <Fact>
+    Public Sub Despachar_con_avisos_activados_los_ofrece_todos()
+        Dim nombres = {"USA ALRERO", "USA_SMS_HOJA_RUTA", "USA MAIL PEDIDO EN CAMINO"}
+        Dim hr = HojaConBolsas()
+        CargarTodo(hr)
+        Dim frm = AbrirAdm(hr)
+        Dim vistos As List(Of String)
+        Try
+            For Each n In nombres
+                parametro.GetValor(n, "0", "")
+                EntidadBase.Ejecutar("UPDATE parametro SET valor = '1' WHERE nombre = @p0", Conn(), Nothing, n)
+            Next
+            Llamar(frm, "cmsHojaRuta_Opening", Nothing, New ComponentModel.CancelEventArgs)
+            vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnDespacharHR.PerformClick())
+        Finally
+            For Each n In nombres
+                EntidadBase.Ejecutar("UPDATE parametro SET valor = '0' WHERE nombre = @p0", Conn(), Nothing, n)
+            Next
+        End Try
+        Assert.Contains(vistos, Function(v) v.Contains("subir la hoja de ruta al ALRERO"))
+        Assert.Contains(vistos, Function(v) v.Contains("mensaje de aviso"))
+        Assert.Contains(vistos, Function(v) v.Contains("mail de aviso"))
+        Assert.True(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        frm.Close()
+    End Sub
+
+
+
+
+    <Fact>
+    Public Sub Imprimir_factura_y_remito_de_cada_comprobante()
+        Dim hr = HojaConBolsas()
+        Dim frm = AbrirAdm(hr)
+        frm.dgvComprobantesHoja.CurrentCell = frm.dgvComprobantesHoja.Rows(0).Cells(frm.DataGridViewTextBoxColumn7.Index)
+        frm.dgvDetalle.CurrentCell = frm.dgvDetalle.Rows(0).Cells(frm.colNroCodBolsa.Index)
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnImprimirComprobantes.PerformClick())
+        Assert.Single(vistos)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Descargar_y_liquidar_abren_sus_pantallas()
+        Dim hr = HojaConBolsas()
+        CargarTodo(hr)
+        hr.UpdateDespachada(True)
+        Dim frm = AbrirAdm(hr)
+        Llamar(frm, "cmsHojaRuta_Opening", Nothing, New ComponentModel.CancelEventArgs)
+        Assert.True(frm.btnDescargarHR.Enabled)
+        Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnDescargarHR.PerformClick())
+        Assert.Contains(vistos, Function(v) v.StartsWith(New FrmAdmLiqHojaRuta(hr, ClsVariablesSesion.Instancia).Text))
+        frm.dgvHojaRuta.CurrentCell = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
+        vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnLiquidarHR.PerformClick())
+        Assert.Contains(vistos, Function(v) v.StartsWith(New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia).Text))
+        frm.Close()
+    End Sub
+
 End Class
