@@ -245,4 +245,31 @@ Public Class VentasTests
         Assert.Equal("Factura Nro.: 0001-00000077", CStr(Escalar("SELECT observacion_inicio FROM presupuesto_caracteristica WHERE presupuesto_id = @p0", p.id)))
     End Sub
 
+    <Fact>
+    Public Sub ElMapaMuestraLosPedidosDelVendedorYCorrigeLaUbicacionDelCliente()
+        Dim z As New zona With {.codigo = "ZU", .nombre = "Zona ubicación", .color = "FF0000AA"}
+        z.Insert(Conn, Nothing)
+        Dim cs As New cliente_sucursal With {.nombre = "Almacén", .zona_id = z.id}
+        cs.Insert(Conn, Nothing)
+        Dim vend As New usuario With {.nombre = "Ubica", .apellido = "Dor" & z.id, .login = "u" & z.id}
+        vend.Insert(Conn, Nothing)
+        Call New pedido With {.cliente_sucursal_id = cs.id, .vendedor_id = vend.id, .fechahora = Today.AddHours(9), .latitud = -31.5, .longitud = -64.3}.Insert(Conn, Nothing)
+
+        Using frm As New FrmPedidosMapa
+            frm.Show()
+            frm.dtpDesde.Value = Today : frm.dtpHasta.Value = Today
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnBuscar.PerformClick())
+            Dim fila = frm.dgvVendedorZona.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(frm.VendedorNombreCol.Index).Value) = vend.AyN)
+            frm.dgvVendedorZona.CurrentCell = fila.Cells(frm.VendedorCheckCol.Index)
+            GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgvVendedorZona, {New DataGridViewCellEventArgs(frm.VendedorCheckCol.Index, fila.Index)})
+            Assert.Equal(1, frm.dgvPedidosZonasVarias.Rows.Count)
+            Assert.Equal(1, frm.myMap.Overlays.Distinct.Sum(Function(o) o.Markers.Count))
+
+            frm.dgvPedidosZonasVarias.Rows(0).Selected = True
+            Dialogos.Responder(DialogResult.Yes, Sub() frm.btnTomarUbicacionDelPedido.PerformClick())
+        End Using
+        Assert.Equal(-31.5, CDbl(Escalar("SELECT latitud FROM cliente_sucursal WHERE id = @p0", cs.id)))
+        Assert.Equal(-64.3, CDbl(Escalar("SELECT longitud FROM cliente_sucursal WHERE id = @p0", cs.id)))
+    End Sub
+
 End Class
