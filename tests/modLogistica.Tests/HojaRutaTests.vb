@@ -429,4 +429,38 @@ Partial Public Class HojaRutaTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Cambiar_responsable_de_la_carga_con_el_elegido()
+        Dim resp As New usuario With {.nombre = "Resp", .apellido = Guid.NewGuid.ToString("N").Substring(0, 6), .login = "resp", .sucursal_id = 1}
+        resp.Insert(Conn(), Nothing)
+        ClsEnumerados.Instancia.lst_Usuario = Nothing
+        Dim hr = HojaConBolsas()
+        Dim frm = AbrirAdm(hr)
+        Llamar(frm, "cmsHojaRuta_Opening", Nothing, New ComponentModel.CancelEventArgs)
+        Assert.True(frm.btnModifUsuarioResp.Enabled)
+        Dim mensajes = 0
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each d In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToList
+                                    Dim ing = TryCast(d, modFunciones.FrmIngresar)
+                                    If ing IsNot Nothing Then
+                                        ing.cbxValor.SelectedValue = resp.id
+                                        ing.btnAceptar.PerformClick()
+                                    Else
+                                        mensajes += 1
+                                        d.DialogResult = DialogResult.OK : d.Close()
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            frm.btnModifUsuarioResp.PerformClick()
+        Finally
+            tm.Stop() : tm.Dispose()
+        End Try
+        Assert.Equal(1, mensajes)
+        Assert.Equal(resp.id, hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).usuario_responsable_id)
+        frm.Close()
+    End Sub
+
 End Class
