@@ -29,9 +29,12 @@ DROP DATABASE IF EXISTS \`$DB\`;
 CREATE DATABASE \`$DB\` CHARACTER SET utf8mb4;
 SQL
 mysql -uroot "$DB" < src/modEntities/schema.sql
-if ! mysql -uroot -e "USE logistica" 2>/dev/null; then
-  mysql -uroot -e "CREATE DATABASE logistica CHARACTER SET utf8mb4"
+# The program's database: created when missing, and made again when the schema has changed since.
+hash=$(md5sum src/modEntities/schema.sql | cut -c1-32)
+if [ "$(mysql -uroot -N -e "SELECT hash FROM logistica._esquema" 2>/dev/null)" != "$hash" ]; then
+  mysql -uroot -e "DROP DATABASE IF EXISTS logistica; CREATE DATABASE logistica CHARACTER SET utf8mb4"
   mysql -uroot logistica < src/modEntities/schema.sql
+  mysql -uroot logistica -e "CREATE TABLE _esquema (hash CHAR(32)); INSERT INTO _esquema VALUES ('$hash')"
 fi
 
 dotnet build modLogistica.sln -nologo -v q -clp:ErrorsOnly
