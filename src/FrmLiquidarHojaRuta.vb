@@ -3,7 +3,7 @@ Imports modReportes
 
 ''' <summary>
 ''' Settlement tab of FrmAdmLiqHojaRuta: the receipts of the sheet's stops (ClsFilaRecibo rows), the payment method
-''' given to the receipts picked (ClsFilaFormaPagoRecibo rows) and "Liquidar", which saves the receipts and the
+''' given to the receipts picked (ClsFilaFormaPagoRecibo rows, ClsDatosPagoMasivo) and "Liquidar", which saves the receipts and the
 ''' responsible of what stays on account and stamps the sheet settled (ClsLogistica.PersistirLiquidarHojaRuta);
 ''' a settled sheet prints instead.
 ''' </summary>
@@ -68,17 +68,91 @@ Public Class FrmLiquidarHojaRuta
         Mostrar()
     End Sub
 
-    ''' <summary>Each receipt marked is paid in full with the payment method chosen.</summary>
+    ''' <summary>Each receipt marked is paid in full with the payment method chosen; the data the method needs (ClsDatosPagoMasivo)
+    ''' is asked once for the batch and once per receipt.</summary>
     Private Sub btnAplicarFormaPago_Click(sender As Object, e As EventArgs) Handles btnAplicarFormaPago.Click
         Dim fp = TryCast(cbxFormaPago.SelectedItem, forma_pago)
         dgvFormaPago.EndEdit()
-        If fp Is Nothing Then Exit Sub
-        For Each fila In CType(dgvFormaPago.DataSource, List(Of ClsFilaFormaPagoRecibo)).FindAll(Function(f) f.Seleccionado)
-            fila.Recibo.lst_Pago.RemoveAll(Function(p) p.id = 0)
-            fila.Recibo.lst_Pago.Add(New pago With {.forma_pago_id = fp.id, .Forma_pago = fp, .importe = fila.vTotal})
+        Dim filas = CType(dgvFormaPago.DataSource, List(Of ClsFilaFormaPagoRecibo)).FindAll(Function(f) f.Seleccionado)
+        If fp Is Nothing OrElse filas.Count = 0 Then Exit Sub
+        Dim datos = ClsDatosPagoMasivo.ParaFormaPago(fp)
+        Dim comunes As Dictionary(Of String, Object) = Nothing, propios As List(Of Dictionary(Of String, Object)) = Nothing
+        If datos.PideDatos Then
+            Dim dlg As New DlgDatosPago(datos, filas)
+            If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
+            comunes = dlg.Comunes : propios = dlg.Propios
+        End If
+        For i = 0 To filas.Count - 1
+            Dim p As New pago With {.forma_pago_id = fp.id, .Forma_pago = fp, .importe = filas(i).vTotal}
+            ClsDatosPagoMasivo.CompletarPago(p, fp, comunes, If(propios Is Nothing, Nothing, propios(i)), filas(i).Recibo.Cliente)
+            filas(i).Recibo.lst_Pago.RemoveAll(Function(x) x.id = 0)
+            filas(i).Recibo.lst_Pago.Add(p)
         Next
         Mostrar()
     End Sub
+
+    ''' <summary>The fields of a payment method: the batch-wide ones above, the per-receipt ones in a row per receipt.</summary>
+    Friend Class DlgDatosPago
+        Inherits Form
+
+        Friend ReadOnly Comunes As New Dictionary(Of String, Object), Propios As New List(Of Dictionary(Of String, Object))
+        Friend WithEvents btnAceptar As New Button With {.Text = "Aceptar", .Dock = DockStyle.Bottom}
+        Friend ReadOnly dgvPorRecibo As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False}
+        Private ReadOnly _datos As ClsDatosPagoMasivo, _controles As New Dictionary(Of String, Control)
+
+        Public Sub New(datos As ClsDatosPagoMasivo, filas As List(Of ClsFilaFormaPagoRecibo))
+            _datos = datos
+            Text = datos.Resumen
+            Dim pnl As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True}
+            For Each c In datos.Comunes
+                pnl.Controls.Add(New Label With {.Text = c.Rotulo, .AutoSize = True})
+                Dim ctl As Control
+                Select Case c.Tipo
+                    Case ClsDatosPagoMasivo.TipoCampo.Combo
+                        ctl = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = c.DisplayMember, .DataSource = c.Origen}
+                    Case ClsDatosPagoMasivo.TipoCampo.Proveedor
+                        Dim s = ClsVariablesSesion.Instancia
+                        ctl = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "vNombre", .DataSource = EntidadBase.FillList(Of proveedor)("SELECT * FROM proveedor", s.getConn, s.getTrn)}
+                    Case ClsDatosPagoMasivo.TipoCampo.Fecha
+                        ctl = New DateTimePicker With {.Value = If(c.ValorInicial, Now), .Format = If(c.ConHora, DateTimePickerFormat.Custom, DateTimePickerFormat.Short), .CustomFormat = "dd/MM/yyyy HH:mm"}
+                    Case Else
+                        ctl = New TextBox With {.Text = CStr(If(c.ValorInicial, ""))}
+                End Select
+                ctl.Width = c.Ancho
+                _controles(c.Clave) = ctl
+                pnl.Controls.Add(ctl)
+            Next
+            For Each c In datos.PorPago
+                dgvPorRecibo.Columns.Add(New DataGridViewTextBoxColumn With {.Name = c.Clave, .HeaderText = c.Rotulo, .Width = c.Ancho})
+            Next
+            For Each f In filas
+                If datos.PorPago.Count > 0 Then dgvPorRecibo.Rows.Add(datos.PorPago.Select(Function(c) If(c.InicialEsImporteDelRecibo, f.vTotal, c.ValorInicial)).ToArray)
+            Next
+            Controls.Add(dgvPorRecibo) : Controls.Add(pnl) : Controls.Add(btnAceptar)
+        End Sub
+
+        Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
+            dgvPorRecibo.EndEdit()
+            Dim falta = Function(c As ClsDatosPagoMasivo.Campo, v As Object) c.Obligatorio AndAlso (v Is Nothing OrElse v.ToString.Trim = "")
+            For Each c In _datos.Comunes
+                Dim ctl = _controles(c.Clave)
+                Dim v As Object = If(TypeOf ctl Is ComboBox, CType(ctl, ComboBox).SelectedItem, If(TypeOf ctl Is DateTimePicker, CType(ctl, DateTimePicker).Value, CObj(ctl.Text)))
+                If falta(c, v) Then MessageBox.Show("Falta " & c.Rotulo & ".", "Forma de pago", MessageBoxButtons.OK, MessageBoxIcon.Exclamation) : Exit Sub
+                Comunes(c.Clave) = v
+            Next
+            Propios.Clear()
+            For Each r As DataGridViewRow In dgvPorRecibo.Rows
+                Dim d As New Dictionary(Of String, Object)
+                For Each c In _datos.PorPago
+                    Dim v = r.Cells(c.Clave).Value
+                    If falta(c, v) Then MessageBox.Show("Falta " & c.Rotulo & " en un recibo.", "Forma de pago", MessageBoxButtons.OK, MessageBoxIcon.Exclamation) : Exit Sub
+                    d(c.Clave) = v
+                Next
+                Propios.Add(d)
+            Next
+            DialogResult = DialogResult.OK
+        End Sub
+    End Class
 
     Private Sub btnLiquidar_Click(sender As Object, e As EventArgs) Handles btnLiquidar.Click
         If Cls.HojaDeRuta.v_liquidada Then

@@ -16,4 +16,24 @@ Partial Public Class pago
             Return importe
         End Get
     End Property
+
+    Private _PagoVale As pago_vale, _PagoDigital As pago_digital
+    Public Property PagoVale As pago_vale
+        Get
+            If _PagoVale Is Nothing Then _PagoVale = If(If(id = 0, Nothing, Hijos(Of pago_vale)("pago_id", id).FirstOrDefault), New pago_vale)
+            Return _PagoVale
+        End Get
+        Set(value As pago_vale)
+            _PagoVale = value
+        End Set
+    End Property
+    Public Property PagoDigital As pago_digital
+        Get
+            If _PagoDigital Is Nothing Then _PagoDigital = If(If(id = 0, Nothing, Hijos(Of pago_digital)("pago_id", id).FirstOrDefault), New pago_digital)
+            Return _PagoDigital
+        End Get
+        Set(value As pago_digital)
+            _PagoDigital = value
+        End Set
+    End Property
 End Class

@@ -33,6 +33,7 @@ Public Class ClsCobranzas
                     pg.recibo_id = .id
                     pg.proceso_id = .proceso_id
                     pg.InsertUpdate(getConn, gettrn)
+                    PersistirDetallePago(pg)
                     lstLd.Add(New libro_diario With {.cuenta_id = pg.Forma_pago.cuenta_id, .debe = pg.importe, .proceso_id = Recibo.proceso_id, .entidad_id = Recibo.cliente_id,
                                                      .conciliado = Recibo.conciliado, .vencimiento = Recibo.fechahora.Date, .comprobante = Recibo.nro_recibo})
                 Next
@@ -43,6 +44,36 @@ Public Class ClsCobranzas
             If Not enTransaccion AndAlso gettrn IsNot Nothing Then gettrn.Rollback()
             Throw
         End Try
+    End Sub
+
+    ''' <summary>The details of a payment by its method's type: cheque (and its incoming movement), transfer, withholding, vouchers, digital wallet.</summary>
+    Private Sub PersistirDetallePago(pg As pago)
+        Dim tipo = pg.Forma_pago.tipo.ToUpper
+        If tipo.Contains("CHEQUE") Then
+            With pg.ChequeMovimiento
+                .cheque_id = .Cheque.InsertUpdate(getConn, gettrn)
+                .pago_id = pg.id
+                .sucursal_id = Recibo.sucursal_id
+                .movimiento_estado_id = movimiento_estado.getIdEstado("INGRESO", "INGRESO")
+                .InsertUpdate(getConn, gettrn)
+            End With
+        ElseIf tipo.Contains("TRANSFERENCIA") Then
+            pg.PagoCuenta.pago_id = pg.id
+            pg.PagoCuenta.InsertUpdate(getConn, gettrn)
+        ElseIf tipo = "RETENCION" Then
+            pg.PagoRetencion.pago_id = pg.id
+            pg.PagoRetencion.InsertUpdate(getConn, gettrn)
+        ElseIf tipo = "VALE" Then
+            pg.PagoVale.pago_id = pg.id
+            pg.PagoVale.InsertUpdate(getConn, gettrn)
+            For Each l In pg.PagoVale.lstPagoValeLinea
+                l.pago_vale_id = pg.PagoVale.id
+                l.InsertUpdate(getConn, gettrn)
+            Next
+        ElseIf tipo = "CUENTA DIGITAL" Then
+            pg.PagoDigital.pago_id = pg.id
+            pg.PagoDigital.InsertUpdate(getConn, gettrn)
+        End If
     End Sub
 
 End Class

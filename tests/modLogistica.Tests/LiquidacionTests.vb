@@ -137,6 +137,10 @@ Public Class LiquidacionTests
         Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM pago WHERE recibo_id = @p0", reciboId))
         Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM recibo_linea WHERE recibo_id = @p0 AND factura_id = @p1", reciboId, f.id))
         Assert.Equal("Imprimir", liq.btnLiquidar.Text)
+        ' The payment methods of the sheet's receipts, added up.
+        Dim detalle = frm.GetType.GetMethod("lklMasDetalles_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        vistos = Dialogos.Responder(DialogResult.OK, Sub() detalle.Invoke(frm, {frm.lklMasDetalles, New LinkLabelLinkClickedEventArgs(Nothing)}))
+        Assert.Contains(vistos, Function(v) v.StartsWith("Detalle Formas de Pago"))
         frm.Close()
     End Sub
 
@@ -201,6 +205,31 @@ Public Class LiquidacionTests
         Assert.Equal(80D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
         Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
         Assert.Equal(80D, Escalar("SELECT SUM(importe) FROM recibo_linea WHERE factura_id = @p0", fId))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Liquidar_con_retencion_pide_sus_datos_y_los_guarda()
+        Dim hr = HojaConFactura()
+        Dim ret As New retencion With {.nombre = "Ganancias", .tipo = "SUFRIDA"}
+        ret.Insert(Conn, Nothing)
+        If Escalar("SELECT COUNT(*) FROM forma_pago WHERE tipo = 'RETENCION'") = 0 Then Call New forma_pago With {.nombre = "RETENCION", .tipo = "RETENCION"}.Insert(Conn, Nothing)
+        ClsEnumerados.Instancia.Formas_Pago = Nothing : ClsEnumerados.Instancia.lstRetencion = Nothing
+        Dim frm As New FrmAdmLiqHojaRuta(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        Dialogos.Responder(DialogResult.OK, Sub() frm.tabDescargar.btnGuardar.PerformClick())
+        frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion
+        Dim liq = frm.tabLiquidar
+        CType(liq.dgvFormaPago.Rows(0).DataBoundItem, ClsFilaFormaPagoRecibo).Seleccionado = True
+        liq.cbxFormaPago.SelectedItem = CType(liq.cbxFormaPago.DataSource, List(Of forma_pago)).Find(Function(x) x.tipo = "RETENCION")
+        Aceptando(Of FrmLiquidarHojaRuta.DlgDatosPago)(Sub(d)
+                                                          d.dgvPorRecibo.Rows(0).Cells("nro_retencion").Value = "R-77"
+                                                          d.btnAceptar.PerformClick()
+                                                      End Sub, Sub() liq.btnAplicarFormaPago.PerformClick())
+        Dialogos.Responder(DialogResult.OK, Sub() liq.btnLiquidar.PerformClick())
+        Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)
+        Assert.Equal(ret.id, Escalar("SELECT r.retencion_id FROM pago_retencion r JOIN pago p ON p.id = r.pago_id WHERE p.recibo_id = @p0 AND r.nro_retencion = 'R-77'", reciboId))
+        Assert.Equal(300D, Escalar("SELECT r.importe_neto FROM pago_retencion r JOIN pago p ON p.id = r.pago_id WHERE p.recibo_id = @p0", reciboId))
         frm.Close()
     End Sub
 

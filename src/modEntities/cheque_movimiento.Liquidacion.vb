@@ -1,0 +1,3 @@
+Partial Public Class cheque_movimiento
+    Public Property Pago As pago
+End Class
