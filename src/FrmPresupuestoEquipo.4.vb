@@ -104,7 +104,7 @@ Partial Public Class FrmPresupuestoEquipo
     Private Sub dgvPresupuestoLinea_SelectionChanged(sender As Object, e As EventArgs) Handles dgvPresupuestoLinea.SelectionChanged
         ' Position is -1 when the list is empty or has no current row. In that case no line is
         ' current.
-        If bgsLineas.Position > -1 Then
+        If bgsLineas.Position > -1 AndAlso bgsLineas.Position < bgsLineas.Count Then
             Cls.PresupuestoLinea = bgsLineas(bgsLineas.Position)
         Else
             Cls.PresupuestoLinea = Nothing

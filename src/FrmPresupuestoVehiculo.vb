@@ -580,7 +580,7 @@ Public Class FrmPresupuestoVehiculo
     Private Sub dgvPresupuestoLinea_SelectionChanged(sender As Object, e As System.EventArgs) Handles dgvPresupuestoLinea.SelectionChanged
 
 
-        If bgsLineas.Position > -1 Then
+        If bgsLineas.Position > -1 AndAlso bgsLineas.Position < bgsLineas.Count Then
             ' Cls.PresupuestoLinea follows the binding position and is Nothing when the grid is
             ' empty. All line actions act on it.
             Cls.PresupuestoLinea = bgsLineas(bgsLineas.Position)

@@ -22,7 +22,8 @@ Public Module Inicio
         {"ClsControlarEstCarrito", Function()
                                        Call New ClsControlarEstCarrito().controlar()
                                        Return Nothing
-                                   End Function}}
+                                   End Function},
+        {"FrmAdmPresupuestosVehiculos", Function() New FrmAdmPresupuestosVehiculosInicio}, {"FrmAdmPresupuestosEquipos", Function() New FrmAdmPresupuestosEquiposInicio}}
 
     ''' <summary>FrmFrecuenciaVisita in branch mode, for the branch picked with DlgClienteSucursal (Nothing when none is picked).</summary>
     Private Function FrecuenciaVisitaSucursal() As Form

@@ -26,20 +26,21 @@ Public Class PresupuestosTests
                                 End Sub)
     End Function
 
-    ''' <summary>Runs the action answering each modal form that opens: its btnAceptar is clicked (OK when it has none).</summary>
-    Public Shared Function Aceptar(accion As Action) As List(Of String)
+    ''' <summary>Runs the action answering each modal form that opens: its btnAceptar is clicked (the answer when it has none).</summary>
+    Public Shared Function Aceptar(accion As Action, Optional respuesta As DialogResult = DialogResult.Yes) As List(Of String)
         Dim vistos As New List(Of String)
         Dim previos = Application.OpenForms.Cast(Of Form).ToList
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form).ToList
                                    If previos.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
-                                   vistos.Add(f.Text)
+                                   Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                   vistos.Add(f.Text & ": " & If(msg IsNot Nothing, CStr(msg.GetValue(f)), ""))
                                    Dim b = TryCast(f.GetType.GetProperty("btnAceptar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetValue(f), Button)
                                    If b IsNot Nothing Then
                                        b.PerformClick()
                                    Else
-                                       f.DialogResult = DialogResult.OK
+                                       f.DialogResult = If(msg IsNot Nothing AndAlso f.Text = "Éxito", DialogResult.OK, respuesta)
                                        f.Close()
                                    End If
                                Next
@@ -53,6 +54,98 @@ Public Class PresupuestosTests
         End Try
         Return vistos
     End Function
+
+    Private Shared Sub Tecla(c As Control, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    Private Function NuevoVehiculo(cli As cliente) As vehiculo
+        Dim v = Nuevo(Of vehiculo)(Sub(x)
+                                       x.chapa = Codigo()
+                                       x.modelo_id = NuevoModelo.id
+                                   End Sub)
+        Nuevo(Of cliente_vehiculo)(Sub(x)
+                                       x.cliente_id = cli.id
+                                       x.vehiculo_id = v.id
+                                   End Sub)
+        Return v
+    End Function
+
+    Private Function NuevoTrabajo(precio As Decimal) As trabajo_precio
+        Return Nuevo(Of trabajo_precio)(Sub(t)
+                                            t.nro_trabajo = Codigo()
+                                            t.descripcion = "Alineación"
+                                            t.precio_vta = precio
+                                        End Sub)
+    End Function
+
+    <Fact>
+    Public Sub Menu_presupuesto_de_vehiculo_se_guarda_con_cliente_trabajo_y_vuelta_al_auto()
+        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim v = NuevoVehiculo(cli)
+        Dim ve = Nuevo(Of vehiculo_estado)(Sub(x)
+                                               x.vehiculo_id = v.id
+                                               x.km_actual = 15000
+                                               x.fechahora = Now
+                                           End Sub)
+        Dim tp = NuevoTrabajo(1000)
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoVehiculo"), FrmPresupuestoVehiculo)
+        frm.Show()
+        Dim nro = frm.lblNroPresup.Text
+        frm.txtPatente.Text = v.chapa
+        Aceptar(Sub() Tecla(frm.txtPatente, Keys.Enter))
+        frm.txtTrabajo.Text = tp.nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Dim vistos = Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.True(p IsNot Nothing, String.Join(" | ", vistos))
+        Assert.Equal(cli.id, p.entidad_id)
+        Assert.Equal(v.id, p.vehiculo_id)
+        Dim l = p.lstPresupuestoLinea.Single
+        Assert.Equal(tp.id, l.trabajo_precio_id)
+        Assert.Equal(1000D, l.vTotalLinea)
+        Assert.Equal(ve.id, p.VehiculoEstadoPresupuesto.vehiculo_estado_id)
+        Assert.Contains(vistos, Function(x) x.Contains(nro))
+        Assert.NotEqual(nro, frm.lblNroPresup.Text)
+        For Each f In Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList : f.Close() : Next
+        frm.Close()
+    End Sub
+
+    Private Function NuevoEquipo(cli As cliente) As equipo
+        Dim eq = Nuevo(Of equipo)(Sub(e)
+                                      e.codigo = Codigo()
+                                      e.modelo_id = NuevoModelo.id
+                                  End Sub)
+        Nuevo(Of cliente_equipo)(Sub(x)
+                                     x.cliente_id = cli.id
+                                     x.equipo_id = eq.id
+                                 End Sub)
+        Return eq
+    End Function
+
+    <Fact>
+    Public Sub Menu_presupuesto_de_equipo_se_guarda_con_cliente_trabajo_y_vencimiento()
+        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim eq = NuevoEquipo(cli)
+        Dim tp = NuevoTrabajo(250)
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
+        frm.Show()
+        Dim nro = frm.lblNroPresup.Text
+        frm.txtEquipo.Text = eq.codigo
+        Aceptar(Sub() Tecla(frm.txtEquipo, Keys.Enter))
+        frm.txtTrabajo.Text = tp.nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Dim vistos = Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.True(p IsNot Nothing, String.Join(" | ", vistos))
+        Assert.Equal(cli.id, p.entidad_id)
+        Assert.Equal(eq.id, p.equipo_id)
+        Assert.Equal(500D, p.vPrecioTotal)
+        Assert.Equal(Date.Today.AddDays(7).ToString("dd/MM/yyyy"), p.getAdicional("vencimiento"))
+        For Each f In Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList : f.Close() : Next
+        frm.Close()
+    End Sub
 
     <Fact>
     Public Sub Equipo_de_varios_clientes_toma_el_elegido_y_su_unica_sucursal()
