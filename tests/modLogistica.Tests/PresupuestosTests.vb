@@ -37,6 +37,8 @@ Public Class PresupuestosTests
                                    Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                    vistos.Add(f.Text & ": " & If(msg IsNot Nothing, CStr(msg.GetValue(f)), ""))
                                    Dim b = TryCast(f.GetType.GetProperty("btnAceptar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetValue(f), Button)
+                                   Dim txt = TryCast(f.GetType.GetField("txtValor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)?.GetValue(f), TextBox)
+                                   If txt IsNot Nothing AndAlso txt.Visible AndAlso txt.Text = "" Then txt.Text = "detalle de prueba"
                                    If b IsNot Nothing Then
                                        b.PerformClick()
                                    Else
@@ -144,6 +146,86 @@ Public Class PresupuestosTests
         Assert.Equal(500D, p.vPrecioTotal)
         Assert.Equal(Date.Today.AddDays(7).ToString("dd/MM/yyyy"), p.getAdicional("vencimiento"))
         For Each f In Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList : f.Close() : Next
+        frm.Close()
+    End Sub
+
+    Private Function NuevoPresupuesto(cli As cliente, precio As Decimal) As presupuesto
+        Dim c As New ClsPresupuesto
+        c.Presupuesto.Cliente = cli
+        c.Presupuesto.Vehiculo = NuevoVehiculo(cli)
+        c.AgregarLinea(NuevoTrabajo(precio), Nothing, 0)
+        c.IniciarTrn()
+        c.PersistirPresupuestoVehiculo()
+        c.gettrn.Commit()
+        Return c.Presupuesto
+    End Function
+
+    Private Function AbrirAdmVehiculos(p As presupuesto) As FrmAdmPresupuestosVehiculos
+        Dim frm = CType(Inicio.Abrir("FrmAdmPresupuestosVehiculos"), FrmAdmPresupuestosVehiculos)
+        frm.Show()
+        frm.btnBuscar.PerformClick()
+        Seleccionar(frm.dgvPresupuestos, p)
+        Return frm
+    End Function
+
+    Private Shared Sub Seleccionar(dgv As DataGridView, p As presupuesto)
+        Dim fila = dgv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, presupuesto).id = p.id)
+        dgv.ClearSelection()
+        dgv.CurrentCell = fila.Cells(1)
+        fila.Selected = True
+    End Sub
+
+    <Fact>
+    Public Sub Administrar_presupuestos_busca_registra_situacion_y_finaliza_advertencia()
+        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim p = NuevoPresupuesto(cli, 300)
+        Dim sit = caracteristica.getCaracteristica("PRESUPUESTO.SITUACION", "EN ESPERA " & Codigo(), True, False)
+        Dim adv = caracteristica.getCaracteristica("PRESUPUESTO.GENERADO MECANICO", "REVISAR " & Codigo(), True, False)
+        Nuevo(Of presupuesto_caracteristica)(Sub(x)
+                                                 x.presupuesto_id = p.id
+                                                 x.caracteristica_id = adv.id
+                                                 x.inicio = Now
+                                             End Sub)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        Dim frm = AbrirAdmVehiculos(p)
+
+        frm.btnPresupuestoSituacion.ShowDropDown()
+        Dim item = frm.btnPresupuestoSituacion.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text.EndsWith(sit.descripcion))
+        Aceptar(Sub() item.PerformClick())
+        Dim pcs = presupuesto.FillById(p.id, conn).lst_PresupuestoCaracteristica
+        Assert.Contains(pcs, Function(x) x.caracteristica_id = sit.id AndAlso x.observacion_inicio = "detalle de prueba")
+
+        Seleccionar(frm.dgvPresupuestos, p)
+        frm.btnPrespuestoAdvertencia.ShowDropDown()
+        Dim fin = frm.btnPrespuestoAdvertencia.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Finalizar: " & adv.descripcion)
+        Aceptar(Sub() fin.PerformClick())
+        Dim cerrada = presupuesto.FillById(p.id, conn).lst_PresupuestoCaracteristica.Single(Function(x) x.caracteristica_id = adv.id)
+        Assert.NotEqual(presupuesto_caracteristica.FIN_ABIERTA, cerrada.fin)
+        Assert.Equal(ClsVariablesSesion.Instancia.Usuario.id, cerrada.usuario_fin_id)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Administrar_presupuestos_modifica_duplica_y_factura()
+        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim p = NuevoPresupuesto(cli, 300)
+        EntidadBase.Ejecutar("INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'MODIFICAR PRESUPUESTO')", conn, Nothing)
+        Dim frm = AbrirAdmVehiculos(p)
+
+        Aceptar(Sub() frm.btnModificar.PerformClick())
+        Seleccionar(frm.dgvPresupuestos, p)
+        Aceptar(Sub() frm.btnDuplicar.PerformClick())
+        Dim copias = EntidadBase.FillList(Of presupuesto)("SELECT * FROM presupuesto WHERE entidad_id = @p0 ORDER BY id", conn, Nothing, cli.id)
+        Assert.Equal(2, copias.Count)
+        Assert.NotEqual(p.nro_presupuesto, copias(1).nro_presupuesto)
+        Assert.Equal(300D, copias(1).vPrecioTotal)
+
+        frm = AbrirAdmVehiculos(p)
+        Aceptar(Sub() frm.btnCargarFactura.PerformClick())
+        Dim f = EntidadBase.FillOne(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0", conn, Nothing, cli.id)
+        Assert.True(f IsNot Nothing)
+        Assert.True(f.conciliado)
+        Assert.False(presupuesto.FillById(p.id, conn).v_NoFacturado)
         frm.Close()
     End Sub
 
