@@ -463,4 +463,20 @@ Partial Public Class HojaRutaTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Armar_hoja_filtra_las_facturas_por_zona()
+        Dim zA As New zona With {.codigo = "ZA", .nombre = "Zona A " & Guid.NewGuid.ToString("N").Substring(0, 4), .descripcion = "Zona A"}
+        zA.Insert(Conn(), Nothing)
+        ClsEnumerados.Instancia.lstZona = Nothing
+        Dim enA = NuevaFactura(zA.id), fuera = NuevaFactura()
+        Dim frm As New FrmHojaDeRuta()
+        frm.Show()
+        Dim ids = Function() frm.dgvFactNoAsignados.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, factura).id).ToList
+        Assert.Contains(fuera.id, ids())
+        frm.cbxZona.SelectedItem = CType(frm.cbxZona.DataSource, List(Of zona)).First(Function(z) z.id = zA.id)
+        Assert.Contains(enA.id, ids())
+        Assert.DoesNotContain(fuera.id, ids())
+        frm.Close()
+    End Sub
+
 End Class
