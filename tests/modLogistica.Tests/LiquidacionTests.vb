@@ -233,4 +233,24 @@ Public Class LiquidacionTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub La_administracion_de_hojas_abre_la_descarga_y_la_liquidacion_de_la_hoja_elegida()
+        Dim hr = HojaConFactura()
+        Dim adm = CType(Inicio.Abrir("FrmAdmHojaDeRuta"), FrmAdmHojaDeRuta)
+        adm.Show()
+        adm.GetType.GetMethod("lklDespachadas_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(adm, {Nothing, Nothing})
+        adm.dgvHojaRuta.CurrentCell = adm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
+        Dim abiertos As New List(Of String)
+        Aceptando(Of FrmAdmLiqHojaRuta)(Sub(f)
+                                            abiertos.Add(f.tbpDescarga.Controls.OfType(Of FrmDescargarHojaRuta).Count & " " & f.lblSucNro.Text & f.txtNumero.Text)
+                                            f.Close()
+                                        End Sub, Sub() adm.btnDescargarHR.PerformClick())
+        Aceptando(Of FrmHojaRutaLiquidar)(Sub(f)
+                                              abiertos.Add(f.dgvComprobantes.RowCount & " " & f.btnAceptar.Text)
+                                              f.Close()
+                                          End Sub, Sub() adm.btnLiquidarHR.PerformClick())
+        Assert.Equal({"1 0001 -" & hr.nro.Substring(5), "1 Liquidar"}, abiertos.ToArray)
+        adm.Close()
+    End Sub
+
 End Class
