@@ -236,7 +236,7 @@ Public Class ClsServicios
                     If OrdenAnterior.v_precioTotal <> myOrden.v_precioTotal Then Diferencias &= "Total: " & OrdenAnterior.v_precioTotal.ToString("c2") & "->" & myOrden.v_precioTotal.ToString("c2") & " | "
                 End If
             End If
-            myOrden.fecha_hora = ClsVariablesSesion.Instancia.FechaHora
+            If myOrden.id = 0 Then myOrden.fecha_hora = ClsVariablesSesion.Instancia.FechaHora
             ' The order is saved before its children so myOrden.id is set for photos,
             ' features, products and works.
             myOrden.InsertUpdate(.getConn, .gettrn)
@@ -824,7 +824,7 @@ Public Class ClsServicios
     End Sub
 
     Public Sub ServicioAgilVehiculo(Ord As orden, usuario As usuario)
-        ServicioAgil(Orden, usuario)
+        ServicioAgil(Ord, usuario)
     End Sub
 
     ''' <summary>

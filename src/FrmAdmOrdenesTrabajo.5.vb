@@ -83,7 +83,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
                             ' here.
                             Cls.IniciarTrn()
                             Try
-                                Cls.IniciarOrden()
+                                For Each x In lstO.Distinct : Cls.Orden = x : Cls.IniciarOrden() : Next
                                 Cls.gettrn.Commit()
                                 bolOK = True
                             Catch ex As Exception
@@ -353,7 +353,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
             ' lacks the permission and the call does not come from the agile-service button.
             If Autorizado OrElse sender Is btnOrdServicioAgil OrElse Autorizar.ShowDialog() = DialogResult.OK Then
                 Dim lstO As New List(Of orden)
-                If sePuedenSupervisar(lstO, True) AndAlso lstO.Any Then
+                If sePuedenSupervisar(lstO, sender Is btnOrdServicioAgil) AndAlso lstO.Any Then
                     Dim sup As usuario = ClsVariablesSesion.Instancia.Usuario
                     ' The supervisor is taken from the dialog's log only when the dialog was what
                     ' granted access. Otherwise it stays the session user.
@@ -378,7 +378,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
                         For Each x In lstO
                             x.Refresh()
                         Next
-                        If sePuedenSupervisar(lstO, True) Then
+                        If sePuedenSupervisar(lstO, sender Is btnOrdServicioAgil) Then
                             Cls.IniciarTrn()
                             Try
 

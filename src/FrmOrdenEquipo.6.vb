@@ -88,9 +88,6 @@ Partial Public Class FrmOrdenEquipo
             e.SuppressKeyPress = True
         End If
 
-        ' The code lookup also runs on key down. KeyUp never reads its event arguments, so Nothing
-        ' is accepted.
-        TxtEquipo_KeyUp(Me, Nothing)
     End Sub
 
     Private Sub TxtEquipo_KeyUp(sender As Object, e As KeyEventArgs) Handles txtEquipo.KeyUp

@@ -14,6 +14,13 @@ Public Class equipo_estado_operacion
         EstadoFila = Nothing
     End Sub
 
+    ''' <summary>Once saved the link is left unmarked again, so a save that walks several lines writes it once.</summary>
+    Public Overrides Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+        Dim id = MyBase.Insert(conn, trn)
+        EstadoFila = Nothing
+        Return id
+    End Function
+
     Private _Equipo_estado As equipo_estado
     Public Property Equipo_estado As equipo_estado
         Get

@@ -70,5 +70,122 @@ Public Class OrdenesTests
         Assert.Equal(1, frm.dgvOTrabLinea.Rows.Count)
         frm.Close()
     End Sub
+    ''' <summary>Runs the action; the first modal form of type T that opens is handed to manejar, every other modal is answered with the answer given.</summary>
+    Private Shared Sub ConModal(Of T As Form)(manejar As Action(Of T), respuesta As DialogResult, accion As Action)
+        Dim previos = Application.OpenForms.Cast(Of Form).ToList
+        Dim hecho = False
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f In Application.OpenForms.Cast(Of Form).ToList
+                                    If previos.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
+                                    If TypeOf f Is T AndAlso Not hecho Then
+                                        hecho = True
+                                        manejar(CType(f, T))
+                                    Else
+                                        f.DialogResult = respuesta
+                                        f.Close()
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            accion()
+        Finally
+            tm.Stop()
+            tm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Nueva_orden_de_vehiculo_con_un_trabajo_se_guarda_ingresada()
+        Dim cli = NuevoCliente()
+        Dim v = NuevoVehiculo(cli)
+        Dim t = NuevoTrabajo(1500)
+        Dim frm As New FrmOrdenVehiculo(cli, v)
+        frm.Show()
+        frm.txtTrabajo.Text = t.nro_trabajo
+        Dim enter = GetType(FrmOrdenVehiculo).GetMethod("txtTrabajo_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        enter.Invoke(frm, {frm.txtTrabajo, New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(1, frm.dgvLineas.Rows.Count)
+        Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnAceptar.PerformClick())
+        Dim o = CType(frm.Tag, orden)
+        Assert.True(o IsNot Nothing, String.Join(" / ", vistos))
+        Assert.True(o.id > 0)
+        Assert.Equal("INGRESADA", Estado(o))
+        Assert.Equal(1500D, CDec(EntidadBase.Escalar("SELECT precio_pactado FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Iniciar_indicar_mecanico_finalizar_y_supervisar_siguen_los_estados()
+        Dim o = NuevaOrden()
+        Dim frm = Pantalla(o)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnIniciarServicio.PerformClick())
+        Assert.Equal("EN CURSO", Estado(o))
+        frm.dgvOTrabajo.CurrentCell = frm.dgvOTrabajo.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, orden).id = o.id).Cells(frm.colOrdNro.Index)
+        ConModal(Of FrmTrabajosUsuario)(Sub(f)
+                                            f.cbxUsuario.SelectedItem = f.cbxUsuario.Items.Cast(Of usuario).First(Function(u) u.id = 1)
+                                            f.btnTodos.PerformClick()
+                                            f.btnAsignar.PerformClick()
+                                            f.btnAceptar.PerformClick()
+                                        End Sub, DialogResult.Yes, Sub() frm.btnIndicarMecanico.PerformClick())
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT usuario_id FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)))
+        Assert.Equal("FINALIZADA", Estado(o))
+        frm.dgvOTrabajo.CurrentCell = frm.dgvOTrabajo.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, orden).id = o.id).Cells(frm.colOrdNro.Index)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnSupervisarServicio.PerformClick())
+        Assert.Equal("SUPERVISADA", Estado(o))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Deshacer_estado_vuelve_al_anterior_y_anular_marca_la_orden()
+        Dim o = NuevaOrden()
+        Dim frm = Pantalla(o)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnIniciarServicio.PerformClick())
+        frm = Pantalla(o)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnDeshacerEstado.PerformClick())
+        Assert.Equal("INGRESADA", Estado(o))
+        frm = Pantalla(o)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnAnular.PerformClick())
+        Assert.True(CBool(EntidadBase.Escalar("SELECT anulado FROM orden WHERE id = @p0", conn, Nothing, o.id)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Servicio_agil_lleva_la_orden_a_supervisada()
+        Dim o = NuevaOrden()
+        Dim frm = Pantalla(o)
+        Dim lt As New orden_trabajo
+        EntidadBase.Ejecutar("UPDATE orden_trabajo SET usuario_id = 1 WHERE orden_id = @p0", conn, Nothing, o.id)
+        frm = Pantalla(o)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnOrdServicioAgil.PerformClick())
+        Assert.Equal("SUPERVISADA", Estado(o))
+        frm.Close()
+    End Sub
+    <Fact>
+    Public Sub Nueva_orden_de_equipo_con_un_trabajo_se_guarda_con_su_equipo()
+        Dim cli = NuevoCliente()
+        Dim ma As New marca With {.descripcion = "MARCA OT", .pertenece = "EQUIPO"}
+        ma.Insert(conn, Nothing)
+        Dim mo As New modelo With {.nombre = "Split", .marca_id = ma.id}
+        mo.Insert(conn, Nothing)
+        Dim eq As New equipo With {.codigo = "EQ" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper, .modelo_id = mo.id}
+        eq.Insert(conn, Nothing)
+        Call New cliente_equipo With {.cliente_id = cli.id, .equipo_id = eq.id}.Insert(conn, Nothing)
+        Dim t = NuevoTrabajo(800)
+        Dim frm As New FrmOrdenEquipo(cli, True)
+        frm.Show()
+        frm.txtEquipo.Text = eq.codigo
+        Dim tipo = GetType(FrmOrdenEquipo)
+        Dialogos.Responder(DialogResult.Yes, Sub() tipo.GetMethod("TxtEquipo_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.txtEquipo, New KeyEventArgs(Keys.Enter)}))
+        frm.txtTrabajo.Text = t.nro_trabajo
+        tipo.GetMethod("txtTrabajo_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.txtTrabajo, New KeyEventArgs(Keys.Enter)})
+        Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnAceptar.PerformClick())
+        Dim o = CType(frm.Tag, orden)
+        Assert.True(o IsNot Nothing, String.Join(" / ", vistos))
+        Assert.Equal(eq.id, CInt(EntidadBase.Escalar("SELECT equipo_id FROM orden WHERE id = @p0", conn, Nothing, o.id)))
+        Assert.Equal("INGRESADA", Estado(o))
+        frm.Close()
+    End Sub
 
 End Class
