@@ -113,6 +113,7 @@ Public Class OrdenesTests
         Assert.True(o.id > 0)
         Assert.Equal("INGRESADA", Estado(o))
         Assert.Equal(1500D, CDec(EntidadBase.Escalar("SELECT precio_pactado FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)))
+        CerrarReportes()
         frm.Close()
     End Sub
 
@@ -185,7 +186,14 @@ Public Class OrdenesTests
         Assert.True(o IsNot Nothing, String.Join(" / ", vistos))
         Assert.Equal(eq.id, CInt(EntidadBase.Escalar("SELECT equipo_id FROM orden WHERE id = @p0", conn, Nothing, o.id)))
         Assert.Equal("INGRESADA", Estado(o))
+        CerrarReportes()
         frm.Close()
+    End Sub
+
+    Private Shared Sub CerrarReportes()
+        For Each r In Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList
+            r.Close()
+        Next
     End Sub
 
 End Class
