@@ -72,7 +72,7 @@ Public Class DlgRemitosParaHojaDeRuta
         For Each suc As sucursal In lstSucursales
             ' BuscarRemitos recovers the branch id from this text, so the text must identify one
             ' branch.
-            clbSucursales.Items.Add(suc.v_SucursalEmpresa)
+            clbSucursales.Items.Add(suc.v_EmpresaSucursal)
         Next
     End Sub
 
@@ -154,7 +154,7 @@ Public Class DlgRemitosParaHojaDeRuta
         ' that text, so the first branch with a matching name wins.
         For Each S As String In clbSucursales.CheckedItems
             Dim s_ = S
-            Dim sc = lstSucursales.Find(Function(x As sucursal) x.v_SucursalEmpresa = s_)
+            Dim sc = lstSucursales.Find(Function(x As sucursal) x.v_EmpresaSucursal = s_)
             If Not sc Is Nothing Then
                 Ids.Add(sc.id)
             End If

@@ -7,4 +7,5 @@ Public Class resumen_producto
     Public Property cantidadEnStock As Decimal
     Public Property cantidadComprometida As Decimal
     Public Property lstRemitosIdsAfectados As New List(Of Integer)
+    Public Property lstOrdenesEntregaIdsAfectadas As New List(Of Integer)
 End Class

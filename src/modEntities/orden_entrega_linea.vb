@@ -76,7 +76,6 @@ Public Class orden_entrega_linea
 
     Public Function Clone() As orden_entrega_linea
         Dim c = CType(MemberwiseClone(), orden_entrega_linea)
-        c.id = 0
         c._lstOrdenEntregaRetiroLinea = Nothing
         Return c
     End Function

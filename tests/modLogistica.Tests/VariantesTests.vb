@@ -1,0 +1,273 @@
+Imports System.Reflection
+Imports modEntities
+Imports modLogistica
+Imports Xunit
+
+<Collection("db")>
+Public Class VariantesTests
+
+    Private ReadOnly conn As MySql.Data.MySqlClient.MySqlConnection = ClsVariablesSesion.Instancia.getConn
+
+    Private Shared Function Cod() As String
+        Return Guid.NewGuid.ToString("N").Substring(0, 8)
+    End Function
+
+    Private Function Campo(sql As String, ParamArray p() As Object) As Object
+        Return EntidadBase.Escalar(sql, conn, Nothing, p)
+    End Function
+
+    Private Shared Sub Invocar(frm As Object, metodo As String, ParamArray args() As Object)
+        frm.GetType.GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, args)
+    End Sub
+
+    ''' <summary>Runs accion on the first modal form of type T that disparar opens (then closes it if still open).</summary>
+    Private Shared Sub Conducir(Of T As Form)(disparar As Action, accion As Action(Of T))
+        Dim hecho = False
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                If f Is Nothing OrElse hecho Then Return
+                                hecho = True
+                                accion(f)
+                                If f.Visible Then f.Close()
+                            End Sub
+        tm.Start()
+        Try
+            disparar()
+        Finally
+            tm.Stop() : tm.Dispose()
+        End Try
+        Assert.True(hecho)
+    End Sub
+
+    Private Function NuevaSucursalCliente(lat As Double, lng As Double, Optional zonaId As Integer = 0) As cliente_sucursal
+        Dim e As New entidad With {.ApeyNom = "Cliente " & Cod(), .direccion = "Calle 1"}
+        e.Insert(conn, Nothing)
+        Dim c As New cliente With {.ApeyNom = e.ApeyNom, .entidad_id = e.id}
+        c.Insert(conn, Nothing)
+        Dim cs As New cliente_sucursal With {.cliente_id = c.id, .zona_id = zonaId, .nombre = "Casa", .direccion = "Calle " & e.ApeyNom, .punto = New punto(lat, lng)}
+        cs.Insert(conn, Nothing)
+        Return cs
+    End Function
+
+    ''' <summary>A zone whose polygon is a square of side 0.02 around the point.</summary>
+    Private Function NuevaZona(lat As Double, lng As Double) As zona
+        Dim z As New zona With {.codigo = "V" & Cod(), .nombre = "Zona " & Cod()}
+        z.Insert(conn, Nothing)
+        Dim esquinas = {{-1, -1}, {-1, 1}, {1, 1}, {1, -1}}
+        For i = 0 To 3
+            EntidadBase.Ejecutar("INSERT INTO zona_punto (id, zona_id, latitud, longitud) VALUES (@p0, @p1, @p2, @p3)", conn, Nothing, i + 1, z.id, lat + esquinas(i, 0) * 0.01, lng + esquinas(i, 1) * 0.01)
+        Next
+        Return z
+    End Function
+
+    ''' <summary>A pending home-delivery order of branch 1 for the client branch: one line of qty units of a new product, due today.</summary>
+    Private Function NuevaOrden(cs As cliente_sucursal, qty As Decimal) As orden_entrega
+        Dim entidadId = CInt(Campo("SELECT entidad_id FROM cliente WHERE id = @p0", cs.cliente_id))
+        Dim p As New producto With {.descripcion = "Baldosa " & Cod()}
+        p.Insert(conn, Nothing)
+        Dim f As New factura With {.entidad_id = entidadId, .cliente_sucursal_id = cs.id, .sucursal_id = 1, .fecha = Date.Today}
+        f.Insert(conn, Nothing)
+        Dim fl As New factura_linea With {.factura_id = f.id, .producto_id = p.id, .cantidad = qty, .descripcion = p.descripcion}
+        fl.Insert(conn, Nothing)
+        Dim oe As New orden_entrega With {.entidad_id = entidadId, .nro_orden = "0001-" & Cod(), .sucursal_id = 1, .usuario_id = 1, .fechahora = Now, .fecha_entrega = Date.Today}
+        oe.Insert(conn, Nothing)
+        Call New orden_entrega_linea With {.orden_entrega_id = oe.id, .factura_linea_id = fl.id, .producto_id = p.id, .cantidad = qty, .descripcion = p.descripcion,
+                                           .tipo_entrega = "ENTREGA A DOMICILIO", .fecha_entrega = Date.Today}.Insert(conn, Nothing)
+        Return oe
+    End Function
+
+    Private Function NuevoVehiculo() As vehiculo
+        Dim v As New vehiculo With {.chapa = "AB" & Cod().Substring(0, 5), .pertenece = "PROPIO"}
+        v.Insert(conn, Nothing)
+        Return v
+    End Function
+
+    Private Function NuevoChofer() As personal
+        Dim e As New entidad With {.ApeyNom = "Chofer " & Cod()}
+        e.Insert(conn, Nothing)
+        Dim p As New personal With {.id = e.id, .personal_categoria_id = CInt(Campo("SELECT id FROM personal_categoria WHERE nombre = 'CHOFER'"))}
+        p.Insert(conn, Nothing)
+        Return p
+    End Function
+
+    Private Function Pendiente(oe As orden_entrega) As Boolean
+        Return orden_entrega_linea.FillListByPendientes(conn, #1/1/1900#, Date.Today, 1, "ENTREGA A DOMICILIO", Nothing).Exists(Function(l) l.orden_entrega_id = oe.id)
+    End Function
+
+    ''' <summary>Ticks the order's row as a click on its check cell does.</summary>
+    Private Shared Sub Tildar(frm As FrmHojaRutaCeramica, oe As orden_entrega)
+        Dim fila = frm.dgvOE.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, orden_entrega).id = oe.id)
+        frm.dgvOE.CurrentCell = fila.Cells(frm.checkCol.Index)
+        Invocar(frm, "dgvOE_CellClick", frm.dgvOE, New DataGridViewCellEventArgs(frm.checkCol.Index, fila.Index))
+    End Sub
+
+    Private Shared Sub SeleccionarRemito(frm As FrmHojaRutaCeramica, r As remito)
+        Dim fila = frm.dgvRemitos.Rows.Cast(Of DataGridViewRow).First(Function(x) CType(x.DataBoundItem, remito).id = r.id)
+        frm.dgvRemitos.CurrentCell = fila.Cells(0)
+        Invocar(frm, "dgvRemitos_SelectionChanged", frm.dgvRemitos, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>A saved sheet of today made in FrmHojaRutaCeramica from the order given.</summary>
+    Private Function HojaCeramica(oe As orden_entrega, v As vehiculo, ch As personal) As hoja_ruta
+        Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia)
+            frm.Show()
+            frm.cbxVehiculo.SelectedValue = v.id
+            frm.cbxChofer.SelectedValue = ch.id
+            Tildar(frm, oe)
+            Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
+            Assert.Contains(vistos, Function(x) x.Contains("se ha guardado con éxito"))
+            Assert.Equal(DialogResult.OK, frm.DialogResult)
+        End Using
+        Dim hrId = CInt(Campo("SELECT h.hoja_ruta_id FROM hoja_ruta_comprobante h JOIN remito_linea rl ON rl.remito_id = h.remito_id JOIN orden_entrega_retiro_linea r ON r.remito_linea_id = rl.id " &
+                              "JOIN orden_entrega_linea l ON l.id = r.orden_entrega_linea_id WHERE l.orden_entrega_id = @p0", oe.id))
+        Return EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", conn, Nothing, hrId)
+    End Function
+
+    <Fact>
+    Public Sub Alrero_lista_las_hojas_del_rango_y_muestra_visita_y_cliente_en_el_mapa()
+        Dim dia = New Date(2033, 2, 7)
+        Dim cs = NuevaSucursalCliente(-31.3, -64.2)
+        Dim hr = HojaRutaTests.NuevaHoja(dia, "L"c)
+        Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .cliente_sucursal_id = cs.id}
+        hrc.setAdicional("visited_lat", "-31.35") : hrc.setAdicional("visited_lng", "-64.25")
+        hrc.Insert(conn, Nothing)
+        Using frm As New FrmHojaRutaAlrero
+            frm.Show()
+            frm.dtpDesde.Value = dia : frm.dtpHasta.Value = dia
+            frm.btnBuscar.PerformClick()
+            Assert.Equal({hr.nro}, frm.dgvHojasRuta.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, hoja_ruta).nro).ToArray)
+            Assert.Equal(1, frm.dgvComprobantesHoja.RowCount)
+            Assert.Equal(2, frm.myMap.Overlays.Last.Markers.Count)
+            Assert.Contains(frm.myMap.Overlays.Last.Markers, Function(m) m.Position.Lat = -31.35 AndAlso m.Position.Lng = -64.25)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Alrero_establece_la_ubicacion_y_la_zona_del_cliente_desde_la_visita()
+        Dim dia = New Date(2033, 2, 8)
+        Dim z = NuevaZona(-30.5, -63.5)
+        Dim cs = NuevaSucursalCliente(-31.3, -64.2)
+        Dim hr = HojaRutaTests.NuevaHoja(dia)
+        Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .cliente_sucursal_id = cs.id}
+        hrc.setAdicional("visited_lat", "-30.501") : hrc.setAdicional("visited_lng", "-63.502")
+        hrc.Insert(conn, Nothing)
+        Using frm As New FrmHojaRutaAlrero
+            frm.Show()
+            frm.dtpDesde.Value = dia : frm.dtpHasta.Value = dia
+            frm.btnBuscar.PerformClick()
+            frm.dgvComprobantesHoja.CurrentCell = frm.dgvComprobantesHoja.Rows(0).Cells(0)
+            frm.dgvComprobantesHoja.Rows(0).Selected = True
+            Assert.True(frm.btnEstablecerUbicacion.Enabled)
+            Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEstablecerUbicacion.PerformClick())
+            Assert.Contains(vistos, Function(x) x.Contains("Se actualizará a la zona " & z.nombre))
+        End Using
+        Assert.Equal(-30.501, CDbl(Campo("SELECT latitud FROM cliente_sucursal WHERE id = @p0", cs.id)))
+        Assert.Equal(-63.502, CDbl(Campo("SELECT longitud FROM cliente_sucursal WHERE id = @p0", cs.id)))
+        Assert.Equal(z.id, CInt(Campo("SELECT zona_id FROM cliente_sucursal WHERE id = @p0", cs.id)))
+    End Sub
+
+    <Fact>
+    Public Sub Ceramica_arma_y_guarda_la_hoja_con_las_ordenes_tildadas()
+        Dim oe = NuevaOrden(NuevaSucursalCliente(-31.4, -64.1), 5)
+        Dim v = NuevoVehiculo(), ch = NuevoChofer()
+        Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia)
+            frm.Show()
+            Tildar(frm, oe)
+            Dim res = frm.dgvResumen.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, resumen_producto)).Single(Function(r) r.lstOrdenesEntregaIdsAfectadas.Contains(oe.id))
+            Assert.Equal(5D, res.totalSeleccionado)
+            Tildar(frm, oe)
+            Assert.Empty(frm.dgvResumen.Rows.Cast(Of DataGridViewRow).Where(Function(r) CType(r.DataBoundItem, resumen_producto).id = res.id))
+        End Using
+        Dim hr = HojaCeramica(oe, v, ch)
+        Assert.Equal(v.id, hr.vehiculo_id)
+        Assert.Equal(ch.id, hr.chofer_id)
+        Assert.Equal(Date.Today, hr.fechahora.Date)
+        Assert.Equal(5D, CDec(Campo("SELECT SUM(rl.cantidad) FROM hoja_ruta_comprobante h JOIN remito_linea rl ON rl.remito_id = h.remito_id WHERE h.hoja_ruta_id = @p0", hr.id)))
+        Assert.False(Pendiente(oe))
+    End Sub
+
+    <Fact>
+    Public Sub Ceramica_modifica_una_hoja_y_anula_su_remito()
+        Dim oe = NuevaOrden(NuevaSucursalCliente(-31.4, -64.1), 2)
+        Dim v2 = NuevoVehiculo()
+        Dim hr = HojaCeramica(oe, NuevoVehiculo(), NuevoChofer())
+        Dim rem_ = hr.lstHojaRutaComprobante.Single.Remito
+        Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia, hr)
+            frm.Show()
+            Assert.False(frm.dtpFecha.Enabled)
+            Assert.Equal(hr.nro, frm.tbxNroHojaRuta.Text)
+            Assert.Equal(1, frm.dgvRemitos.RowCount)
+            frm.cbxVehiculo.SelectedValue = v2.id
+            SeleccionarRemito(frm, rem_)
+            Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnEliminarRemito.PerformClick())
+            Assert.Contains(vistos, Function(x) x.Contains("se ha anulado con éxito"))
+            Assert.Equal(0, frm.dgvRemitos.RowCount)
+            Assert.True(Pendiente(oe))
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
+        End Using
+        Assert.True(CBool(Campo("SELECT anulado FROM remito WHERE id = @p0", rem_.id)))
+        Assert.Equal(0L, CLng(Campo("SELECT COUNT(*) FROM hoja_ruta_comprobante WHERE remito_id = @p0", rem_.id)))
+        Assert.Equal(v2.id, CInt(Campo("SELECT vehiculo_id FROM hoja_ruta WHERE id = @p0", hr.id)))
+    End Sub
+
+    <Fact>
+    Public Sub Ceramica_agrega_remitos_de_otra_sucursal_y_excluye_uno()
+        Dim suc As New sucursal With {.empresa_id = 1, .nro = 7, .nombre = "Depósito " & Cod(), .direccion = "Ruta 9"}
+        suc.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lst_Sucursal = Nothing
+        Dim cs = NuevaSucursalCliente(-31.45, -64.15)
+        Dim p As New producto With {.descripcion = "Cerámico " & Cod()}
+        p.Insert(conn, Nothing)
+        Dim externos = Enumerable.Range(1, 2).Select(Function(i)
+                                                         Dim r As New remito With {.num_remito = "0007-" & Cod(), .fecha = Date.Today, .tipo = "ENTREGA A DOMICILIO", .sucursal_id = suc.id,
+                                                                                   .entidad_destino_id = CInt(Campo("SELECT entidad_id FROM cliente WHERE id = @p0", cs.cliente_id)), .cliente_sucursal_id = cs.id}
+                                                         r.Insert(conn, Nothing)
+                                                         Call New remito_linea With {.remito_id = r.id, .producto_id = p.id, .descripcion = p.descripcion, .cantidad = i}.Insert(conn, Nothing)
+                                                         Return r
+                                                     End Function).ToList
+        Dim oe = NuevaOrden(cs, 1)
+        Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia)
+            frm.Show()
+            frm.cbxVehiculo.SelectedValue = NuevoVehiculo().id
+            Conducir(Of DlgRemitosParaHojaDeRuta)(Sub() frm.btnRemitosExternos.PerformClick(),
+                                                  Sub(dlg)
+                                                      Dim i = dlg.clbSucursales.Items.IndexOf(suc.v_EmpresaSucursal)
+                                                      Assert.DoesNotContain(ClsVariablesSesion.Instancia.Sucursal.v_EmpresaSucursal, dlg.clbSucursales.Items.Cast(Of String))
+                                                      dlg.clbSucursales.SetItemChecked(i, True)
+                                                      dlg.linklblHoy.GetType.GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg.linklblHoy, {New LinkLabelLinkClickedEventArgs(Nothing)})
+                                                      Assert.Equal(2, dlg.dgvRemitos.RowCount)
+                                                      For Each fila As DataGridViewRow In dlg.dgvRemitos.Rows
+                                                          dlg.dgvRemitos.CurrentCell = fila.Cells(dlg.checkRemitoCol.Index)
+                                                          Invocar(dlg, "dgvRemitos_CellClick", dlg.dgvRemitos, New DataGridViewCellEventArgs(dlg.checkRemitoCol.Index, fila.Index))
+                                                      Next
+                                                      dlg.btnAgregarRemitos.PerformClick()
+                                                  End Sub)
+            Assert.Equal(2, frm.dgvRemitos.RowCount)
+            Assert.Equal(3D, frm.dgvResumen.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, resumen_producto)).Single(Function(r) r.id = p.id).totalSeleccionado)
+            SeleccionarRemito(frm, externos(1))
+            Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnEliminarRemito.PerformClick())
+            Assert.Contains(vistos, Function(x) x.Contains("se ha éxcluido con éxito"))
+            Assert.Equal(1D, frm.dgvResumen.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, resumen_producto)).Single(Function(r) r.id = p.id).totalSeleccionado)
+            Tildar(frm, oe)
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
+        End Using
+        Dim hrId = CInt(Campo("SELECT hoja_ruta_id FROM hoja_ruta_comprobante WHERE remito_id = @p0", externos(0).id))
+        Assert.Equal(0L, CLng(Campo("SELECT COUNT(*) FROM hoja_ruta_comprobante WHERE remito_id = @p0", externos(1).id)))
+        Assert.Equal(2L, CLng(Campo("SELECT COUNT(*) FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hrId)))
+    End Sub
+
+    <Fact>
+    Public Sub Ceramica_muestra_en_el_mapa_las_sucursales_de_los_clientes()
+        Dim cs = NuevaSucursalCliente(-31.42, -64.12)
+        NuevaOrden(cs, 1)
+        Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia)
+            frm.Show()
+            Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnVerMapa.PerformClick())
+            Assert.Contains(vistos, Function(x) x.StartsWith("Sucursales del Cliente:"))
+            Dim cls = frm.GetType.GetField("Cls", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
+            Assert.Contains(CType(cls.lst_ClienteSucursal, List(Of cliente_sucursal)), Function(x) x.id = cs.id)
+        End Using
+    End Sub
+
+End Class
