@@ -435,7 +435,7 @@ Public Class FrmHojaRutaCeramica
 
     Private Sub btnEliminarRemito_Click(sender As System.Object, e As System.EventArgs) Handles btnEliminarRemito.Click
         Dim ok As Boolean = False
-        Dim ex As New Exception
+        Dim ex As Exception = Nothing
         'Antes de eliminar el remito, guardar el id de ordenes de entrega involucrados
         'para poder actualizar la grilla de ordenes de entrega
 
@@ -471,7 +471,7 @@ Public Class FrmHojaRutaCeramica
             End If
             If ok Then
                 MessageBox.Show("El Remito Nro.: " & Cls.Remito.num_remito & " se ha anulado con éxito.", "Éxito", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Else
+            ElseIf ex IsNot Nothing Then
                 MessageBox.Show("Error al intentar anular el remito." & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Else
@@ -499,7 +499,7 @@ Public Class FrmHojaRutaCeramica
                 Cls.lstRemitosExternos.Remove(Cls.Remito)
                 Me.bgsRemitos.ResetBindings(False)
                 Me.bgsResumen.ResetBindings(False)
-            Else
+            ElseIf ex IsNot Nothing Then
                 MessageBox.Show("Error al intentar excluir el remito." & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End If
@@ -683,7 +683,7 @@ Public Class FrmHojaRutaCeramica
     Private Sub cmsRemitos_Opening(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles cmsRemitos.Opening
         ' The menu does not open without a current note, and its text shows whether the note will
         ' be voided or excluded.
-        If Cls.Remito Is Nothing Then
+        If dgvRemitos.CurrentRow Is Nothing Then
             e.Cancel = True
             Return
         End If

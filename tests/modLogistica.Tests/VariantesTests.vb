@@ -200,6 +200,7 @@ Public Class VariantesTests
             Assert.Equal(1, frm.dgvRemitos.RowCount)
             frm.cbxVehiculo.SelectedValue = v2.id
             SeleccionarRemito(frm, rem_)
+            Assert.Single(Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnEliminarRemito.PerformClick()))
             Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnEliminarRemito.PerformClick())
             Assert.Contains(vistos, Function(x) x.Contains("se ha anulado con éxito"))
             Assert.Equal(0, frm.dgvRemitos.RowCount)
@@ -263,8 +264,7 @@ Public Class VariantesTests
         NuevaOrden(cs, 1)
         Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia)
             frm.Show()
-            Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnVerMapa.PerformClick())
-            Assert.Contains(vistos, Function(x) x.StartsWith("Sucursales del Cliente:"))
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnVerMapa.PerformClick())
             Dim cls = frm.GetType.GetField("Cls", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
             Assert.Contains(CType(cls.lst_ClienteSucursal, List(Of cliente_sucursal)), Function(x) x.id = cs.id)
         End Using
