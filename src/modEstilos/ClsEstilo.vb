@@ -38,7 +38,6 @@ Public Class ClsEstilo
             dgv.ColumnHeadersDefaultCellStyle.BackColor = ColorEncabezado
             dgv.ColumnHeadersDefaultCellStyle.ForeColor = Color.White
             dgv.AlternatingRowsDefaultCellStyle.BackColor = ColorAlternado
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then EnlazarColumnas(dgv)
         End If
         For Each h As Control In c.Controls
             AplicarEstilo(h, False, sesion)
