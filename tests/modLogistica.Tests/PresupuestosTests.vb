@@ -230,6 +230,49 @@ Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub Administrar_presupuestos_de_equipos_busca_imprime_muestra_historial_exporta_y_abre_uno_nuevo()
+        Dim cli = Nuevo(Of cliente)(Sub(x) x.ApeyNom = "Cliente " & Codigo())
+        Dim c As New ClsPresupuesto
+        c.Presupuesto.Cliente = cli
+        c.Presupuesto.Equipo = NuevoEquipo(cli)
+        c.AgregarLinea(NuevoTrabajo(120), Nothing, 1)
+        c.AgregarLinea(NuevoTrabajo(80), Nothing, 2)
+        c.IniciarTrn()
+        c.PersistirPresupuestoEquipo()
+        c.gettrn.Commit()
+        Dim p = c.Presupuesto
+        Dim sit = caracteristica.getCaracteristica("PRESUPUESTO.SITUACION", "LLAMAR " & Codigo(), True, False)
+        Nuevo(Of presupuesto_caracteristica)(Sub(x)
+                                                 x.presupuesto_id = p.id
+                                                 x.caracteristica_id = sit.id
+                                                 x.inicio = Now
+                                                 x.observacion_inicio = "llamar el lunes"
+                                             End Sub)
+        Dim frm = CType(Inicio.Abrir("FrmAdmPresupuestosEquipos"), FrmAdmPresupuestosEquipos)
+        frm.Show()
+        frm.btnBuscar.PerformClick()
+        Seleccionar(frm.dgvPresupuestos, p)
+
+        frm.btnReimprimirPresupuesto.PerformClick()
+        Dim rpt = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Assert.Equal(2, CType(rpt.ReportViewer1.Report.DataSource, DataTable).Rows.Count)
+        Assert.Equal(200D, CType(rpt.ReportViewer1.Report.DataSource, DataTable).Rows.Cast(Of DataRow).Sum(Function(r) CDec(r("Subtotal"))))
+        rpt.Close()
+
+        Seleccionar(frm.dgvPresupuestos, p)
+        frm.btnPresupuestoDialogos.PerformClick()
+        Dim dlg = Application.OpenForms.OfType(Of modComunicacion.FrmDialogos).Single
+        Dim hist = dlg.Controls.OfType(Of RichTextBox).Single.Text
+        Assert.True(hist.Contains("llamar el lunes"), hist)
+        dlg.Close()
+
+        frm.btnExportarExcel.PerformClick()
+        Dim vistos = Aceptar(Sub() frm.btnPresupNuevo.PerformClick(), DialogResult.Cancel)
+        Assert.Contains(vistos, Function(x) x.StartsWith("Presupuesto"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Equipo_de_varios_clientes_toma_el_elegido_y_su_unica_sucursal()
         Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "A Cliente " & Codigo())
         Dim otro = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "B Cliente " & Codigo())
