@@ -283,6 +283,7 @@ Public Class ClsTramite
                 .sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id
                 .usuario_id = ClsVariablesSesion.Instancia.Usuario.id
                 .entidad_id = Me.TramiteLinea.Tramite.cliente_beneficiario_id
+                .lstPresupuestoLinea = New List(Of presupuesto_linea)
                 ' Built from the branch number and the value of ReturnLastNro, joined by a hyphen.
                 .nro_presupuesto = FuncUtiles.CerosAIzq(ClsVariablesSesion.Instancia.Sucursal.nro, 4, "0", True) + "-" + FuncUtiles.CerosAIzq(.ReturnLastNro, 8, "0", True)
             End With
@@ -324,6 +325,7 @@ Public Class ClsTramite
             ' id.
             For Each linp As presupuesto_linea In PresConf.lstPresupuestoLinea
                 linp.presupuesto_id = PresConf.id
+                linp.id = 0
                 linp.Insert(getConn, gettrn)
             Next
 

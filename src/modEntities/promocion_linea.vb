@@ -29,6 +29,10 @@ Public Class promocion_linea
                                             ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn, tipoPromocion, "%" & texto & "%")
     End Function
 
+    Public Shared Function ExistePromocionLineaId(id As Integer) As Boolean
+        Return CInt(Escalar("SELECT COUNT(*) FROM promocion_linea WHERE id = @p0", ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.getTrn, id)) > 0
+    End Function
+
     Public ReadOnly Property vDescripcionLarga As String
         Get
             Dim valor = If(tipo.ToUpper = "PORCENTAJE", descuento.ToString("0.##") & "%", descuento.ToString("c"))

@@ -216,7 +216,7 @@ CREATE TABLE presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, nro_presupuesto VAR
   forma_pago_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, adicionales TEXT, KEY (fechahora), KEY (entidad_id));
 CREATE TABLE presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL DEFAULT 0, cantidad DECIMAL(18,4) NOT NULL DEFAULT 0,
   precio DECIMAL(18,4) NOT NULL DEFAULT 0, descuento DECIMAL(18,4) NOT NULL DEFAULT 0, descripcion VARCHAR(250) NOT NULL DEFAULT '', trabajo_precio_id INT NOT NULL DEFAULT 0,
-  producto_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, adicionales TEXT, KEY (presupuesto_id));
+  producto_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, moneda_id INT NOT NULL DEFAULT 1, adicionales TEXT, KEY (presupuesto_id));
 CREATE TABLE presupuesto_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL DEFAULT 0, caracteristica_id INT NOT NULL DEFAULT 0,
   inicio DATETIME NOT NULL DEFAULT '1900-01-01 00:00:00', fin VARCHAR(19) NOT NULL DEFAULT '1900-01-01 00:00:00', observacion_inicio TEXT, observacion_fin TEXT,
   usuario_inicio_id INT NOT NULL DEFAULT 0, usuario_fin_id INT NOT NULL DEFAULT 0, KEY (presupuesto_id));
@@ -224,11 +224,18 @@ CREATE TABLE promocion (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(1
   aplicable VARCHAR(100) NOT NULL DEFAULT '');
 CREATE TABLE promocion_linea (id INT AUTO_INCREMENT PRIMARY KEY, promocion_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(150) NOT NULL DEFAULT '',
   tipo VARCHAR(30) NOT NULL DEFAULT 'PORCENTAJE', descuento DECIMAL(18,4) NOT NULL DEFAULT 0);
-CREATE TABLE tramite (id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0);
-CREATE TABLE tramite_linea (id INT AUTO_INCREMENT PRIMARY KEY, tramite_id INT NOT NULL DEFAULT 0, presupuesto_id INT NOT NULL DEFAULT 0, KEY (presupuesto_id));
+CREATE TABLE tramite (id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0, numero VARCHAR(50) NOT NULL DEFAULT '', fechahora DATETIME NOT NULL DEFAULT '1900-01-01',
+  cliente_beneficiario_id INT NOT NULL DEFAULT 0, tipo_tramite VARCHAR(100) NULL, observaciones TEXT, estado VARCHAR(30) NOT NULL DEFAULT 'SIN FACTURAR',
+  anulado DATETIME NOT NULL DEFAULT '1900-01-01', usuario_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, KEY (fechahora));
+CREATE TABLE tramite_linea (id INT AUTO_INCREMENT PRIMARY KEY, tramite_id INT NOT NULL DEFAULT 0, presupuesto_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
+  observacion TEXT, fechahora DATETIME NOT NULL DEFAULT '1900-01-01', KEY (presupuesto_id), KEY (tramite_id));
 CREATE TABLE vehiculo_estado_presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, vehiculo_estado_id INT NOT NULL DEFAULT 0, presupuesto_id INT NOT NULL DEFAULT 0, KEY (presupuesto_id));
 
 -- == tramites y mapas ==
+CREATE TABLE tipo_tramite (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL DEFAULT '');
+CREATE TABLE motivo (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(150) NOT NULL DEFAULT '', motivo_padre_id INT NOT NULL DEFAULT 0, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE log_acceso (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, fechahora DATETIME NOT NULL DEFAULT '1900-01-01',
+  tipo VARCHAR(50) NOT NULL DEFAULT '', formulario VARCHAR(100) NOT NULL DEFAULT '', parametro VARCHAR(200) NOT NULL DEFAULT '');
 
 -- == comunicaciones ==
 CREATE TABLE telefono (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, cod_area VARCHAR(10) NOT NULL DEFAULT '', numero VARCHAR(30) NOT NULL DEFAULT '',
@@ -246,6 +253,8 @@ INSERT INTO sucursal (id, empresa_id, entidad_id, nro, nombre, direccion, locali
 INSERT INTO usuario (id, nombre, apellido, login, activo, superusuario, sucursal_id, roles) VALUES (1, 'Admin', 'Sistema', 'admin', 1, 1, 1, 'ADMINISTRADOR');
 INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'LOGISTICA'), (1, 'FrmFrecuenciaVisita');
 INSERT INTO moneda (id, nombre, simbolo) VALUES (1, 'Pesos', '$');
+-- The mark a quote linked to a procedure carries until the client confirms it.
+INSERT INTO caracteristica (tipo, descripcion) VALUES ('PRESUPUESTO.TRAMITE', 'PENDIENTE DE CONFIRMACIÓN');
 INSERT INTO carrito_estado_tipo (id, nombre, efecto) VALUES (1, 'Pagado', 'PAGADO'), (2, 'Facturado', 'FACTURADO'), (3, 'Sin Stock', 'SIN STOCK');
 -- Mail templates the route-sheet and order mails use (no screen of this module writes them).
 INSERT INTO salutacion_categoria (id, descripcion, adicionales) VALUES (1, 'MAIL PEDIDO EN CAMINO', '{"TIPO":"PEDIDO EN CAMINO"}'), (2, 'MAIL ORDEN DE TRABAJO', '{"TIPO":"ORDEN DE TRABAJO"}');

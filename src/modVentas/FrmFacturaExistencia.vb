@@ -31,6 +31,19 @@ Public Class FrmFacturaExistencia
         Armar(If(duplicado, "Nuevo presupuesto (copia de " & presupuesto.nro_presupuesto & ")", "Modificar presupuesto " & presupuesto.nro_presupuesto))
     End Sub
 
+    ''' <summary>The notice of the quote just saved, left open for the caller to close.</summary>
+    Public frmMje As Object
+
+    ''' <summary>A new quote (tipo "PRESUPUESTO") for the client, its remark the comment; its lines are typed in the grid.</summary>
+    Public Sub New(tipo As String, mostrarPrecios As Boolean, a As Boolean, cliente As cliente, b As Boolean, c As Object, comentario As String, unicaVuelta As Boolean)
+        Me.tipo = tipo
+        Me.mostrarImportes = mostrarPrecios
+        Cls.Presupuesto = New presupuesto With {.Cliente = cliente, .observaciones = comentario}
+        Armar("Nuevo presupuesto")
+        dgvLineas.AllowUserToAddRows = True
+        dgvLineas.DataSource = New BindingSource With {.DataSource = Cls.Presupuesto.lstPresupuestoLinea}
+    End Sub
+
     ''' <summary>Invoice the quote (tipo "FACTURA"): an official invoice, or a test one.</summary>
     Public Sub New(presupuesto As presupuesto, esOficial As Boolean, tipo As String, otro As Object)
         Me.esOficial = esOficial
@@ -98,6 +111,7 @@ Public Class FrmFacturaExistencia
             Else
                 Cls.PersistirPresupuesto()
                 Tag = Cls.Presupuesto
+                frmMje = New Form With {.Text = "Presupuesto Nro.: " & Cls.Presupuesto.nro_presupuesto, .Size = New Size(300, 80), .ShowInTaskbar = False}
             End If
             Cls.gettrn.Commit()
         Catch ex As Exception
