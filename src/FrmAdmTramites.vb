@@ -1,6 +1,5 @@
 Imports modEntities
 Imports modEntities.ClsEnumerados
-Imports modEntities.ClsVariablesSesion
 Imports modEntities.ClsMain
 Imports System.ComponentModel
 Imports modPermisos
@@ -620,8 +619,8 @@ Public Class FrmAdmTramites
 
 
     Private Sub dgvTramiteLineas_SelectionChanged(sender As Object, e As EventArgs) Handles dgvTramiteLineas.SelectionChanged
-        ' Count is used as a Boolean. When rows exist, CurrentRow is assumed to be set.
-        If dgvTramiteLineas.Rows.Count Then
+        ' Count is used as a Boolean. While the grid is rebound there can be rows and no CurrentRow yet.
+        If dgvTramiteLineas.Rows.Count AndAlso dgvTramiteLineas.CurrentRow IsNot Nothing Then
 
             Cls.TramiteLinea = DirectCast(dgvTramiteLineas.CurrentRow.DataBoundItem, tramite_linea)
         Else

@@ -66,6 +66,7 @@ Public Class FrmTramite
                 lblFecha.Text = .fechahora.ToShortDateString
                 txtNroTramite.Text = .numero
                 txtNroTramite.Enabled = False
+                cbxTipo.SelectedItem = .tipo_tramite
             Else
                 lblFecha.Text = ClsMain.FechaHoy
             End If

@@ -23,13 +23,20 @@ Public Module Inicio
                                        Call New ClsControlarEstCarrito().controlar()
                                        Return Nothing
                                    End Function},
-        {"FrmAdmPresupuestosVehiculos", Function() New FrmAdmPresupuestosVehiculosInicio}, {"FrmAdmPresupuestosEquipos", Function() New FrmAdmPresupuestosEquiposInicio}}
+        {"FrmAdmPresupuestosVehiculos", Function() New FrmAdmPresupuestosVehiculosInicio}, {"FrmAdmPresupuestosEquipos", Function() New FrmAdmPresupuestosEquiposInicio},
+        {"FrmAdmTramites", AddressOf TramitesCliente}}
 
     ''' <summary>FrmFrecuenciaVisita in branch mode, for the branch picked with DlgClienteSucursal (Nothing when none is picked).</summary>
     Private Function FrecuenciaVisitaSucursal() As Form
         Dim dlg As New DlgClienteSucursal
         If dlg.ShowDialog() <> DialogResult.OK OrElse dlg.Tag Is Nothing Then Return Nothing
         Return New FrmFrecuenciaVisita With {.listaClienteSucursal = New List(Of cliente_sucursal) From {CType(dlg.Tag, cliente_sucursal)}}
+    End Function
+
+    ''' <summary>The procedures of the client picked first (client mode), or all of them when none is picked.</summary>
+    Private Function TramitesCliente() As Form
+        Dim dlg As New modEntidad.DlgCliente
+        Return If(dlg.ShowDialog = DialogResult.OK, New FrmAdmTramites(CType(dlg.Tag, cliente), False), New FrmAdmTramites())
     End Function
 
     Public Function Main(args As String()) As Integer

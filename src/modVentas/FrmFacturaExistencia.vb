@@ -40,8 +40,14 @@ Public Class FrmFacturaExistencia
         Me.mostrarImportes = mostrarPrecios
         Cls.Presupuesto = New presupuesto With {.Cliente = cliente, .observaciones = comentario}
         Armar("Nuevo presupuesto")
-        dgvLineas.AllowUserToAddRows = True
         dgvLineas.DataSource = New BindingSource With {.DataSource = Cls.Presupuesto.lstPresupuestoLinea}
+        btnAgregarLinea.Parent = btnAceptar.Parent
+    End Sub
+
+    Friend WithEvents btnAgregarLinea As New Button With {.Text = "Agregar línea", .Dock = DockStyle.Right, .Width = 100}
+
+    Private Sub btnAgregarLinea_Click(sender As Object, e As EventArgs) Handles btnAgregarLinea.Click
+        CType(dgvLineas.DataSource, BindingSource).Add(New presupuesto_linea With {.cantidad = 1})
     End Sub
 
     ''' <summary>Invoice the quote (tipo "FACTURA"): an official invoice, or a test one.</summary>
