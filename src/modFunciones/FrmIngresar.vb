@@ -39,7 +39,8 @@ Public Class FrmIngresar
         cbxValor.ValueMember = valueMember
         cbxValor.DataSource = lista.Cast(Of Object).ToList
         Controls.Add(cbxValor)
-        If Not String.IsNullOrEmpty(seleccionado) Then AddHandler Load, Sub() cbxValor.SelectedValue = seleccionado
+        ' The item is found by the text of its value, as callers hand ids over as strings.
+        If Not String.IsNullOrEmpty(seleccionado) Then AddHandler Load, Sub() cbxValor.SelectedIndex = CType(cbxValor.DataSource, List(Of Object)).FindIndex(Function(x) CStr(CallByName(x, valueMember, CallType.Get)) = seleccionado)
     End Sub
 
     Private Sub Armar(mensaje As String, etiqueta As String)

@@ -339,4 +339,23 @@ Public Class TramitesTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub OT_desde_el_presupuesto_del_beneficiario_confirmado_el_del_cliente()
+        Dim cli = NuevoCliente(), ben = NuevoCliente()
+        Dim t = NuevoTramite(cli, ben)
+        Dim pc = Vincular(t, cli, 1000)
+        EntidadBase.Ejecutar("UPDATE presupuesto_caracteristica SET fin = '2020-01-01 00:00:00' WHERE presupuesto_id = @p0", conn, Nothing, pc.id)
+        Dim pb = Vincular(t, ben, 0)
+        Dim tp As New trabajo_precio With {.nro_trabajo = Codigo(), .descripcion = "Alineación", .precio_vta = 400}
+        tp.Insert(conn, Nothing)
+        Call New presupuesto_linea With {.presupuesto_id = pb.id, .cantidad = 1, .precio = 400, .trabajo_precio_id = tp.id, .descripcion = "Alineación"}.Insert(conn, Nothing)
+        Dim frm = Abrir(t)
+        ElegirLinea(frm, pb.id)
+        Atender(Sub() frm.btnCargarOTBeneficiario.PerformClick())
+        Dim ord = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, ben.id)
+        Assert.Equal(1, ord.sucursal_id)
+        Assert.NotEqual("", presupuesto.FillById(pb.id, conn).vOrdenesTrabajoNro)
+        frm.Close()
+    End Sub
+
 End Class
