@@ -356,6 +356,9 @@ Public Class TramitesTests
         Assert.Equal(1, ord.sucursal_id)
         Assert.NotEqual("", presupuesto.FillById(pb.id, conn).vOrdenesTrabajoNro)
         frm.Close()
+        For Each r In Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList
+            r.Close()
+        Next
     End Sub
 
 End Class
