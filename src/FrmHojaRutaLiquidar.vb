@@ -164,8 +164,8 @@ Public Class FrmHojaRutaLiquidar
         totalEnCtaCte = Cls.HojaDeRuta.v_TotalEnCtaCte
 
         ' A settled sheet takes the correction from the stored credit notes of invoices already on
-        ' account, negated. An unsettled sheet sums, over invoices marked No Paga, the subtotals
-        ' of lines that carry a credit note (factura_linea_id > 0).
+        ' account, negated. An unsettled sheet sums, over invoices marked No Paga, the amounts
+        ' credited on lines that carry a credit note (factura_linea_id > 0).
         If Cls.HojaDeRuta.v_liquidada Then
             diferenciaEnCtaCte = Cls.HojaDeRuta.lstHojaRutaComprobante.Where(Function(h) h.v_EnCtaCte).Select(Function(h) h.Nota_Credito.v_TotalFactura).Sum
             diferenciaEnCtaCte *= -1
@@ -174,7 +174,7 @@ Public Class FrmHojaRutaLiquidar
             ' stays 0.
             If Cls.HojaDeRuta.lstHojaRutaComprobante.Where(Function(h) h.v_ACtaCte).Select(Function(h) h.v_TotalComprobante).Sum > 0 Then
                 For Each fact As factura In Cls.HojaDeRuta.lstHojaRutaComprobante.Where(Function(h) h.v_ACtaCte).Select(Function(h) h.Factura).ToList
-                    diferenciaEnCtaCte = diferenciaEnCtaCte + (fact.lst_FacturaLinea.Where(Function(fl) fl.CredDeb.factura_linea_id > 0).Select(Function(fl) fl.v_Subtotal).Sum)
+                    diferenciaEnCtaCte = diferenciaEnCtaCte + (fact.lst_FacturaLinea.Where(Function(fl) fl.CredDeb.factura_linea_id > 0).Select(Function(fl) -fl.CredDeb.Cred_Deb_Linea.v_SubtotalReal).Sum)
                 Next
             End If
         End If
@@ -227,13 +227,13 @@ Public Class FrmHojaRutaLiquidar
             End If
 
             ' Marking No Paga sets this invoice's receipt line to 0. Clearing the mark sets it
-            ' back to the invoice total plus the credit lines' PrecioPeso. Example: 1000 + (-150)
+            ' back to the invoice total plus the credit lines' subtotals. Example: 1000 + (-150)
             ' = 850. A receipt line with this factura_id must exist, or Find returns Nothing.
             If Cls.HojaRutaComprobante.v_ACtaCte Then
                 Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id).importe = 0
 
             Else
-                Dim diferencia As Decimal = Cls.HojaRutaComprobante.Factura.lst_FacturaLinea.Where(Function(fl) fl.CredDeb.factura_linea_id > 0).Select(Function(fl) fl.CredDeb.Cred_Deb_Linea.PrecioPeso).Sum
+                Dim diferencia As Decimal = Cls.HojaRutaComprobante.Factura.lst_FacturaLinea.Where(Function(fl) fl.CredDeb.factura_linea_id > 0).Select(Function(fl) fl.CredDeb.Cred_Deb_Linea.v_SubtotalReal).Sum
                 Dim precioRecibo As Decimal = 0
                 precioRecibo = Cls.HojaRutaComprobante.Factura.v_TotalFactura + diferencia
                 Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id).importe = precioRecibo

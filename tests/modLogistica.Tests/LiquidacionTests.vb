@@ -149,11 +149,19 @@ Public Class LiquidacionTests
         Dim hr = HojaConFactura()
         Dim frm As New FrmHojaRutaLiquidar(hr, ClsVariablesSesion.Instancia)
         frm.Show()
+        ' Two of the three units come back; the rest goes on account: nothing to hand in.
+        ArrastrarLineaANotaCredito(frm, 2)
         CType(frm.dgvComprobantes.Rows(0).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = True
         Dim clic = frm.GetType.GetMethod("dgvComprobante_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
         Assert.Equal(0D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
         Assert.Equal((0D).ToString("c"), frm.lblTotalRendir.Text.Trim)
+        ' Paying after all brings the receipt back to what is left after the credit.
+        CType(frm.dgvComprobantes.Rows(0).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = False
+        clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
+        Assert.Equal(100D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+        CType(frm.dgvComprobantes.Rows(0).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = True
+        clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
         Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
         Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
         Assert.Equal(0D, Escalar("SELECT COUNT(*) FROM recibo_linea WHERE factura_id = @p0", hr.lstHojaRutaComprobante.First.factura_id))
