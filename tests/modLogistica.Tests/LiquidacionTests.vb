@@ -253,7 +253,11 @@ Public Class LiquidacionTests
                                             abiertos.Add(f.tbpDescarga.Controls.OfType(Of FrmDescargarHojaRuta).Count & " " & f.lblSucNro.Text & f.txtNumero.Text)
                                             f.Close()
                                         End Sub, Sub() adm.btnDescargarHR.PerformClick())
+        Dim espera = 0
         Aceptando(Of FrmHojaRutaLiquidar)(Sub(f)
+                                              ' The dialog may show before its Load has bound the grid.
+                                              espera += 1
+                                              If f.dgvComprobantes.RowCount = 0 AndAlso espera < 40 Then Exit Sub
                                               abiertos.Add(f.dgvComprobantes.RowCount & " " & f.btnAceptar.Text)
                                               f.Close()
                                           End Sub, Sub() adm.btnLiquidarHR.PerformClick())
