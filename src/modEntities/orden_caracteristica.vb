@@ -9,8 +9,23 @@ Public Class orden_caracteristica
     Public Property caracteristica_id As Integer
     Public Property inicio As DateTime = #1/1/1900#
     Public Property fin As DateTime = #1/1/1900#
-    Public Property observacion_inicio As String = ""
-    Public Property observacion_fin As String = ""
+    Private _observacion_inicio As String = "", _observacion_fin As String = ""
+    Public Property observacion_inicio As String
+        Get
+            Return _observacion_inicio
+        End Get
+        Set(value As String)
+            _observacion_inicio = If(value, "")
+        End Set
+    End Property
+    Public Property observacion_fin As String
+        Get
+            Return _observacion_fin
+        End Get
+        Set(value As String)
+            _observacion_fin = If(value, "")
+        End Set
+    End Property
     Public Property usuario_inicio_id As Integer
     Public Property usuario_fin_id As Integer
 

@@ -384,7 +384,7 @@ Public Class ClsServicios
         Dim frm As New FrmIngresar(car.descripcion, titulo, "", "V"c, 0, False)
         If frm.ShowDialog <> DialogResult.OK Then Return False
         OrdenCaracteristica = New orden_caracteristica With {.orden_id = Orden.id, .caracteristica_id = car.id, .inicio = FechaHora,
-                                                             .usuario_inicio_id = ClsVariablesSesion.Instancia.Usuario.id, .observacion_inicio = CStr(frm.Tag), .EstadoFila = "I"}
+                                                             .usuario_inicio_id = ClsVariablesSesion.Instancia.Usuario.id, .observacion_inicio = If(CStr(frm.Tag), ""), .EstadoFila = "I"}
         Orden.lst_OrdenCaracteristica.Add(OrdenCaracteristica)
         If persistir Then Return Guardar(Sub() OrdenCaracteristica.Insert(getConn, gettrn))
         Return True
@@ -396,7 +396,7 @@ Public Class ClsServicios
         If frm.ShowDialog <> DialogResult.OK Then Return False
         oc.fin = FechaHora
         oc.usuario_fin_id = ClsVariablesSesion.Instancia.Usuario.id
-        oc.observacion_fin = CStr(frm.Tag)
+        oc.observacion_fin = If(CStr(frm.Tag), "")
         oc.EstadoFila = "U"
         If persistir Then Return Guardar(Sub() oc.Update(getConn, gettrn))
         Return True

@@ -195,5 +195,87 @@ Public Class OrdenesTests
             r.Close()
         Next
     End Sub
+    ''' <summary>The order taken to the state given (state lines written as the screen writes them; jobs done by user 1).</summary>
+    Private Function OrdenEn(estado As String) As orden
+        Dim o = NuevaOrden()
+        EntidadBase.Ejecutar("UPDATE orden_trabajo SET usuario_id = 1 WHERE orden_id = @p0", conn, Nothing, o.id)
+        Dim cls As New ClsServicios
+        cls.Orden = o
+        For Each e In {"EN CURSO", "FINALIZADA", "SUPERVISADA"}.Take(Array.IndexOf({"INGRESADA", "EN CURSO", "FINALIZADA", "SUPERVISADA"}, estado))
+            cls.PersistirLineaOrden(e)
+        Next
+        Return o
+    End Function
+
+    Private Sub ElegirLinea(frm As FrmAdmOrdenesTrabajoVenta)
+        frm.dgvOTrabLinea.CurrentCell = frm.dgvOTrabLinea.Rows(0).Cells(frm.colCodigo.Index)
+    End Sub
+
+    <Fact>
+    Public Sub Quitar_mecanico_deja_el_trabajo_sin_responsable()
+        Dim o = OrdenEn("EN CURSO")
+        Dim frm = Pantalla(o)
+        ElegirLinea(frm)
+        Dialogos.Responder(DialogResult.Yes, Sub() frm.btnQuitarMecanico.PerformClick())
+        Assert.Equal(0, CInt(EntidadBase.Escalar("SELECT usuario_id FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Advertencia_se_agrega_y_se_finaliza()
+        Dim c As New caracteristica With {.tipo = "ADVERTENCIA ORDEN", .descripcion = "Falta repuesto " & Guid.NewGuid.ToString("N").Substring(0, 4)}
+        c.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        Dim o = OrdenEn("EN CURSO")
+        Dim frm = Pantalla(o)
+        ConModal(Of modEntidad.FrmCaracteristica)(Sub(f)
+                                                      f.clbCaracteristicas.SetItemChecked(f.clbCaracteristicas.Items.IndexOf(f.clbCaracteristicas.Items.Cast(Of caracteristica).First(Function(x) x.id = c.id)), True)
+                                                      f.btnAceptar.PerformClick()
+                                                  End Sub, DialogResult.OK, Sub() frm.btnOrdNuevaAdvertencia.PerformClick())
+        Dim oc = EntidadBase.FillOne(Of orden_caracteristica)("SELECT * FROM orden_caracteristica WHERE orden_id = @p0 AND caracteristica_id = @p1", conn, Nothing, o.id, c.id)
+        Assert.Equal(dbCOLUMNS.FechaVacia, oc.fin)
+        frm = Pantalla(o)
+        Dim llamar = Function(n As String) GetType(FrmAdmOrdenesTrabajo).GetMethod(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        llamar("btnOrdAdvertencia_DropDownOpening").Invoke(frm, {frm.btnOrdAdvertencia, EventArgs.Empty})
+        Dim item = frm.btnOrdAdvertencia.DropDownItems.Cast(Of ToolStripItem).Last
+        Dialogos.Responder(DialogResult.OK, Sub() item.PerformClick())
+        Assert.NotEqual(dbCOLUMNS.FechaVacia, CDate(EntidadBase.Escalar("SELECT fin FROM orden_caracteristica WHERE id = @p0", conn, Nothing, oc.id)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Facturar_orden_supervisada_genera_la_factura_de_sus_trabajos()
+        Dim o = OrdenEn("SUPERVISADA")
+        Dim frm = Pantalla(o)
+        Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnOrdFactura.PerformClick())
+        Assert.True(CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM factura_linea WHERE orden_id = @p0", conn, Nothing, o.id)) > 0, String.Join(" / ", vistos))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Imprimir_muestra_las_lineas_de_la_orden_y_el_historial_sus_estados()
+        Dim o = OrdenEn("EN CURSO")
+        Dim frm = Pantalla(o)
+        frm.btnImprimirOrden.PerformClick()
+        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Assert.Equal(o.nro_orden, CType(rep.ReportViewer1.Report.DataSource, DataTable).Rows(0)("nro_orden"))
+        CerrarReportes()
+        frm.btnOrdDialogos.PerformClick()
+        Dim dlg = Application.OpenForms.OfType(Of modComunicacion.FrmDialogos).Last
+        Assert.Contains("EN CURSO", dlg.rtbDialogos.Text)
+        dlg.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_desde_la_orden_copia_sus_lineas()
+        Dim o = OrdenEn("EN CURSO")
+        Dim frm = Pantalla(o)
+        ConModal(Of modVentas.FrmFacturaExistencia)(Sub(f) f.btnAceptar.PerformClick(), DialogResult.OK, Sub() frm.btnGenerarPresupuesto.PerformClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE observaciones = @p0", conn, Nothing, "Generado desde OT " & o.nro_orden)
+        Assert.NotNull(p)
+        Assert.Equal(1, p.lstPresupuestoLinea.Count)
+        frm.Close()
+    End Sub
 
 End Class
