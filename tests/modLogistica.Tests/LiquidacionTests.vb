@@ -33,7 +33,8 @@ Public Class LiquidacionTests
         f.Insert(c, Nothing)
         Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .descripcion = prod.descripcion, .cantidad = 3, .precio = 100}.Insert(c, Nothing)
         Call New pago With {.factura_id = f.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "CTA CTE").id, .importe = 300}.Insert(c, Nothing)
-        Dim hr = HojaRutaTests.NuevaHoja(Date.Today, "D"c)
+        ' A day no other test's sheets use, so these sheets stay out of their lists.
+        Dim hr = HojaRutaTests.NuevaHoja(Date.Today.AddDays(-3), "D"c)
         Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = f.id}
         hrc.Insert(c, Nothing)
         Return EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", c, Nothing, hr.id)
@@ -246,6 +247,7 @@ Public Class LiquidacionTests
         Dim hr = HojaConFactura()
         Dim adm = CType(Inicio.Abrir("FrmAdmHojaDeRuta"), FrmAdmHojaDeRuta)
         adm.Show()
+        adm.dtpDesdeHoja.Value = Date.Today.AddDays(-3)
         adm.GetType.GetMethod("lklDespachadas_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(adm, {Nothing, Nothing})
         adm.dgvHojaRuta.CurrentCell = adm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
         Dim abiertos As New List(Of String)
