@@ -52,6 +52,18 @@ Partial Public Class ClsLogistica
         End Set
     End Property
 
+    ''' <summary>The route planner: the delivery note of the current row.</summary>
+    Private _Remito As remito
+    Public Property Remito As remito
+        Get
+            If _Remito Is Nothing Then _Remito = New remito
+            Return _Remito
+        End Get
+        Set(value As remito)
+            _Remito = value
+        End Set
+    End Property
+
     ''' <summary>Settlement: the credit note being saved, the invoice and credit link being edited, and the invoice lines dragged to the credit note.</summary>
     Private _FacturaNC As factura, _Factura As factura, _CredDebito As cred_deb, _lstFacturaLineaANotaCredito As List(Of factura_linea)
     Public Property FacturaNC As factura

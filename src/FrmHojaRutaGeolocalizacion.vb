@@ -53,6 +53,7 @@ Public Class FrmHojaRutaGeolocalizacion
 
     Private Sub FrmHojaRutaAlrero_Load(sender As Object, e As EventArgs) Handles Me.Load
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
+        ClsEstilo.EnlazarGrillas(Me)
         Me.dtpFecha.Value = ClsMain.FechaHora
         ' A settled sheet cannot be edited.
         If Cls.HojaDeRuta.v_liquidada = True Then
@@ -763,6 +764,8 @@ Public Class FrmHojaRutaGeolocalizacion
                         Cls.HojaRutaComprobante = New hoja_ruta_comprobante()
                         With Cls.HojaRutaComprobante
                             .remito_id = remito.id
+                            .Remito.vAdicOrdenVisita = remito.vAdicOrdenVisita
+                            .Remito.EstadoFila = "U"
                             .EstadoFila = "N"
                             .cliente_sucursal_id = remito.cliente_sucursal_id
                         End With
@@ -775,6 +778,8 @@ Public Class FrmHojaRutaGeolocalizacion
                         Cls.HojaRutaComprobante = New hoja_ruta_comprobante()
                         With Cls.HojaRutaComprobante
                             .factura_id = factura.id
+                            .Factura.vAdicOrdenVisita = factura.vAdicOrdenVisita
+                            .Factura.EstadoFila = "U"
                             .EstadoFila = "N"
                             .cliente_sucursal_id = factura.cliente_sucursal_id
                         End With

@@ -77,10 +77,13 @@ Partial Public Class factura
             Return vZonaCliente
         End Get
     End Property
-    Public ReadOnly Property vAdicOrdenVisita As Integer
+    Public Property vAdicOrdenVisita As Integer
         Get
             Return CInt(Val(getAdicional("orden_visita")))
         End Get
+        Set(value As Integer)
+            setAdicional("orden_visita", value)
+        End Set
     End Property
 
     Private Const SinAnular As String = " AND f.anulado = 0 AND f.tipo_factura <> 'NOTA DE CREDITO' AND NOT EXISTS (SELECT 1 FROM hoja_ruta_comprobante hrc WHERE hrc.factura_id = f.id)"

@@ -42,6 +42,18 @@ Partial Public Class remito
         End Get
     End Property
 
+    ''' <summary>The weight and volume the note loads on the vehicle.</summary>
+Public ReadOnly Property vTotalPropPeso As Decimal
+        Get
+            Return lst_RemitoLinea.Sum(Function(l) l.Producto.peso * l.cantidad)
+        End Get
+    End Property
+    Public ReadOnly Property vTotalPropVolumen As Decimal
+        Get
+            Return lst_RemitoLinea.Sum(Function(l) l.Producto.volumen * l.cantidad)
+        End Get
+    End Property
+
     ''' <summary>The notes of a branch of the delivery type given, dated in the range, not annulled and on no route sheet.</summary>
     Public Shared Function FillListBySucursal(sucursalId As Integer, desde As Date, hasta As Date, tipo As String) As List(Of remito)
         Return FillList(Of remito)("SELECT r.* FROM remito r WHERE r.sucursal_id = @p0 AND r.tipo = @p1 AND r.fecha >= @p2 AND r.fecha < @p3 AND r.anulado = 0 " &

@@ -69,10 +69,13 @@ Public Class remito
     End Property
 
     Public Property v_Seleccionada As Boolean
-    Public ReadOnly Property vAdicOrdenVisita As Integer
+    Public Property vAdicOrdenVisita As Integer
         Get
             Return CInt(Val(adicional.getValor(adicionales, "orden_visita")))
         End Get
+        Set(value As Integer)
+            setAdicional("orden_visita", value)
+        End Set
     End Property
 
     ''' <summary>The bags of the note (distinct bag codes of its lines).</summary>

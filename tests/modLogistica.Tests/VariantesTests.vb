@@ -270,4 +270,81 @@ Public Class VariantesTests
         End Using
     End Sub
 
+    Private Function NuevoRemitoVNL(cs As cliente_sucursal, peso As Decimal) As remito
+        Dim p As New producto With {.descripcion = "Caja " & Cod(), .peso = peso}
+        p.Insert(conn, Nothing)
+        Dim r As New remito With {.num_remito = "0001-" & Cod(), .fecha = Date.Today, .pertenece = "VNL", .sucursal_id = 1, .cliente_sucursal_id = cs.id}
+        r.Insert(conn, Nothing)
+        Call New remito_linea With {.remito_id = r.id, .producto_id = p.id, .descripcion = p.descripcion, .cantidad = 1}.Insert(conn, Nothing)
+        Return r
+    End Function
+
+    ''' <summary>Ticks (or unticks) the document's row as a click on its check cell does.</summary>
+    Private Shared Sub TildarComprobante(frm As FrmHojaRutaGeolocalizacion, id As Integer)
+        Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(CallByName(r.DataBoundItem, "id", CallType.Get)) = id)
+        frm.dgvComprobantes.CurrentCell = fila.Cells(frm.colCheck.Index)
+        Invocar(frm, "dgvRemitos_CellContentClick", frm.dgvComprobantes, New DataGridViewCellEventArgs(frm.colCheck.Index, fila.Index))
+    End Sub
+
+    ''' <summary>FrmHojaRutaGeolocalizacion as FrmAdmHojaRutaBasica opens it (loadForm), shown.</summary>
+    Private Shared Function AbrirPlanificador(frm As FrmHojaRutaGeolocalizacion) As FrmHojaRutaGeolocalizacion
+        modPermisos.ClsPermisos.loadForm(frm, True).Show()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub Planificador_VNL_reordena_por_cercania_y_guarda_la_hoja()
+        Dim lejos = NuevoRemitoVNL(NuevaSucursalCliente(-31.5, -64.3), 30), cerca = NuevoRemitoVNL(NuevaSucursalCliente(-31.42, -64.19), 20)
+        Dim chofer As New usuario With {.nombre = "Juan", .apellido = "Chofer " & Cod(), .roles = "CHOFER"}
+        chofer.Insert(conn, Nothing)
+        Dim v As New vehiculo With {.chapa = "PL" & Cod().Substring(0, 5), .pertenece = "PROPIO"}
+        v.vAdicPeso = 100
+        v.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lst_Usuario = Nothing : ClsEnumerados.Instancia.lstVehiculo = Nothing
+        Dim hrId As Integer
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("VNL"))
+            Dialogos.Responder(DialogResult.OK, Sub() frm.cbxChofer.SelectedValue = chofer.id)
+            frm.cbxVehiculo.SelectedValue = v.id
+            frm.btnReordenarHR.PerformClick()
+            Dim mios = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, remito)).Where(Function(r) r.id = cerca.id OrElse r.id = lejos.id).ToList
+            Assert.True(mios.All(Function(r) r.v_Seleccionada))
+            Assert.Equal(cerca.id, mios.OrderBy(Function(r) r.vAdicOrdenVisita).First.id)
+            frm.btnReiniciarHR.PerformClick()
+            TildarComprobante(frm, lejos.id)
+            TildarComprobante(frm, cerca.id)
+            Assert.Equal(50D, Decimal.Parse(frm.lblInfoTotalPeso.Text.Split("K"c)(0), Globalization.CultureInfo.InvariantCulture))
+            Assert.EndsWith("Kg (50.00%)", frm.lblInfoTotalPeso.Text)
+            Assert.Contains(Dialogos.Responder(DialogResult.OK, Sub() frm.btnVerDetalle.PerformClick()), Function(x) x.StartsWith("Detalle Líneas Comprobante"))
+            Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+            Assert.Contains(vistos, Function(x) x.Contains("se guardó correctamente"))
+        End Using
+        hrId = CInt(Campo("SELECT hoja_ruta_id FROM hoja_ruta_comprobante WHERE remito_id = @p0", cerca.id))
+        Assert.Equal(lejos.id, CInt(Campo("SELECT remito_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0 AND remito_id <> @p1", hrId, cerca.id)))
+        Assert.Equal(chofer.id, CInt(Campo("SELECT chofer_id FROM hoja_ruta WHERE id = @p0", hrId)))
+        Assert.Equal(v.id, CInt(Campo("SELECT vehiculo_id FROM hoja_ruta WHERE id = @p0", hrId)))
+        Assert.Equal(2, EntidadBase.FillOne(Of remito)("SELECT * FROM remito WHERE id = @p0", conn, Nothing, cerca.id).vAdicOrdenVisita)
+    End Sub
+
+    <Fact>
+    Public Sub Planificador_de_facturas_modifica_la_hoja_cambiando_sus_comprobantes()
+        Dim cs = NuevaSucursalCliente(-31.41, -64.18)
+        Dim ent = CInt(Campo("SELECT entidad_id FROM cliente WHERE id = @p0", cs.cliente_id))
+        Dim facturas = Enumerable.Range(1, 2).Select(Function(i)
+                                                         Dim f As New factura With {.entidad_id = ent, .cliente_sucursal_id = cs.id, .sucursal_id = 1, .usuario_id = 1, .tipo = "B", .fecha = Date.Today, .nro_factura = "0001-" & Cod()}
+                                                         f.Insert(conn, Nothing)
+                                                         Call New factura_linea With {.factura_id = f.id, .descripcion = "Producto", .cantidad = 1, .precio = 10}.Insert(conn, Nothing)
+                                                         Return f
+                                                     End Function).ToList
+        Dim hr = HojaRutaTests.NuevaHoja(Date.Today)
+        Call New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = facturas(0).id, .cliente_sucursal_id = cs.id}.Insert(conn, Nothing)
+        hr = EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", conn, Nothing, hr.id)
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion(hr, "FACTURA"))
+            Assert.Equal(hr.nro.Substring(5, 8), frm.txtNumero.Text)
+            TildarComprobante(frm, facturas(0).id)
+            TildarComprobante(frm, facturas(1).id)
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        End Using
+        Assert.Equal(facturas(1).id, CInt(Campo("SELECT factura_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)))
+    End Sub
+
 End Class
