@@ -508,7 +508,7 @@ Public Class FrmHojaRutaGeolocalizacion
                             End If
                         End If
 
-                        ReordenarNroVisitas(0)
+                        ReordenarNroVisitas(nroVisita)
                     End If
                 End If
 
@@ -574,12 +574,12 @@ Public Class FrmHojaRutaGeolocalizacion
                             End If
                         End If
 
-                        ReordenarNroVisitas(0)
+                        ReordenarNroVisitas(nroVisita)
                     End If
                 End If
 
                 Me.bgsLstComprobantes.ResetBindings(False)
-                Me.Refrescar(False, True)
+                Me.Refrescar(True, False)
             End If
         End If
     End Sub

@@ -347,4 +347,20 @@ Public Class VariantesTests
         Assert.Equal(facturas(1).id, CInt(Campo("SELECT factura_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)))
     End Sub
 
+    <Fact>
+    Public Sub Planificador_quitar_la_ultima_parada_con_orden_cero_no_corre_las_demas()
+        Dim rs = Enumerable.Range(0, 3).Select(Function(i) NuevoRemitoVNL(NuevaSucursalCliente(-31.4 - i / 100, -64.2), 1)).ToList
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("VNL"))
+            rs.ForEach(Sub(r) TildarComprobante(frm, r.id))
+            Assert.Equal({1, 2, 3}, rs.Select(Function(r) frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).Select(Function(x) CType(x.DataBoundItem, remito)).First(Function(x) x.id = r.id).vAdicOrdenVisita))
+            Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(x) CType(x.DataBoundItem, remito).id = rs(2).id)
+            frm.dgvComprobantes.CurrentCell = fila.Cells(frm.colOrden.Index)
+            Invocar(frm, "dgvRemitos_SelectionChanged", frm.dgvComprobantes, EventArgs.Empty)
+            fila.Cells(frm.colOrden.Index).Value = 0
+            Dim lst = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).Select(Function(x) CType(x.DataBoundItem, remito)).ToList
+            Assert.Equal({1, 2, 0}, rs.Select(Function(r) lst.First(Function(x) x.id = r.id).vAdicOrdenVisita))
+            Assert.False(lst.First(Function(x) x.id = rs(2).id).v_Seleccionada)
+        End Using
+    End Sub
+
 End Class
