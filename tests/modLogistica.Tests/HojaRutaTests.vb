@@ -479,4 +479,42 @@ Partial Public Class HojaRutaTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Basica_busca_despacha_y_elimina_hojas()
+        Dim hr = HojaConBolsas(), otra = HojaConBolsas()
+        Dim frm = CType(Inicio.Abrir("FrmAdmHojaRutaBasica"), FrmAdmHojaRutaBasica)
+        frm.Show()
+        Llamar(frm, "lklNuevas_LinkClicked", Nothing, Nothing)
+        Dim elegir = Sub(h As hoja_ruta)
+                         frm.dgvHojaRuta.CurrentCell = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = h.id).Cells(0)
+                         Llamar(frm, "cmsHojaRuta_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                     End Sub
+
+        elegir(hr)
+        Assert.Equal(1, frm.dgvComprobantesHoja.RowCount)
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnDespacharHR.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("fue despachada correctamente"))
+        Assert.True(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        elegir(otra)
+        vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEliminar.PerformClick())
+        Assert.Contains(vistos, Function(v) v.Contains("Se ha eliminado la Hoja de Ruta"))
+        Assert.False(hoja_ruta.FillListByFecha(Date.Today, Conn()).Exists(Function(h) h.id = otra.id))
+        Assert.Empty(hoja_ruta_comprobante.FillListByHRIds(New List(Of Integer) From {otra.id}, Conn()))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Basica_agregar_y_modificar_abren_ambos_armados()
+        Dim hr = HojaConBolsas()
+        Dim frm = CType(Inicio.Abrir("FrmAdmHojaRutaBasica"), FrmAdmHojaRutaBasica)
+        frm.Show()
+        Dim titulos = {New FrmHojaDeRuta().Text, New FrmHojaRutaGeolocalizacion("FACTURA").Text}
+        Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnAgregarNuevaHR.PerformClick())
+        Assert.All(titulos, Sub(t) Assert.Contains(vistos, Function(v) v.StartsWith(t)))
+        frm.dgvHojaRuta.CurrentCell = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
+        vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnModificarHoja.PerformClick())
+        Assert.All(titulos, Sub(t) Assert.Contains(vistos, Function(v) v.StartsWith(t)))
+        frm.Close()
+    End Sub
+
 End Class
