@@ -20,19 +20,26 @@ Public Class FrmAdmPresupuestosVehiculosInicio
     End Sub
 
     Protected Overrides Sub btnFacturarTramite_Click(sender As Object, e As EventArgs)
-        Dim cf As New ClsFacturaVta
-        cf.IniciarTrn()
+        Dim s = ClsVariablesSesion.Instancia
+        Dim pv = If(EntidadBase.FillOne(Of pto_vta)("SELECT * FROM pto_vta WHERE sucursal_id = @p0 AND conciliado = 1 ORDER BY id LIMIT 1", s.getConn, s.getTrn, s.Sucursal.id), New pto_vta With {.nro = s.Sucursal.nro})
+        s.IniciarTrn()
         Try
             For Each p In Cls.lst_Presupuesto.ToList
-                cf.Factura = Nothing
-                cf.Presupuesto = p
+                Dim cf As New ClsFacturaVta With {.Presupuesto = p}
                 cf.PresupuestoDeTramiteClienteAFactura()
+                With cf.Factura
+                    .pto_vta_id = pv.id
+                    .usuario_id = s.Usuario.id
+                    .fecha = s.FechaHoy
+                    .tipo = factura.getTipoDeFactura(s.Empresa.condicion_iva, .Entidad.iva, False, False, False, False).First
+                    .nro_factura = CerosAIzq(pv.nro, 4, "0", True) & "-" & CerosAIzq(.ReturnLastNro(s.Sucursal.id, .tipo, .conciliado, pv.id), 8, "0", True)
+                End With
                 cf.PersistirFacturaVenta(False)
                 cf.UpdatePresupuestoFacturado()
             Next
-            cf.gettrn.Commit()
+            s.getTrn.Commit()
         Catch ex As Exception
-            cf.gettrn.Rollback()
+            s.getTrn?.Rollback()
             MessageBox.Show(My.Resources.Resources.ERROR_GUARDAR & ControlChars.NewLine & ex.Message, "Atención", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return
         End Try

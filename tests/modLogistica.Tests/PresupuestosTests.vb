@@ -273,6 +273,49 @@ Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub Facturar_tramite_factura_el_presupuesto_confirmado_al_cliente_del_tramite()
+        Dim ent = Nuevo(Of entidad)(Sub(x) x.ApeyNom = "Asegurado " & Codigo())
+        Dim cli = Nuevo(Of cliente)(Sub(x)
+                                        x.id = ent.id
+                                        x.entidad_id = ent.id
+                                        x.ApeyNom = ent.ApeyNom
+                                    End Sub)
+        Dim srv = Nuevo(Of servicio)(Sub(x) x.nombre = "Trámite de seguro")
+        EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE'", conn, Nothing)
+        EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE', @p0, 0)", conn, Nothing, srv.id)
+        ClsEnumerados.Instancia.lstServicio = Nothing
+        If EntidadBase.FillOne(Of pto_vta)("SELECT * FROM pto_vta WHERE sucursal_id = 1 AND conciliado = 1", conn, Nothing) Is Nothing Then
+            Nuevo(Of pto_vta)(Sub(x)
+                                  x.nro = 7
+                                  x.sucursal_id = 1
+                                  x.conciliado = True
+                              End Sub)
+        End If
+        Dim p = NuevoPresupuesto(cli, 400)
+        Dim t = Nuevo(Of tramite)(Sub(x) x.cliente_id = cli.id)
+        Nuevo(Of tramite_linea)(Sub(x)
+                                    x.tramite_id = t.id
+                                    x.presupuesto_id = p.id
+                                End Sub)
+        Dim car = caracteristica.getCaracteristica("PRESUPUESTO.TRAMITE", "TRAMITE", True, False)
+        caracteristica.getCaracteristica("PRESUPUESTO.FACTURADO", "FACTURADO", True, False)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        Nuevo(Of presupuesto_caracteristica)(Sub(x)
+                                                 x.presupuesto_id = p.id
+                                                 x.caracteristica_id = car.id
+                                                 x.inicio = Now
+                                                 x.fin = Now.ToString("yyyy-MM-dd HH:mm:ss")
+                                             End Sub)
+        Dim frm = AbrirAdmVehiculos(p)
+        Dim vistos = Aceptar(Sub() frm.btnFacturarTramite.PerformClick())
+        Dim f = EntidadBase.FillOne(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0", conn, Nothing, cli.id)
+        Assert.True(f IsNot Nothing, String.Join(" | ", vistos))
+        Assert.Equal(400D, f.lst_FacturaLinea.Sum(Function(x) x.cantidad * x.precio))
+        Assert.False(presupuesto.FillById(p.id, conn).v_NoFacturado)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Equipo_de_varios_clientes_toma_el_elegido_y_su_unica_sucursal()
         Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "A Cliente " & Codigo())
         Dim otro = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "B Cliente " & Codigo())
