@@ -18,6 +18,16 @@ Public Class PresupuestosTests
         Return "P" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
     End Function
 
+    ''' <summary>A client is its entity: the same id.</summary>
+    Private Function NuevoCliente(nombre As String) As cliente
+        Dim ent = Nuevo(Of entidad)(Sub(x) x.ApeyNom = nombre & Codigo())
+        Return Nuevo(Of cliente)(Sub(x)
+                                     x.id = ent.id
+                                     x.entidad_id = ent.id
+                                     x.ApeyNom = ent.ApeyNom
+                                 End Sub)
+    End Function
+
     Private Function NuevoModelo() As modelo
         Dim ma = Nuevo(Of marca)(Sub(m) m.descripcion = "MARCA " & Codigo())
         Return Nuevo(Of modelo)(Sub(m)
@@ -83,7 +93,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Menu_presupuesto_de_vehiculo_se_guarda_con_cliente_trabajo_y_vuelta_al_auto()
-        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim cli = NuevoCliente("Cliente ")
         Dim v = NuevoVehiculo(cli)
         Dim ve = Nuevo(Of vehiculo_estado)(Sub(x)
                                                x.vehiculo_id = v.id
@@ -127,7 +137,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Menu_presupuesto_de_equipo_se_guarda_con_cliente_trabajo_y_vencimiento()
-        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim cli = NuevoCliente("Cliente ")
         Dim eq = NuevoEquipo(cli)
         Dim tp = NuevoTrabajo(250)
         Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
@@ -177,7 +187,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Administrar_presupuestos_busca_registra_situacion_y_finaliza_advertencia()
-        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim cli = NuevoCliente("Cliente ")
         Dim p = NuevoPresupuesto(cli, 300)
         Dim sit = caracteristica.getCaracteristica("PRESUPUESTO.SITUACION", "EN ESPERA " & Codigo(), True, False)
         Dim adv = caracteristica.getCaracteristica("PRESUPUESTO.GENERADO MECANICO", "REVISAR " & Codigo(), True, False)
@@ -207,7 +217,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Administrar_presupuestos_modifica_duplica_y_factura()
-        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "Cliente " & Codigo())
+        Dim cli = NuevoCliente("Cliente ")
         Dim p = NuevoPresupuesto(cli, 300)
         EntidadBase.Ejecutar("INSERT INTO usuario_permiso (usuario_id, permiso) VALUES (1, 'MODIFICAR PRESUPUESTO')", conn, Nothing)
         Dim frm = AbrirAdmVehiculos(p)
@@ -231,7 +241,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Administrar_presupuestos_de_equipos_busca_imprime_muestra_historial_exporta_y_abre_uno_nuevo()
-        Dim cli = Nuevo(Of cliente)(Sub(x) x.ApeyNom = "Cliente " & Codigo())
+        Dim cli = NuevoCliente("Cliente ")
         Dim c As New ClsPresupuesto
         c.Presupuesto.Cliente = cli
         c.Presupuesto.Equipo = NuevoEquipo(cli)
@@ -274,12 +284,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Facturar_tramite_factura_el_presupuesto_confirmado_al_cliente_del_tramite()
-        Dim ent = Nuevo(Of entidad)(Sub(x) x.ApeyNom = "Asegurado " & Codigo())
-        Dim cli = Nuevo(Of cliente)(Sub(x)
-                                        x.id = ent.id
-                                        x.entidad_id = ent.id
-                                        x.ApeyNom = ent.ApeyNom
-                                    End Sub)
+        Dim cli = NuevoCliente("Asegurado ")
         Dim srv = Nuevo(Of servicio)(Sub(x) x.nombre = "Trámite de seguro")
         EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE'", conn, Nothing)
         EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE', @p0, 0)", conn, Nothing, srv.id)
@@ -317,8 +322,8 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Equipo_de_varios_clientes_toma_el_elegido_y_su_unica_sucursal()
-        Dim cli = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "A Cliente " & Codigo())
-        Dim otro = Nuevo(Of cliente)(Sub(c) c.ApeyNom = "B Cliente " & Codigo())
+        Dim cli = NuevoCliente("A Cliente ")
+        Dim otro = NuevoCliente("B Cliente ")
         Dim suc = Nuevo(Of cliente_sucursal)(Sub(s)
                                                  s.cliente_id = cli.id
                                                  s.nombre = "Planta"
