@@ -18,13 +18,12 @@ Public Class PresupuestosTests
         Return "P" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
     End Function
 
-    ''' <summary>A client is its entity: the same id.</summary>
-    Private Function NuevoCliente(nombre As String) As cliente
-        Dim ent = Nuevo(Of entidad)(Sub(x) x.ApeyNom = nombre & Codigo())
+    ''' <summary>A client (with its entity when conEntidad).</summary>
+    Private Function NuevoCliente(nombre As String, Optional conEntidad As Boolean = False) As cliente
+        Dim ent = If(conEntidad, Nuevo(Of entidad)(Sub(x) x.ApeyNom = nombre), New entidad)
         Return Nuevo(Of cliente)(Sub(x)
-                                     x.id = ent.id
                                      x.entidad_id = ent.id
-                                     x.ApeyNom = ent.ApeyNom
+                                     x.ApeyNom = nombre & Codigo()
                                  End Sub)
     End Function
 
@@ -284,7 +283,7 @@ Public Class PresupuestosTests
 
     <Fact>
     Public Sub Facturar_tramite_factura_el_presupuesto_confirmado_al_cliente_del_tramite()
-        Dim cli = NuevoCliente("Asegurado ")
+        Dim cli = NuevoCliente("Asegurado ", True)
         Dim srv = Nuevo(Of servicio)(Sub(x) x.nombre = "Trámite de seguro")
         EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE'", conn, Nothing)
         EntidadBase.Ejecutar("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE', @p0, 0)", conn, Nothing, srv.id)
@@ -313,7 +312,7 @@ Public Class PresupuestosTests
                                              End Sub)
         Dim frm = AbrirAdmVehiculos(p)
         Dim vistos = Aceptar(Sub() frm.btnFacturarTramite.PerformClick())
-        Dim f = EntidadBase.FillOne(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0", conn, Nothing, cli.id)
+        Dim f = EntidadBase.FillOne(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0", conn, Nothing, cli.entidad_id)
         Assert.True(f IsNot Nothing, String.Join(" | ", vistos))
         Assert.Equal(400D, f.lst_FacturaLinea.Sum(Function(x) x.cantidad * x.precio))
         Assert.False(presupuesto.FillById(p.id, conn).v_NoFacturado)
