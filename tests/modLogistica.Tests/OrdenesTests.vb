@@ -27,8 +27,8 @@ Public Class OrdenesTests
     End Function
 
     ''' <summary>An order of a vehicle with a job, saved as the order screens save it.</summary>
-    Private Function NuevaOrden(Optional trabajos As Integer = 1) As orden
-        Dim cli = NuevoCliente()
+    Private Function NuevaOrden(Optional trabajos As Integer = 1, Optional cli As cliente = Nothing) As orden
+        If cli Is Nothing Then cli = NuevoCliente()
         Dim cls As New ClsServicios
         With cls.Orden
             .Cliente = cli
@@ -275,6 +275,62 @@ Public Class OrdenesTests
         Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE observaciones = @p0", conn, Nothing, "Generado desde OT " & o.nro_orden)
         Assert.NotNull(p)
         Assert.Equal(1, p.lstPresupuestoLinea.Count)
+        frm.Close()
+    End Sub
+
+    Private Sub Ajustar(nombre As String, valor As String)
+        parametro.GetValor(nombre, valor, "prueba")
+        EntidadBase.Ejecutar("UPDATE parametro SET valor = @p0 WHERE nombre = @p1 AND sucursal_id = 0", conn, Nothing, valor, nombre)
+    End Sub
+
+    ''' <summary>A client whose entity has the e-mail and a phone for messages.</summary>
+    Private Function ClienteConContacto() As cliente
+        Dim id = CInt(EntidadBase.Escalar("SELECT GREATEST((SELECT COALESCE(MAX(id), 0) FROM entidad), (SELECT COALESCE(MAX(id), 0) FROM cliente)) + 1", conn, Nothing))
+        Dim e As New entidad With {.id = id, .ApeyNom = "Gomez Ana " & Guid.NewGuid.ToString("N").Substring(0, 6), .email = "ana@example.com"}
+        e.Insert(conn, Nothing)
+        Call New telefono With {.entidad_id = e.id, .cod_area = "0351", .numero = "154000111", .mensajes_default = True}.Insert(conn, Nothing)
+        Dim c As New cliente With {.id = e.id, .entidad_id = e.id, .ApeyNom = e.ApeyNom}
+        c.Insert(conn, Nothing)
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub Enviar_orden_por_mail_y_reenviar_el_SMS_de_supervisada()
+        Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "ot-mail-" & Guid.NewGuid.ToString("N"))
+        Ajustar("MAIL CARPETA ENVIO", carpeta)
+        Ajustar("USA_SMS_ORDEN_SUPERVISADA", "SI")
+        Dim cli = ClienteConContacto()
+        Dim o = NuevaOrden(1, cli)
+        EntidadBase.Ejecutar("UPDATE orden_trabajo SET usuario_id = 1 WHERE orden_id = @p0", conn, Nothing, o.id)
+        Dim cls As New ClsServicios With {.Orden = o}
+        For Each e In {"EN CURSO", "FINALIZADA", "SUPERVISADA"}
+            cls.PersistirLineaOrden(e)
+        Next
+        Dim frm = Pantalla(o)
+        Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEnviarMailOT.PerformClick())
+        Assert.True(IO.Directory.Exists(carpeta), String.Join(" / ", vistos))
+        Assert.Contains("To: ana@example.com", IO.File.ReadAllText(IO.Directory.GetFiles(carpeta).Single))
+        vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEnviarMensajeSupervisado.PerformClick())
+        Assert.True(1 = CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM orden_caracteristica oc JOIN caracteristica c ON c.id = oc.caracteristica_id WHERE oc.orden_id = @p0 AND c.tipo = 'ORDEN.SMS_ENVIADO'", conn, Nothing, o.id)), String.Join(" / ", vistos))
+        Ajustar("USA_SMS_ORDEN_SUPERVISADA", "NO")
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Garantia_bonifica_el_trabajo()
+        Dim pr As New promocion With {.descripcion = "Garantía taller", .tipo = "GARANTIA"}
+        pr.Insert(conn, Nothing)
+        Dim pl As New promocion_linea With {.promocion_id = pr.id, .descripcion = "Garantía total " & Guid.NewGuid.ToString("N").Substring(0, 4), .tipo = "PORCENTAJE", .descuento = 100}
+        pl.Insert(conn, Nothing)
+        Dim o = OrdenEn("EN CURSO")
+        Dim frm = Pantalla(o)
+        ElegirLinea(frm)
+        GetType(FrmAdmOrdenesTrabajo).GetMethod("btnGarantias_DropDownOpening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.btnGarantias, EventArgs.Empty})
+        Dim item = frm.btnGarantias.DropDownItems.Cast(Of ToolStripItem).First(Function(i) CType(i.Tag, promocion_linea).id = pl.id)
+        Dialogos.Responder(DialogResult.OK, Sub() item.PerformClick())
+        Dim ot = EntidadBase.FillOne(Of orden_trabajo)("SELECT * FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)
+        Assert.Equal(pl.id, ot.promocion_linea_cliente_id)
+        Assert.Equal(ot.precio_pactado, ot.bonificacion_cliente)
         frm.Close()
     End Sub
 
