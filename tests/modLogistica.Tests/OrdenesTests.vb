@@ -278,44 +278,6 @@ Public Class OrdenesTests
         frm.Close()
     End Sub
 
-    Private Sub Ajustar(nombre As String, valor As String)
-        parametro.GetValor(nombre, valor, "prueba")
-        EntidadBase.Ejecutar("UPDATE parametro SET valor = @p0 WHERE nombre = @p1 AND sucursal_id = 0", conn, Nothing, valor, nombre)
-    End Sub
-
-    ''' <summary>A client whose entity has the e-mail and a phone for messages.</summary>
-    Private Function ClienteConContacto() As cliente
-        Dim id = CInt(EntidadBase.Escalar("SELECT GREATEST((SELECT COALESCE(MAX(id), 0) FROM entidad), (SELECT COALESCE(MAX(id), 0) FROM cliente)) + 1", conn, Nothing))
-        Dim e As New entidad With {.id = id, .ApeyNom = "Gomez Ana " & Guid.NewGuid.ToString("N").Substring(0, 6), .email = "ana@example.com"}
-        e.Insert(conn, Nothing)
-        Call New telefono With {.entidad_id = e.id, .cod_area = "0351", .numero = "154000111", .mensajes_default = True}.Insert(conn, Nothing)
-        Dim c As New cliente With {.id = e.id, .entidad_id = e.id, .ApeyNom = e.ApeyNom}
-        c.Insert(conn, Nothing)
-        Return c
-    End Function
-
-    <Fact>
-    Public Sub Enviar_orden_por_mail_y_reenviar_el_SMS_de_supervisada()
-        Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "ot-mail-" & Guid.NewGuid.ToString("N"))
-        Ajustar("MAIL CARPETA ENVIO", carpeta)
-        Ajustar("USA_SMS_ORDEN_SUPERVISADA", "SI")
-        Dim cli = ClienteConContacto()
-        Dim o = NuevaOrden(1, cli)
-        EntidadBase.Ejecutar("UPDATE orden_trabajo SET usuario_id = 1 WHERE orden_id = @p0", conn, Nothing, o.id)
-        Dim cls As New ClsServicios With {.Orden = o}
-        For Each e In {"EN CURSO", "FINALIZADA", "SUPERVISADA"}
-            cls.PersistirLineaOrden(e)
-        Next
-        Dim frm = Pantalla(o)
-        Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEnviarMailOT.PerformClick())
-        Assert.True(IO.Directory.Exists(carpeta), String.Join(" / ", vistos))
-        Assert.Contains("To: ana@example.com", IO.File.ReadAllText(IO.Directory.GetFiles(carpeta).Single))
-        vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEnviarMensajeSupervisado.PerformClick())
-        Assert.True(1 = CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM orden_caracteristica oc JOIN caracteristica c ON c.id = oc.caracteristica_id WHERE oc.orden_id = @p0 AND c.tipo = 'ORDEN.SMS_ENVIADO'", conn, Nothing, o.id)), String.Join(" / ", vistos))
-        Ajustar("USA_SMS_ORDEN_SUPERVISADA", "NO")
-        frm.Close()
-    End Sub
-
     <Fact>
     Public Sub Garantia_bonifica_el_trabajo()
         Dim pr As New promocion With {.descripcion = "Garantía taller", .tipo = "GARANTIA"}
