@@ -323,7 +323,7 @@ Partial Class DlgRemitosParaHojaDeRuta
         'checkRemitoCol
         '
         Me.checkRemitoCol.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.DisplayedCells
-        Me.checkRemitoCol.DataPropertyName = "v_Seleccionado"
+        Me.checkRemitoCol.DataPropertyName = "v_Seleccionada"
         Me.checkRemitoCol.HeaderText = ""
         Me.checkRemitoCol.Name = "checkRemitoCol"
         Me.checkRemitoCol.ReadOnly = True

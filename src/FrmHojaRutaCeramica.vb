@@ -441,6 +441,7 @@ Public Class FrmHojaRutaCeramica
         'para poder actualizar la grilla de ordenes de entrega
 
         If Cls.Remito.sucursal_origen_id = ClsVariablesSesion.Instancia.Sucursal.id Then 'Si elimina un remito hecho en la sucursal
+            Dim remitoAnulado = Cls.Remito
             If MessageBox.Show("Esta seguro que desea eliminar el REMITO " & Cls.Remito.num_remito, "Anular Remito", MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.OK Then
                 Cls.IniciarTrn()
                 Try
@@ -471,7 +472,7 @@ Public Class FrmHojaRutaCeramica
                 End Try
             End If
             If ok Then
-                MessageBox.Show("El Remito Nro.: " & Cls.Remito.num_remito & " se ha anulado con éxito.", "Éxito", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("El Remito Nro.: " & remitoAnulado.num_remito & " se ha anulado con éxito.", "Éxito", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ElseIf ex IsNot Nothing Then
                 MessageBox.Show("Error al intentar anular el remito." & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If

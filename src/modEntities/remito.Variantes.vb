@@ -10,9 +10,6 @@ Partial Public Class remito
         End Get
     End Property
 
-    ''' <summary>Ticked in the pick list of notes.</summary>
-    Public Property v_Seleccionado As Boolean
-
     ''' <summary>The numbers of the delivery orders whose lines the note picks up.</summary>
     Public ReadOnly Property v_NroOrdenEntrega As String
         Get

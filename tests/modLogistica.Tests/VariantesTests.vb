@@ -202,7 +202,7 @@ Public Class VariantesTests
             SeleccionarRemito(frm, rem_)
             Assert.Single(Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnEliminarRemito.PerformClick()))
             Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnEliminarRemito.PerformClick())
-            Assert.Contains(vistos, Function(x) x.Contains("se ha anulado con éxito"))
+            Assert.Contains(vistos, Function(x) x.Contains(rem_.num_remito & " se ha anulado con éxito"))
             Assert.Equal(0, frm.dgvRemitos.RowCount)
             Assert.True(Pendiente(oe))
             Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
