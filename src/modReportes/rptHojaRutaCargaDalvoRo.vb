@@ -13,9 +13,10 @@ Public Class rptHojaRutaCargaDalvoRo
     Public Sub CargarDatos(hr As hoja_ruta)
         DataSource = EntidadBase.LlenarTabla(
             "SELECT COALESCE(p.cod_bar, '') AS codigo, COALESCE(p.descripcion, fl.descripcion) AS producto, SUM(fl.cantidad) AS cantidad, " &
-            "COUNT(DISTINCT hrc.id) AS comprobantes, GROUP_CONCAT(DISTINCT NULLIF(rl.bolsa, '') ORDER BY rl.bolsa SEPARATOR ', ') AS bolsas " &
+            "COUNT(DISTINCT hrc.id) AS comprobantes, GROUP_CONCAT(DISTINCT rl.bolsas ORDER BY rl.bolsas SEPARATOR ', ') AS bolsas " &
             "FROM hoja_ruta_comprobante hrc JOIN factura_linea fl ON fl.factura_id = hrc.factura_id LEFT JOIN producto p ON p.id = fl.producto_id " &
-            "LEFT JOIN remito_linea rl ON rl.factura_linea_id = fl.id WHERE hrc.hoja_ruta_id = @p0 " &
+            "LEFT JOIN (SELECT factura_linea_id, GROUP_CONCAT(DISTINCT NULLIF(bolsa, '') ORDER BY bolsa SEPARATOR ', ') AS bolsas FROM remito_linea GROUP BY factura_linea_id) rl " &
+            "ON rl.factura_linea_id = fl.id WHERE hrc.hoja_ruta_id = @p0 " &
             "GROUP BY COALESCE(p.cod_bar, ''), COALESCE(p.descripcion, fl.descripcion) ORDER BY producto", _sesion.getConn, _sesion.getTrn, hr.id)
     End Sub
 End Class

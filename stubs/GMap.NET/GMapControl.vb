@@ -93,7 +93,13 @@ Namespace GMap.NET.WindowsForms
 
         Public Function FromLatLngToLocal(p As PointLatLng) As Point
             Dim k = PixelesPorGrado
-            Return New Point(CInt(Math.Round(Width / 2 + (p.Lng - Position.Lng) * k)), CInt(Math.Round(Height / 2 - (p.Lat - Position.Lat) * k)))
+            Return New Point(Pixel(Width / 2 + (p.Lng - Position.Lng) * k), Pixel(Height / 2 - (p.Lat - Position.Lat) * k))
+        End Function
+
+        ' A pixel coordinate kept within what a drawing takes (far-off or undefined points land off the surface).
+        Private Shared Function Pixel(v As Double) As Integer
+            If Double.IsNaN(v) Then Return -1000000
+            Return CInt(Math.Round(Math.Max(-1000000.0, Math.Min(1000000.0, v))))
         End Function
 
         Public Sub UpdateMarkerLocalPosition(marker As GMapMarker)
