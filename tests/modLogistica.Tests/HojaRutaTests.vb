@@ -286,8 +286,10 @@ Partial Public Class HojaRutaTests
         Assert.True(frm.btnDespacharHR.Enabled)
         frm.btnDespacharHR.PerformClick()
         Assert.True(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        Dim abiertos = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList
+        frm.dgvHojaRuta.CurrentCell = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
         frm.btnHojaCarga.PerformClick()
-        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Single(Function(f) Not abiertos.Contains(f))
         Dim dt = CType(rep.ReportViewer1.Report.DataSource, DataTable)
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal(2D, CDec(dt.Rows(0)("cantidad")))

@@ -259,7 +259,7 @@ Public Class LiquidacionTests
         Aceptando(Of FrmHojaRutaLiquidar)(Sub(f)
                                               ' The dialog may show before its Load has bound the grid.
                                               espera += 1
-                                              If f.dgvComprobantes.RowCount = 0 AndAlso espera < 40 Then Exit Sub
+                                              If f.dgvComprobantes.RowCount = 0 AndAlso espera < 200 Then Exit Sub
                                               abiertos.Add(f.dgvComprobantes.RowCount & " " & f.btnAceptar.Text)
                                               f.Close()
                                           End Sub, Sub() adm.btnLiquidarHR.PerformClick())
