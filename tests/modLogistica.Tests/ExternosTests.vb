@@ -186,7 +186,7 @@ Public Class ExternosTests
     ''' <summary>A sheet with one invoice to a client with an SMS phone and one to a client without.</summary>
     Private Function HojaDespachada() As hoja_ruta
         Dim v As New vehiculo With {.chapa = "AA001BB"} : v.Insert(conn, Nothing)
-        Dim hr As New hoja_ruta With {.nro = CStr(New Random().Next(100000, 999999)), .fechahora = Date.Now, .vehiculo_id = v.id, .chofer_id = 1}
+        Dim hr As New hoja_ruta With {.nro = "0001-" & New Random().Next(10000000, 99999999), .fechahora = Date.Now, .vehiculo_id = v.id, .chofer_id = 1}
         hr.Insert(conn, Nothing)
         Dim cs As New cliente_sucursal With {.direccion = "San Martin 450", .latitud = -31.4, .longitud = -64.2} : cs.Insert(conn, Nothing)
         For Each conTel In {True, False}

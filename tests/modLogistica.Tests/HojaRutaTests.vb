@@ -226,8 +226,9 @@ Partial Public Class HojaRutaTests
     End Function
 
 
-    Private Shared Function AbrirAdm(hr As hoja_ruta) As FrmAdmHojaDeRuta
-        Dim frm = CType(Inicio.Abrir("FrmAdmHojaDeRuta"), FrmAdmHojaDeRuta)
+    ''' <summary>Opens the admin screen (or takes the one given, whose grid a closed dialog reloaded) on the sheet.</summary>
+    Private Shared Function AbrirAdm(hr As hoja_ruta, Optional frm As FrmAdmHojaDeRuta = Nothing) As FrmAdmHojaDeRuta
+        If frm Is Nothing Then frm = CType(Inicio.Abrir("FrmAdmHojaDeRuta"), FrmAdmHojaDeRuta)
         frm.Show()
         Dim fila = frm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id)
         frm.dgvHojaRuta.CurrentCell = fila.Cells(0)
@@ -369,6 +370,7 @@ Partial Public Class HojaRutaTests
         Dim frm = AbrirAdm(hr)
         Dim vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnNuevaHR.PerformClick())
         Assert.Contains(vistos, Function(v) v.StartsWith(New FrmHojaDeRuta().Text))
+        frm = AbrirAdm(hr, frm)
         vistos = Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnModificarHoja.PerformClick())
         Assert.Contains(vistos, Function(v) v.StartsWith(New FrmHojaDeRuta().Text))
         frm.Close()

@@ -249,12 +249,14 @@ Public Class LiquidacionTests
         adm.Show()
         adm.dtpDesdeHoja.Value = Date.Today.AddDays(-3)
         adm.GetType.GetMethod("lklDespachadas_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(adm, {Nothing, Nothing})
-        adm.dgvHojaRuta.CurrentCell = adm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
+        Dim elegir = Sub() adm.dgvHojaRuta.CurrentCell = adm.dgvHojaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, hoja_ruta).id = hr.id).Cells(0)
+        elegir()
         Dim abiertos As New List(Of String)
         Aceptando(Of FrmAdmLiqHojaRuta)(Sub(f)
                                             abiertos.Add(f.tbpDescarga.Controls.OfType(Of FrmDescargarHojaRuta).Count & " " & f.lblSucNro.Text & f.txtNumero.Text)
                                             f.Close()
                                         End Sub, Sub() adm.btnDescargarHR.PerformClick())
+        elegir() ' the grid was reloaded when the unloading closed
         Dim espera = 0
         Aceptando(Of FrmHojaRutaLiquidar)(Sub(f)
                                               ' The dialog may show before its Load has bound the grid.
