@@ -346,4 +346,74 @@ Public Class PresupuestosTests
         Assert.Equal(suc.id, p.Presupuesto.cliente_sucursal_id)
     End Sub
 
+    ''' <summary>The vehicle quote form as the menu opens it, with the client's vehicle (and a recent check-in) and one job loaded.</summary>
+    Private Function FormVehiculo(cli As cliente, precio As Decimal, Optional conVueltaAuto As Boolean = True) As FrmPresupuestoVehiculo
+        Dim v = NuevoVehiculo(cli)
+        If conVueltaAuto Then Nuevo(Of vehiculo_estado)(Sub(x)
+                                                            x.vehiculo_id = v.id
+                                                            x.fechahora = Now
+                                                        End Sub)
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoVehiculo"), FrmPresupuestoVehiculo)
+        frm.Show()
+        frm.txtPatente.Text = v.chapa
+        Aceptar(Sub() Tecla(frm.txtPatente, Keys.Enter))
+        frm.txtTrabajo.Text = NuevoTrabajo(precio).nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Return frm
+    End Function
+
+    Private Shared Sub CerrarReportes()
+        For Each f In Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList : f.Close() : Next
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_vehiculo_guarda_y_genera_la_orden_de_trabajo()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim frm = FormVehiculo(cli, 700)
+        Dim nro = frm.lblNroPresup.Text
+        Dim vistos = Aceptar(Sub() frm.btnGenerarOrden.PerformClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.True(p IsNot Nothing, String.Join(" | ", vistos))
+        Dim o = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
+        Assert.True(o IsNot Nothing, String.Join(" | ", vistos))
+        Assert.Equal(p.vehiculo_id, o.vehiculo_id)
+        Assert.Equal(700D, o.v_precioTotal)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    ''' <summary>Runs the action doing the step on each modal T that opens meanwhile.</summary>
+    Private Shared Sub Aceptando(Of T As Form)(paso As Action(Of T), accion As Action)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible AndAlso x.Modal).ToList
+                                    paso(f)
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            accion()
+        Finally
+            tm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Vuelta_al_auto_nueva_se_carga_en_su_editor_y_se_guarda_con_el_presupuesto()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim frm = FormVehiculo(cli, 500, False)
+        Dim nro = frm.lblNroPresup.Text
+        Aceptando(Of FrmVehiculoEstado)(Sub(f)
+                                            f.txtkmActual.Text = "42000"
+                                            f.btnAceptar.PerformClick()
+                                        End Sub, Sub() frm.btnVueltaAuto.PerformClick())
+        Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Dim ve = p.VehiculoEstadoPresupuesto.Vehiculo_estado
+        Assert.Equal(42000D, ve.km_actual)
+        Assert.Equal(p.vehiculo_id, ve.vehiculo_id)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
 End Class
