@@ -416,4 +416,60 @@ Public Class PresupuestosTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Orden_agil_desde_presupuesto_queda_supervisada_y_avisa_por_SMS()
+        Dim cli = NuevoCliente("Cliente ", True)
+        Dim tel = Nuevo(Of telefono)(Sub(x)
+                                         x.entidad_id = cli.entidad_id
+                                         x.cod_area = "0351"
+                                         x.numero = "15" & New Random().Next(1000000, 9999999)
+                                     End Sub)
+        parametro.GetValor("USA_SMS_ORDEN_SUPERVISADA", "NO", "prueba")
+        EntidadBase.Ejecutar("UPDATE parametro SET valor = 'SI' WHERE nombre = 'USA_SMS_ORDEN_SUPERVISADA'", conn, Nothing)
+        Dim frm = FormVehiculo(cli, 900)
+        Dim desde = Date.Now.AddSeconds(-1)
+        Dim vistos As List(Of String)
+        Try
+            vistos = Aceptar(Sub() frm.btnGenerarOrdenAgil.PerformClick())
+        Finally
+            EntidadBase.Ejecutar("UPDATE parametro SET valor = 'NO' WHERE nombre = 'USA_SMS_ORDEN_SUPERVISADA'", conn, Nothing)
+        End Try
+        Dim o = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
+        Assert.True(o IsNot Nothing, String.Join(" | ", vistos))
+        Assert.Equal("SUPERVISADA", o.v_Estado)
+        Dim sms = IO.Directory.GetFiles(SmsGateway.Registro.Carpeta).Where(Function(f) IO.File.GetLastWriteTime(f) >= desde).Select(Function(f) IO.File.ReadAllText(f))
+        Assert.Contains(sms, Function(x) x.Contains("telefono=351" & tel.numero) AndAlso x.Contains(o.nro_orden))
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_equipo_pide_su_estado_guarda_y_genera_la_orden()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim eq = NuevoEquipo(cli)
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
+        frm.Show()
+        Dim nro = frm.lblNroPresup.Text
+        frm.txtEquipo.Text = eq.codigo
+        Aceptar(Sub() Tecla(frm.txtEquipo, Keys.Enter))
+        frm.txtTrabajo.Text = NuevoTrabajo(350).nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Dim servicio = Date.Today.AddMonths(6)
+        Dim vistos As New List(Of String)
+        Aceptando(Of FrmEquipoEstado)(Sub(f)
+                                          f.dtpProximoServicio.Checked = True
+                                          f.dtpProximoServicio.Value = servicio
+                                          f.btnAceptar.PerformClick()
+                                      End Sub, Sub() vistos = Aceptar(Sub() frm.btnGenerarOrden.PerformClick()))
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.True(p IsNot Nothing, String.Join(" | ", vistos))
+        Assert.Equal(servicio, p.EquipoEstadoPresupuesto.Equipo_estado.proximo_servicio)
+        Assert.Equal(eq.id, p.EquipoEstadoPresupuesto.Equipo_estado.equipo_id)
+        Dim o = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
+        Assert.Equal(eq.id, o.equipo_id)
+        Assert.Equal(350D, o.v_precioTotal)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
 End Class
