@@ -28,7 +28,11 @@ Public Class PresupuestosTests
     End Function
 
     Private Function NuevoModelo() As modelo
-        Dim ma = Nuevo(Of marca)(Sub(m) m.descripcion = "MARCA " & Codigo())
+        Dim ma = Nuevo(Of marca)(Sub(m)
+                                     m.descripcion = "MARCA " & Codigo()
+                                     m.pertenece = "VEHICULO,EQUIPO"
+                                 End Sub)
+        ClsEnumerados.Instancia.lstMarca = Nothing
         Return Nuevo(Of modelo)(Sub(m)
                                     m.nombre = "Modelo"
                                     m.marca_id = ma.id
@@ -469,6 +473,81 @@ Public Class PresupuestosTests
         Assert.Equal(eq.id, o.equipo_id)
         Assert.Equal(350D, o.v_precioTotal)
         CerrarReportes()
+        frm.Close()
+    End Sub
+
+    ''' <summary>Runs the action doing the step on each modal T that opens meanwhile, and answering Yes to any other.</summary>
+    Private Shared Sub Respondiendo(Of T As Form)(paso As Action(Of T), accion As Action)
+        Aceptando(Of Form)(Sub(f)
+                               If TypeOf f Is T Then
+                                   paso(CType(f, T))
+                               Else
+                                   f.DialogResult = DialogResult.Yes
+                                   f.Close()
+                               End If
+                           End Sub, accion)
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_vehiculo_modifica_el_vehiculo_y_lo_guarda()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim frm = FormVehiculo(cli, 100)
+        Dim nro = frm.lblNroPresup.Text
+        Respondiendo(Of FrmVehiculo)(Sub(f)
+                                         f.txtDescripcion.Text = "GRIS PLATA"
+                                         f.btnAceptarSel.PerformClick()
+                                     End Sub, Sub() frm.btnModificarVehiculo.PerformClick())
+        Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Dim v = EntidadBase.FillOne(Of vehiculo)("SELECT * FROM vehiculo WHERE id = @p0", conn, Nothing, p.vehiculo_id)
+        Assert.Equal("GRIS PLATA", v.descripcion)
+        Assert.True(v.modelo_id > 0)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_vehiculo_modifica_el_cliente_y_sus_telefonos()
+        Dim cli = NuevoCliente("Cliente ", True)
+        Dim tel = Nuevo(Of telefono)(Sub(x)
+                                         x.entidad_id = cli.entidad_id
+                                         x.cod_area = "0351"
+                                         x.numero = "4111111"
+                                     End Sub)
+        Dim frm = FormVehiculo(cli, 100)
+        Respondiendo(Of modEntidad.FrmAsociado)(Sub(f)
+                                                    f.txtApeyNom.Text = "Gomez Ana " & cli.id
+                                                    f.btnAceptar.PerformClick()
+                                                End Sub, Sub() frm.btnModificarCliente.PerformClick())
+        Assert.Equal("Gomez Ana " & cli.id, frm.lblCliente.Text)
+        Assert.Equal("Gomez Ana " & cli.id, EntidadBase.FillOne(Of cliente)("SELECT * FROM cliente WHERE id = @p0", conn, Nothing, cli.id).ApeyNom)
+
+        Respondiendo(Of modWebServices.FrmTelefonoSeleccion)(Sub(f)
+                                                                 f.dgvTelefonos.Rows(0).Cells("colNumero").Value = "4222222"
+                                                                 f.Close()
+                                                             End Sub, Sub() frm.GetType.GetMethod("LinkLblTelefono_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.LinkLblTelefono, Nothing}))
+        Assert.Equal("4222222", EntidadBase.FillOne(Of telefono)("SELECT * FROM telefono WHERE id = @p0", conn, Nothing, tel.id).numero)
+        Assert.Contains("4222222", frm.LinkLblTelefono.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_vehiculo_muestra_las_ordenes_recientes_del_vehiculo()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim v = NuevoVehiculo(cli)
+        Dim o = Nuevo(Of orden)(Sub(x)
+                                    x.nro_orden = Codigo()
+                                    x.vehiculo_id = v.id
+                                    x.cliente_id = cli.id
+                                    x.fecha_hora = Now
+                                End Sub)
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoVehiculo"), FrmPresupuestoVehiculo)
+        frm.Show()
+        Assert.False(frm.dgvOrdenesTrabajo.Visible)
+        frm.txtPatente.Text = v.chapa
+        Aceptar(Sub() Tecla(frm.txtPatente, Keys.Enter))
+        Assert.True(frm.dgvOrdenesTrabajo.Visible)
+        Assert.Equal(o.id, CType(frm.dgvOrdenesTrabajo.Rows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
         frm.Close()
     End Sub
 
