@@ -314,7 +314,8 @@ Partial Public Class FrmPresupuestoEquipo
         Dim equipo As New equipo
         equipo.FillByCodigo(txtEquipo.Text, ClsVariablesSesion.Instancia.getConn)
         If equipo.id <> 0 Then
-            Cls.Presupuesto.Equipo = equipo
+            ' The same equipment keeps its object, with the data edited in FrmEquipo and not yet saved.
+            If equipo.id <> Cls.Presupuesto.Equipo.id Then Cls.Presupuesto.Equipo = equipo
             Cls.Presupuesto.equipo_id = equipo.id
             MostrarEquipo()
             ' Except for quotes from management, a found equipment replaces the client with its

@@ -551,4 +551,54 @@ Public Class PresupuestosTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Presupuesto_de_equipo_modifica_el_equipo_y_lo_guarda()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim eq = NuevoEquipo(cli)
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
+        frm.Show()
+        Dim nro = frm.lblNroPresup.Text
+        frm.txtEquipo.Text = eq.codigo
+        Aceptar(Sub() Tecla(frm.txtEquipo, Keys.Enter))
+        frm.txtTrabajo.Text = NuevoTrabajo(100).nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Respondiendo(Of FrmEquipo)(Sub(f)
+                                       f.txtDescripcion.Text = "SPLIT 3000 FRIGORIAS"
+                                       f.btnAceptarSel.PerformClick()
+                                   End Sub, Sub() frm.btnModificarEquipo.PerformClick())
+        Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.Equal(eq.id, p.equipo_id)
+        Assert.Equal("SPLIT 3000 FRIGORIAS", EntidadBase.FillOne(Of equipo)("SELECT * FROM equipo WHERE id = @p0", conn, Nothing, eq.id).descripcion)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_vehiculo_muestra_las_fotos_del_modelo()
+        parametro.GetValor("USA WEBSERVICE FOTOS", "0", "prueba")
+        EntidadBase.Ejecutar("UPDATE parametro SET valor = '1' WHERE nombre = 'USA WEBSERVICE FOTOS'", conn, Nothing)
+        Dim frm As FrmPresupuestoVehiculo = Nothing
+        Try
+            frm = FormVehiculo(NuevoCliente("Cliente "), 100)
+            Dim v = EntidadBase.FillOne(Of vehiculo)("SELECT * FROM vehiculo WHERE chapa = @p0", conn, Nothing, frm.txtPatente.Text)
+            Dim f As New foto With {.modelo_id = v.modelo_id}
+            f.setAdicional("PATH", "modelos/" & v.modelo_id)
+            f.setAdicional("NOMBRE", "frente.png")
+            Using bmp As New Bitmap(40, 30), ms As New IO.MemoryStream
+                bmp.Save(ms, Imaging.ImageFormat.Png)
+                f.fotoReal = ms.ToArray
+            End Using
+            Assert.True(modWebServices.ClsFoto.SubirWsFoto(f))
+            f.Insert(conn, Nothing)
+            frm.btnImagenes.PerformClick()
+            Assert.True(frm.frmImg.Visible)
+            Assert.Single(frm.frmImg.flpImagenes.Controls.OfType(Of PictureBox))
+        Finally
+            EntidadBase.Ejecutar("UPDATE parametro SET valor = '0' WHERE nombre = 'USA WEBSERVICE FOTOS'", conn, Nothing)
+            frm?.frmImg?.Close()
+            frm?.Close()
+        End Try
+    End Sub
+
 End Class
