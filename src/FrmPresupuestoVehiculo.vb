@@ -768,10 +768,10 @@ Public Class FrmPresupuestoVehiculo
             If dgvPresupuestoLinea.CurrentRow IsNot Nothing AndAlso .descuento <> 0 Then
                 Dim cant = ClsFacturaVta.getCantidad(Cls.PresupuestoLinea.cantidad, "Indicar Cantidad", "Indique a cuántas unidades de la línea desea indicar " & IIf(.descuento > 0, "el descuento", "el recargo"))
                 If cant > 0 Then
-                    ' The plain line to merge into is matched on producto_id and a zero descuento
-                    ' only.
+                    ' The plain line to merge into is matched on producto_id, trabajo_precio_id and a
+                    ' zero descuento.
                     Dim ya_hay_sin_prom_x_fila = Cls.Presupuesto.lstPresupuestoLinea.Exists(Function(x As presupuesto_linea) _
-                                                                                            x.producto_id = Cls.PresupuestoLinea.producto_id And
+                                                                                            x.producto_id = Cls.PresupuestoLinea.producto_id And x.trabajo_precio_id = Cls.PresupuestoLinea.trabajo_precio_id And
                                                                                             x.descuento = 0)
 
                     ' A partial removal moves cant units to a plain line and keeps the promotion
@@ -780,7 +780,7 @@ Public Class FrmPresupuestoVehiculo
                     If cant <> Cls.PresupuestoLinea.cantidad Then
                         If ya_hay_sin_prom_x_fila Then
                             With Cls.Presupuesto.lstPresupuestoLinea.Find(Function(x As presupuesto_linea) _
-                                                                                            x.producto_id = Cls.PresupuestoLinea.producto_id And
+                                                                                            x.producto_id = Cls.PresupuestoLinea.producto_id And x.trabajo_precio_id = Cls.PresupuestoLinea.trabajo_precio_id And
                                                                                             x.descuento = 0)
                                 .cantidad += cant
                             End With
@@ -814,7 +814,7 @@ Public Class FrmPresupuestoVehiculo
                             ' Cls.PresupuestoLinea is still the line that loses its promotion, and
                             ' it is removed once its units are merged.
                             With Cls.Presupuesto.lstPresupuestoLinea.Find(Function(x As presupuesto_linea) _
-                                                                                            x.producto_id = Cls.PresupuestoLinea.producto_id And
+                                                                                            x.producto_id = Cls.PresupuestoLinea.producto_id And x.trabajo_precio_id = Cls.PresupuestoLinea.trabajo_precio_id And
                                                                                             x.descuento = 0)
                                 .cantidad += Cls.PresupuestoLinea.cantidad
 

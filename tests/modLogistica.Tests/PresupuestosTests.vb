@@ -601,4 +601,33 @@ Public Class PresupuestosTests
         End Try
     End Sub
 
+    Private Shared Function Total(dgv As DataGridView) As Decimal
+        Return dgv.Rows.Cast(Of DataGridViewRow).Sum(Function(r) CType(r.DataBoundItem, presupuesto_linea).vTotalLinea)
+    End Function
+
+    <Fact>
+    Public Sub Descuento_en_una_linea_de_trabajo_se_aplica_y_se_quita_sin_tocar_otra_linea()
+        Dim frm = FormVehiculo(NuevoCliente("Cliente "), 100)
+        frm.txtTrabajo.Text = NuevoTrabajo(300).nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Dim pr = Nuevo(Of promocion)(Sub(x) x.tipo = "NORMAL")
+        Dim pl = Nuevo(Of promocion_linea)(Sub(x)
+                                               x.promocion_id = pr.id
+                                               x.descripcion = "DESC " & Codigo()
+                                               x.tipo = "PORCENTAJE"
+                                               x.descuento = 10
+                                           End Sub)
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(1).Cells(0)
+        Aceptando(Of modVentas.DlgPromocion)(Sub(d)
+                                                 d.lstPromociones.SelectedItem = d.lstPromociones.Items.Cast(Of promocion_linea).Single(Function(x) x.id = pl.id)
+                                                 d.btnAceptar.PerformClick()
+                                             End Sub, Sub() frm.btnDescuento.PerformClick())
+        Assert.Equal(370D, Total(frm.dgvPresupuestoLinea))
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(1).Cells(0)
+        frm.btnQuitarPromo.PerformClick()
+        Assert.Equal(400D, Total(frm.dgvPresupuestoLinea))
+        Assert.Equal(2, frm.dgvPresupuestoLinea.RowCount)
+        frm.Close()
+    End Sub
+
 End Class
