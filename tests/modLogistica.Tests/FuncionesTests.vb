@@ -1,6 +1,7 @@
 Imports modFunciones
 Imports Xunit
 
+<Collection("db")>
 Public Class FuncionesTests
 
     <Fact>
