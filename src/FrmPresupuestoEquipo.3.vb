@@ -322,7 +322,7 @@ Partial Public Class FrmPresupuestoEquipo
             ' active client.
             If Not presupuestoDeGestion Then
                 Cls.Presupuesto.Cliente = equipo.ClienteActivo
-                Cls.Presupuesto.entidad_id = equipo.ClienteActivo.entidad_id
+                Cls.Presupuesto.entidad_id = equipo.ClienteActivo.id
             End If
             ' A branch is chosen only when none is set yet.
             If Cls.Presupuesto.cliente_sucursal_id = 0 Then

@@ -421,7 +421,7 @@ Public Class PresupuestosTests
     End Sub
 
     <Fact>
-    Public Sub Orden_agil_desde_presupuesto_queda_supervisada_y_avisa_por_SMS()
+    Public Sub Orden_agil_desde_presupuesto_de_vehiculo_y_de_equipo_queda_supervisada_y_avisa_por_SMS()
         Dim cli = NuevoCliente("Cliente ", True)
         Dim tel = Nuevo(Of telefono)(Sub(x)
                                          x.entidad_id = cli.entidad_id
@@ -430,34 +430,47 @@ Public Class PresupuestosTests
                                      End Sub)
         parametro.GetValor("USA_SMS_ORDEN_SUPERVISADA", "NO", "prueba")
         EntidadBase.Ejecutar("UPDATE parametro SET valor = 'SI' WHERE nombre = 'USA_SMS_ORDEN_SUPERVISADA'", conn, Nothing)
-        Dim frm = FormVehiculo(cli, 900)
         Dim desde = Date.Now.AddSeconds(-1)
-        Dim vistos As List(Of String)
+        Dim frm = FormVehiculo(cli, 900)
+        Dim frmEq = FormEquipo(NuevoEquipo(cli), 400)
         Try
-            vistos = Aceptar(Sub() frm.btnGenerarOrdenAgil.PerformClick())
+            Aceptar(Sub() frm.btnGenerarOrdenAgil.PerformClick())
+            Aceptando(Of FrmEquipoEstado)(Sub(f)
+                                              f.dtpProximoServicio.Checked = True
+                                              f.btnAceptar.PerformClick()
+                                          End Sub, Sub() Aceptar(Sub() frmEq.btnGenerarOrdenAgil.PerformClick()))
         Finally
             EntidadBase.Ejecutar("UPDATE parametro SET valor = 'NO' WHERE nombre = 'USA_SMS_ORDEN_SUPERVISADA'", conn, Nothing)
         End Try
-        Dim o = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
-        Assert.True(o IsNot Nothing, String.Join(" | ", vistos))
-        Assert.Equal("SUPERVISADA", o.v_Estado)
+        Dim ordenes = EntidadBase.FillList(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
+        Assert.Equal(2, ordenes.Count)
         Dim sms = IO.Directory.GetFiles(SmsGateway.Registro.Carpeta).Where(Function(f) IO.File.GetLastWriteTime(f) >= desde).Select(Function(f) IO.File.ReadAllText(f))
-        Assert.Contains(sms, Function(x) x.Contains("telefono=351" & tel.numero) AndAlso x.Contains(o.nro_orden))
+        For Each o In ordenes
+            Assert.Equal("SUPERVISADA", o.v_Estado)
+            Assert.Contains(sms, Function(x) x.Contains("telefono=351" & tel.numero) AndAlso x.Contains(o.nro_orden))
+        Next
         CerrarReportes()
         frm.Close()
+        frmEq.Close()
     End Sub
+
+    ''' <summary>The equipment quote form as the menu opens it, with the equipment (and so its client) and one job loaded.</summary>
+    Private Function FormEquipo(eq As equipo, precio As Decimal) As FrmPresupuestoEquipo
+        Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
+        frm.Show()
+        frm.txtEquipo.Text = eq.codigo
+        Aceptar(Sub() Tecla(frm.txtEquipo, Keys.Enter))
+        frm.txtTrabajo.Text = NuevoTrabajo(precio).nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        Return frm
+    End Function
 
     <Fact>
     Public Sub Presupuesto_de_equipo_pide_su_estado_guarda_y_genera_la_orden()
         Dim cli = NuevoCliente("Cliente ")
         Dim eq = NuevoEquipo(cli)
-        Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
-        frm.Show()
+        Dim frm = FormEquipo(eq, 350)
         Dim nro = frm.lblNroPresup.Text
-        frm.txtEquipo.Text = eq.codigo
-        Aceptar(Sub() Tecla(frm.txtEquipo, Keys.Enter))
-        frm.txtTrabajo.Text = NuevoTrabajo(350).nro_trabajo
-        Tecla(frm.txtTrabajo, Keys.Enter)
         Dim servicio = Date.Today.AddMonths(6)
         Dim vistos As New List(Of String)
         Aceptando(Of FrmEquipoEstado)(Sub(f)
@@ -555,13 +568,8 @@ Public Class PresupuestosTests
     Public Sub Presupuesto_de_equipo_modifica_el_equipo_y_lo_guarda()
         Dim cli = NuevoCliente("Cliente ")
         Dim eq = NuevoEquipo(cli)
-        Dim frm = CType(Inicio.Abrir("FrmPresupuestoEquipo"), FrmPresupuestoEquipo)
-        frm.Show()
+        Dim frm = FormEquipo(eq, 100)
         Dim nro = frm.lblNroPresup.Text
-        frm.txtEquipo.Text = eq.codigo
-        Aceptar(Sub() Tecla(frm.txtEquipo, Keys.Enter))
-        frm.txtTrabajo.Text = NuevoTrabajo(100).nro_trabajo
-        Tecla(frm.txtTrabajo, Keys.Enter)
         Respondiendo(Of FrmEquipo)(Sub(f)
                                        f.txtDescripcion.Text = "SPLIT 3000 FRIGORIAS"
                                        f.btnAceptarSel.PerformClick()
@@ -627,6 +635,38 @@ Public Class PresupuestosTests
         frm.btnQuitarPromo.PerformClick()
         Assert.Equal(400D, Total(frm.dgvPresupuestoLinea))
         Assert.Equal(2, frm.dgvPresupuestoLinea.RowCount)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Nota_en_la_linea_y_descuento_al_total_se_guardan_con_el_presupuesto()
+        Dim frm = FormVehiculo(NuevoCliente("Cliente "), 500)
+        Dim nro = frm.lblNroPresup.Text
+        Dim tp = NuevoTrabajo(200)
+        EntidadBase.Ejecutar("UPDATE trabajo_precio SET marca = 'DESCRIPCION MODIFICABLE' WHERE id = @p0", conn, Nothing, tp.id)
+        frm.txtTrabajo.Text = tp.nro_trabajo
+        Tecla(frm.txtTrabajo, Keys.Enter)
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(1).Cells(0)
+        Aceptando(Of modFunciones.FrmIngresar)(Sub(f)
+                                                   f.txtValor.Text = "Alineación y balanceo de las 4 ruedas"
+                                                   f.btnAceptar.PerformClick()
+                                               End Sub, Sub() frm.btnModificarDescripcion.PerformClick())
+        Dim pl = Nuevo(Of promocion_linea)(Sub(x)
+                                               x.promocion_id = Nuevo(Of promocion)(Sub(y) y.tipo = "GARANTIA").id
+                                               x.descripcion = "BONIF " & Codigo()
+                                               x.tipo = "FIJO"
+                                               x.descuento = 50
+                                           End Sub)
+        Aceptando(Of modVentas.DlgPromocion)(Sub(d)
+                                                 d.lstPromociones.SelectedItem = d.lstPromociones.Items.Cast(Of promocion_linea).Single(Function(x) x.id = pl.id)
+                                                 d.btnAceptar.PerformClick()
+                                             End Sub, Sub() frm.btnAgregarDescuentos.PerformClick())
+        Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.Equal(650D, p.vPrecioTotal)
+        Assert.Contains(p.lstPresupuestoLinea, Function(l) l.trabajo_precio_id = tp.id AndAlso l.descripcion = "Alineación y balanceo de las 4 ruedas")
+        Assert.Contains(p.lstPresupuestoLinea, Function(l) l.promocion_linea_id = pl.id AndAlso l.descuento = 50D)
+        CerrarReportes()
         frm.Close()
     End Sub
 
