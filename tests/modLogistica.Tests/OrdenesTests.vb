@@ -196,8 +196,8 @@ Public Class OrdenesTests
         Next
     End Sub
     ''' <summary>The order taken to the state given (state lines written as the screen writes them; jobs done by user 1).</summary>
-    Private Function OrdenEn(estado As String) As orden
-        Dim o = NuevaOrden()
+    Private Function OrdenEn(estado As String, Optional cli As cliente = Nothing) As orden
+        Dim o = NuevaOrden(1, cli)
         EntidadBase.Ejecutar("UPDATE orden_trabajo SET usuario_id = 1 WHERE orden_id = @p0", conn, Nothing, o.id)
         Dim cls As New ClsServicios
         cls.Orden = o
@@ -294,6 +294,59 @@ Public Class OrdenesTests
         Assert.Equal(pl.id, ot.promocion_linea_cliente_id)
         Assert.Equal(ot.precio_pactado, ot.bonificacion_cliente)
         frm.Close()
+    End Sub
+
+    Private Sub Ajustar(nombre As String, valor As String)
+        parametro.GetValor(nombre, valor, "prueba")
+        EntidadBase.Ejecutar("UPDATE parametro SET valor = @p0 WHERE nombre = @p1", conn, Nothing, valor, nombre)
+    End Sub
+
+    ''' <summary>A client that is its entity (same id, a free one), with an e-mail and a phone for messages.</summary>
+    Private Function ClienteConContacto() As cliente
+        Dim id = CInt(EntidadBase.Escalar("SELECT GREATEST((SELECT IFNULL(MAX(id),0) FROM cliente), (SELECT IFNULL(MAX(id),0) FROM entidad)) + 1", conn, Nothing))
+        Dim ent As New entidad With {.id = id, .ApeyNom = "Cliente OT " & id, .email = "ot" & id & "@example.com"}
+        ent.Insert(conn, Nothing)
+        Call New telefono With {.entidad_id = id, .cod_area = "0351", .numero = "154" & id.ToString("000000"), .mensajes_default = True}.Insert(conn, Nothing)
+        Dim c As New cliente With {.id = id, .ApeyNom = ent.ApeyNom, .entidad_id = id}
+        c.Insert(conn, Nothing)
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub Enviar_por_mail_deja_el_mail_con_la_orden_en_la_carpeta()
+        Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "ot-mail-" & Guid.NewGuid.ToString("N"))
+        Ajustar("MAIL CARPETA ENVIO", carpeta)
+        Dim cat As New salutacion_categoria With {.descripcion = "MAIL OT"}
+        cat.setAdicional("TIPO", "ORDEN DE TRABAJO")
+        cat.Insert(conn, Nothing)
+        Call New salutacion With {.empresa_id = 1, .usuario_id = 1, .salutacion_categoria_id = cat.id, .fecha_desde = Date.Today.AddDays(-1), .fecha_hasta = Date.Today.AddDays(1), .asunto = "Su orden", .texto = "Hola [CLIENTE]"}.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+        Dim cli = ClienteConContacto()
+        Dim frm = Pantalla(OrdenEn("FINALIZADA", cli))
+        Assert.True(frm.cmsOTrabajo.Items.Contains(frm.btnEnviarMailOT))
+        Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEnviarMailOT.PerformClick())
+        Assert.True(IO.Directory.Exists(carpeta), String.Join(" / ", vistos))
+        Dim eml = IO.File.ReadAllText(IO.Directory.GetFiles(carpeta).Single)
+        Assert.Contains("To: " & cli.Entidad.email, eml)
+        Assert.Contains("application/pdf", eml)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Reenviar_SMS_de_orden_supervisada_llega_al_cliente()
+        Ajustar("USA_SMS_ORDEN_SUPERVISADA", "SI")
+        Try
+            Dim o = OrdenEn("SUPERVISADA", ClienteConContacto())
+            Dim frm = Pantalla(o)
+            GetType(FrmAdmOrdenesTrabajo).GetMethod("cmsOTrabajo_Opening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.cmsOTrabajo, New ComponentModel.CancelEventArgs})
+            Assert.True(frm.btnEnviarMensajeSupervisado.Enabled)
+            Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEnviarMensajeSupervisado.PerformClick())
+            Assert.Contains(vistos, Function(v) v.Contains("OT " & o.nro_orden & ": OK"))
+            Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM orden_caracteristica oc JOIN caracteristica c ON c.id = oc.caracteristica_id WHERE oc.orden_id = @p0 AND c.tipo = 'ORDEN.SMS_ENVIADO'", conn, Nothing, o.id)))
+            frm.Close()
+        Finally
+            Ajustar("USA_SMS_ORDEN_SUPERVISADA", "NO")
+        End Try
     End Sub
 
 End Class
