@@ -301,14 +301,14 @@ Public Class OrdenesTests
         EntidadBase.Ejecutar("UPDATE parametro SET valor = @p0 WHERE nombre = @p1", conn, Nothing, valor, nombre)
     End Sub
 
-    ''' <summary>A client that is its entity (same id, a free one), with an e-mail and a phone for messages.</summary>
+    ''' <summary>A client that is its entity (the entity takes the client's id, one no entity has), with an e-mail and a phone for messages.</summary>
     Private Function ClienteConContacto() As cliente
-        Dim id = CInt(EntidadBase.Escalar("SELECT GREATEST((SELECT IFNULL(MAX(id),0) FROM cliente), (SELECT IFNULL(MAX(id),0) FROM entidad)) + 1", conn, Nothing))
-        Dim ent As New entidad With {.id = id, .ApeyNom = "Cliente OT " & id, .email = "ot" & id & "@example.com"}
-        ent.Insert(conn, Nothing)
-        Call New telefono With {.entidad_id = id, .cod_area = "0351", .numero = "154" & id.ToString("000000"), .mensajes_default = True}.Insert(conn, Nothing)
-        Dim c As New cliente With {.id = id, .ApeyNom = ent.ApeyNom, .entidad_id = id}
-        c.Insert(conn, Nothing)
+        Dim c As cliente
+        Do
+            c = NuevoCliente()
+        Loop While entidad.FillById(c.id, conn) IsNot Nothing
+        Call New entidad With {.id = c.id, .ApeyNom = c.ApeyNom, .email = "ot" & c.id & "@example.com"}.Insert(conn, Nothing)
+        Call New telefono With {.entidad_id = c.id, .cod_area = "0351", .numero = "154" & c.id.ToString("000000"), .mensajes_default = True}.Insert(conn, Nothing)
         Return c
     End Function
 
@@ -347,6 +347,96 @@ Public Class OrdenesTests
         Finally
             Ajustar("USA_SMS_ORDEN_SUPERVISADA", "NO")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Regenerar_PDF_lo_sube_al_servicio_de_fotos()
+        Ajustar("USA WEBSERVICE FOTOS", "1")
+        Try
+            Dim o = OrdenEn("EN CURSO")
+            Dim frm = Pantalla(o)
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnRegenerarArchivo.PerformClick())
+            Dim f = EntidadBase.FillOne(Of foto)("SELECT * FROM foto WHERE orden_id = @p0", conn, Nothing, o.id)
+            Assert.Equal($"OT {o.nro_orden}.pdf", f.vAdicNombreArchivo)
+            modWebServices.ClsFoto.GetWsFotosReales(New List(Of foto) From {f}, False)
+            Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(f.fotoReal, 0, 4))
+            frm.Close()
+        Finally
+            Ajustar("USA WEBSERVICE FOTOS", "0")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Ver_vuelta_al_auto_muestra_la_de_su_presupuesto()
+        Dim o = OrdenEn("EN CURSO")
+        Dim ve As New vehiculo_estado With {.vehiculo_id = o.vehiculo_id, .fechahora = Now, .km_actual = 42000}
+        ve.Insert(conn, Nothing)
+        Dim p As New presupuesto With {.entidad_id = o.cliente_id, .vehiculo_id = o.vehiculo_id, .fechahora = Now}
+        p.Insert(conn, Nothing)
+        Dim pl As New presupuesto_linea With {.presupuesto_id = p.id, .cantidad = 1}
+        pl.Insert(conn, Nothing)
+        Call New vehiculo_estado_presupuesto With {.vehiculo_estado_id = ve.id, .presupuesto_id = p.id}.Insert(conn, Nothing)
+        EntidadBase.Ejecutar("UPDATE orden_trabajo SET presupuesto_linea_id = @p0 WHERE orden_id = @p1", conn, Nothing, pl.id, o.id)
+        Dim frm = Pantalla(o)
+        frm.btnVueltaAuto.PerformClick()
+        Dim va = Application.OpenForms.OfType(Of FrmVehiculoEstado).Last
+        Assert.Equal("42000", CDec(va.txtkmActual.Text).ToString("0"))
+        va.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Ver_estados_del_equipo_se_abre_en_el_de_la_orden()
+        Dim o = OrdenEn("EN CURSO")
+        Dim eq As New equipo With {.codigo = "EQ" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper}
+        eq.Insert(conn, Nothing)
+        Dim est As New equipo_estado With {.equipo_id = eq.id, .fechahora = Now}
+        est.Insert(conn, Nothing)
+        Call New equipo_estado_operacion With {.equipo_estado_id = est.id, .orden_id = o.id}.Insert(conn, Nothing)
+        EntidadBase.Ejecutar("UPDATE orden SET vehiculo_id = 0, equipo_id = @p0 WHERE id = @p1", conn, Nothing, eq.id, o.id)
+        Dim frm = Pantalla(o)
+        frm.btnEstadosEquipo.PerformClick()
+        Dim ee = Application.OpenForms.OfType(Of FrmEquipoEstado).Last
+        Assert.Equal(est.id, CType(ee.dgvEquipoEstado.CurrentRow.DataBoundItem, equipo_estado).id)
+        ee.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Fotos_de_la_orden_se_agregan_y_se_ven()
+        Dim o = OrdenEn("EN CURSO")
+        Dim archivo = IO.Path.Combine(IO.Path.GetTempPath(), "ot-foto-" & Guid.NewGuid.ToString("N") & ".png")
+        Using bmp As New Bitmap(20, 10) : bmp.Save(archivo, Imaging.ImageFormat.Png) : End Using
+        Dim frm = Pantalla(o)
+        ConModal(Of modImagenes.FrmImagenesOrden)(Sub(f)
+                                                     f.AgregarArchivos({archivo})
+                                                     f.Close()
+                                                 End Sub, DialogResult.OK, Sub() frm.btnVerFotos.PerformClick())
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM foto WHERE orden_id = @p0", conn, Nothing, o.id)))
+        Dim vistas = 0
+        ConModal(Of modImagenes.FrmImagenesOrden)(Sub(f)
+                                                     vistas = f.flpImagenes.Controls.Count
+                                                     f.Close()
+                                                 End Sub, DialogResult.OK, Sub() frm.btnVerFotos.PerformClick())
+        Assert.Equal(1, vistas)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Ubicacion_del_vehiculo_centra_el_mapa_en_la_orden()
+        Dim o = OrdenEn("EN CURSO")
+        o.setAdicional("latitud", "-27.47")
+        o.setAdicional("longitud", "-58.83")
+        o.Update(conn, Nothing)
+        Dim frm = Pantalla(o)
+        Dim pos As GMap.NET.PointLatLng
+        ConModal(Of FrmMapaInfo)(Sub(f)
+                                     pos = f.myMap.Position
+                                     f.Close()
+                                 End Sub, DialogResult.OK, Sub() frm.btnVerUbicacionDelVehiculo.PerformClick())
+        Assert.Equal(-27.47, pos.Lat, 2)
+        Assert.Equal(-58.83, pos.Lng, 2)
+        frm.Close()
     End Sub
 
 End Class
