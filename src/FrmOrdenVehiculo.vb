@@ -82,6 +82,7 @@ Public Class FrmOrdenVehiculo
         Dim cEsti As New modEstilos.ClsEstilo(Nothing)
         cEsti.AplicarEstilo(Me, False)
         cEsti.AddHotKey(Me, btnTraerPresupuesto, "BUSCAR", "Buscar presupuestos")
+        modEstilos.ClsEstilo.EnlazarGrillas(Me)
 
         ' Only the designer columns are shown; they bind through DataPropertyName. The grid is
         ' bound before CargarOrden so its first ActualizarSource raises DataBindingComplete.
@@ -1271,6 +1272,7 @@ Public Class FrmOrdenVehiculo
                 Dim cantNueva As Decimal = cantOriginal - iCantModif
                 Dim oOPCantNueva As orden_producto_stk = lstOP.Last.Clone
                 oOPCantNueva.cantidad = cantNueva
+                oOPCantNueva.ProductoCantidad.cantidad = cantNueva
                 oOPCantNueva.EstadoFila = "N"
                 For Each oRow In lstOP
                     If oRow.vAnulado = False Then oRow.EstadoFila = "D"

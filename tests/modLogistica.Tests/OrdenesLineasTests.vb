@@ -10,15 +10,15 @@ Partial Public Class OrdenesTests
     End Function
 
     ''' <summary>A deposit of the branch holding one unit of a new stock product; the orders deposit is another new one (parameter DEPOSITO ORDEN TRABAJO).</summary>
-    Private Function UnidadEnDeposito(ByRef dep As deposito, ByRef depOT As deposito) As producto_stk
+    Private Function UnidadEnDeposito(ByRef dep As deposito, ByRef depOT As deposito, Optional pr As producto = Nothing) As producto_stk
         dep = New deposito With {.nombre = "Depósito " & Id6(), .sucursal_id = 1}
         dep.Insert(conn, Nothing)
         depOT = New deposito With {.nombre = "Depósito OT " & Id6(), .sucursal_id = 1}
         depOT.Insert(conn, Nothing)
         parametro.GetValor("DEPOSITO ORDEN TRABAJO", 0, "", 1)
         EntidadBase.Ejecutar("UPDATE parametro SET valor = @p0 WHERE nombre = 'DEPOSITO ORDEN TRABAJO' AND sucursal_id = 1", conn, Nothing, depOT.id)
-        Dim pr As New producto With {.descripcion = "Batería", .cod_bar = "P" & Id6(), .es_producto_stk = True, .precio = 500}
-        pr.Insert(conn, Nothing)
+        If pr Is Nothing Then pr = New producto With {.descripcion = "Batería", .cod_bar = "P" & Id6(), .es_producto_stk = True, .precio = 500}
+        If pr.id = 0 Then pr.Insert(conn, Nothing)
         Dim ps As New producto_stk With {.producto_id = pr.id, .nro_serie = "S" & Id6()}
         ps.Insert(conn, Nothing)
         Call New movimiento With {.fechahora = Now.AddMinutes(-5), .movimiento_estado_id = movimiento_estado.getIdEstado("INGRESO - COMPRA", "INGRESO"), .producto_stk_id = ps.id,
@@ -62,6 +62,122 @@ Partial Public Class OrdenesTests
         Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnLiberarStockBloqueado.PerformClick())
         Assert.Equal(dep.id, lugar())
         Assert.Contains(vistos, Function(v) v.Contains("Se liberaron 1"))
+        frm.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Answers each modal that opens during the action: FrmIngresar takes the next value given, DlgPromocion
+    ''' the promotion given, a list its first row; any other closes with Yes. Returns the captions seen.
+    ''' </summary>
+    Private Shared Function Contestar(accion As Action, promo As promocion_linea, ParamArray valores As String()) As List(Of String)
+        Dim vistos As New List(Of String), i = 0
+        Dim previos = Application.OpenForms.Cast(Of Form).ToList
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f In Application.OpenForms.Cast(Of Form).ToList
+                                    If previos.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
+                                    previos.Add(f)
+                                    vistos.Add(f.Text)
+                                    Dim frm = f
+                                    If TypeOf f Is modFunciones.FrmIngresar AndAlso i < valores.Length Then
+                                        CType(f, modFunciones.FrmIngresar).txtValor.Text = valores(i)
+                                        i += 1
+                                        f.BeginInvoke(Sub() CType(frm, modFunciones.FrmIngresar).btnAceptar.PerformClick())
+                                    ElseIf TypeOf f Is modVentas.DlgPromocion Then
+                                        Dim d = CType(f, modVentas.DlgPromocion)
+                                        d.lstPromociones.SelectedItem = d.lstPromociones.Items.Cast(Of promocion_linea).First(Function(x) x.id = promo.id)
+                                        d.btnAceptar.PerformClick()
+                                    ElseIf TypeOf f Is modFunciones.FrmGrillaConBuscador Then
+                                        CType(f, modFunciones.FrmGrillaConBuscador).btnAceptar.PerformClick()
+                                    ElseIf TypeOf f Is modStock.DlgProductoExistencias Then
+                                        f.BeginInvoke(Sub() CType(frm, modStock.DlgProductoExistencias).btnAceptar.PerformClick())
+                                    Else
+                                        f.DialogResult = DialogResult.Yes
+                                        f.Close()
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            accion()
+        Finally
+            tm.Stop()
+            tm.Dispose()
+        End Try
+        Return vistos
+    End Function
+
+    Private Function Promo(tipo As String, descuento As Decimal) As promocion_linea
+        Dim pr As New promocion With {.descripcion = "Promo " & Id6(), .tipo = tipo}
+        pr.Insert(conn, Nothing)
+        Dim pl As New promocion_linea With {.promocion_id = pr.id, .descripcion = pr.descripcion, .tipo = "PORCENTAJE", .descuento = descuento}
+        pl.Insert(conn, Nothing)
+        Return pl
+    End Function
+
+    ''' <summary>Makes the grid row of the line (job or product) the current one.</summary>
+    Private Shared Sub Fila(dgv As DataGridView, trabajoId As Integer, productoId As Integer)
+        dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) (trabajoId > 0 AndAlso CType(r.DataBoundItem, orden_linea_vista).OrdenTrabajo.trabajo_precio_id = trabajoId) OrElse
+                                                                     (productoId > 0 AndAlso CType(r.DataBoundItem, orden_linea_vista).OrdenProducto.vProducto.id = productoId)).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+    End Sub
+
+    Private Shared Sub Tecla(frm As Form, handler As String, txt As TextBox, texto As String)
+        txt.Text = texto
+        frm.GetType.GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {txt, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    <Fact>
+    Public Sub Orden_de_vehiculo_acciones_de_linea_se_guardan()
+        Dim cli = NuevoCliente()
+        Dim car = caracteristica.getCaracteristica("CLIENTE.PERMITE MODIFICAR ORDEN", "SI", True)
+        Call New entidad_caracteristica With {.entidad_id = cli.id, .caracteristica_id = car.id}.Insert(conn, Nothing)
+        Dim v = NuevoVehiculo(cli)
+        Dim t1 = NuevoTrabajo(), t2 = NuevoTrabajo(), t3 = NuevoTrabajo()
+        EntidadBase.Ejecutar("UPDATE trabajo_precio SET marca = 'PRECIO MODIFICABLE' WHERE id = @p0", conn, Nothing, t1.id)
+        Dim dto = Promo("NORMAL", 10), rec = Promo("NORMAL", -10)
+        Dim dep As deposito = Nothing, depOT As deposito = Nothing
+        Dim pStk As New producto With {.descripcion = "Batería", .cod_bar = "P" & Id6(), .es_producto_stk = True, .precio = 500}
+        pStk.Insert(conn, Nothing)
+        Dim pCant As New producto With {.descripcion = "Aceite " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100}
+        pCant.Insert(conn, Nothing)
+        Dim frm As New FrmOrdenVehiculo(cli, v)
+        frm.Show()
+        For Each t In {t1, t2, t3}
+            Tecla(frm, "txtTrabajo_KeyDown", frm.txtTrabajo, t.nro_trabajo)
+        Next
+        Tecla(frm, "txtProducto_KeyDown", frm.txtProducto, pStk.cod_bar)
+        Dim ps = UnidadEnDeposito(dep, depOT, pStk)
+        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        frm.txtProducto.Text = pCant.descripcion
+        Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, t1.id, 0)
+        Contestar(Sub() frm.btnModificarPrecio.PerformClick(), Nothing, "1200")
+        Fila(frm.dgvLineas, t2.id, 0)
+        Contestar(Sub() frm.btnDescuento.PerformClick(), dto)
+        Fila(frm.dgvLineas, t3.id, 0)
+        Contestar(Sub() frm.btnAnularTrabajo.PerformClick(), Nothing, "No lo quiso")
+        Fila(frm.dgvLineas, 0, pStk.id)
+        Contestar(Sub() frm.btnProductoStk.PerformClick(), Nothing)
+        Fila(frm.dgvLineas, 0, pCant.id)
+        Contestar(Sub() frm.btnModificarCantidad.PerformClick(), Nothing, "1")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        Contestar(Sub() frm.btnRecargo.PerformClick(), rec, "2")
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Dim o = CType(frm.Tag, orden)
+        Assert.True(o IsNot Nothing, String.Join(" / ", vistos))
+        Dim ots = EntidadBase.FillList(Of orden_trabajo)("SELECT * FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)
+        Assert.Equal(1200D, ots.Single(Function(x) x.trabajo_precio_id = t1.id).precio_pactado)
+        Assert.Equal(100D, ots.Single(Function(x) x.trabajo_precio_id = t2.id).bonificacion_cliente)
+        Assert.True(ots.Single(Function(x) x.trabajo_precio_id = t3.id).vAnulado)
+        Assert.Equal("No lo quiso", ots.Single(Function(x) x.trabajo_precio_id = t3.id).getAdicional("anulado_motivo"))
+        Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0", conn, Nothing, o.id)
+        Assert.Equal(ps.id, ops.Single(Function(x) x.producto_id = pStk.id).producto_stk_id)
+        Assert.Equal(depOT.id, New producto_stk With {.id = ps.id}.v_deposito_id)
+        Dim q = ops.Single(Function(x) x.producto_id = pCant.id)
+        Assert.Equal(2D, q.cantidad)
+        Assert.Equal(-20D, q.bonificacion)
+        Assert.Equal(3D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
+        CerrarReportes()
         frm.Close()
     End Sub
 
