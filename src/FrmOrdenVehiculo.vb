@@ -436,6 +436,7 @@ Public Class FrmOrdenVehiculo
             If cargadoPreviamente = False Then
 
                 ClsPres.VehiculoEstado.EstadoFila = "U"
+                Cls.Orden.vVehiculoEstado = ClsPres.VehiculoEstado
 
                 If esNuevo Then
                     If ClsPres.VehiculoEstado.lstVehiculoEstadoPresupuesto.Count = 0 Then

@@ -70,6 +70,11 @@ Partial Public Class OrdenesTests
     ''' the promotion given, a list its first row; any other closes with Yes. Returns the captions seen.
     ''' </summary>
     Private Shared Function Contestar(accion As Action, promo As promocion_linea, ParamArray valores As String()) As List(Of String)
+        Return Contestar(accion, Nothing, promo, valores)
+    End Function
+
+    ''' <summary>As above; a form of our own not listed there is handed to manejar (after the tick), which closes it.</summary>
+    Private Shared Function Contestar(accion As Action, manejar As Action(Of Form), promo As promocion_linea, ParamArray valores As String()) As List(Of String)
         Dim vistos As New List(Of String), i = 0
         Dim previos = Application.OpenForms.Cast(Of Form).ToList
         Dim tm As New Timer With {.Interval = 50}
@@ -91,6 +96,8 @@ Partial Public Class OrdenesTests
                                         CType(f, modFunciones.FrmGrillaConBuscador).btnAceptar.PerformClick()
                                     ElseIf TypeOf f Is modStock.DlgProductoExistencias Then
                                         f.BeginInvoke(Sub() CType(frm, modStock.DlgProductoExistencias).btnAceptar.PerformClick())
+                                    ElseIf manejar IsNot Nothing AndAlso f.GetType.Namespace <> "System.Windows.Forms" Then
+                                        f.BeginInvoke(Sub() manejar(frm))
                                     Else
                                         f.DialogResult = DialogResult.Yes
                                         f.Close()
@@ -177,6 +184,42 @@ Partial Public Class OrdenesTests
         Assert.Equal(2D, q.cantidad)
         Assert.Equal(-20D, q.bonificacion)
         Assert.Equal(3D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_orden_de_vehiculo_con_vuelta_al_auto_e_imagen_guarda_e_imprime()
+        Dim o = NuevaOrden()
+        Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "ot_" & Id6() & ".png")
+        Using b As New Bitmap(4, 4)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        Dim frm = Pantalla(o)
+        Dim manejar As Action(Of Form) = Sub(f)
+                                             If TypeOf f Is FrmOrdenVehiculo Then
+                                                 Dim fo = CType(f, FrmOrdenVehiculo)
+                                                 fo.txtObservaciones.Text = "Cambio de aceite"
+                                                 fo.btnVueltaAuto.PerformClick()
+                                                 fo.btnImportarFoto.PerformClick()
+                                                 fo.btnAceptar.PerformClick()
+                                             ElseIf TypeOf f Is FrmVehiculoEstado Then
+                                                 CType(f, FrmVehiculoEstado).txtkmActual.Text = "42000"
+                                                 CType(f, FrmVehiculoEstado).btnAceptar.PerformClick()
+                                             ElseIf TypeOf f Is modImagenes.FrmImagenesOrden Then
+                                                 CType(f, modImagenes.FrmImagenesOrden).AgregarArchivos({png})
+                                                 f.Close()
+                                             Else
+                                                 f.DialogResult = DialogResult.Yes
+                                                 f.Close()
+                                             End If
+                                         End Sub
+        Contestar(Sub() frm.btnModificar.PerformClick(), manejar, Nothing)
+        Assert.Equal("Cambio de aceite", CStr(EntidadBase.Escalar("SELECT observaciones FROM orden WHERE id = @p0", conn, Nothing, o.id)))
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM foto WHERE orden_id = @p0", conn, Nothing, o.id)))
+        Assert.Equal(42000D, CDec(EntidadBase.Escalar("SELECT MAX(km_actual) FROM vehiculo_estado WHERE vehiculo_id = @p0", conn, Nothing, o.vehiculo_id)))
+        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Assert.Equal(o.nro_orden, CType(rep.ReportViewer1.Report.DataSource, DataTable).Rows(0)("nro_orden"))
         CerrarReportes()
         frm.Close()
     End Sub
