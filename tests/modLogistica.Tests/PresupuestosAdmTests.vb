@@ -142,4 +142,153 @@ Public Class PresupuestosAdmTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub Regenerar_PDF_lo_guarda_en_el_servicio_de_fotos()
+        Ajustar("USA WEBSERVICE FOTOS", "1")
+        Try
+            Dim p = NuevoPresupuesto(NuevoCliente(), 150)
+            Dim frm = AbrirVehiculos(p)
+            PresupuestosTests.Aceptar(Sub() frm.btnRegenerarArchivoPDF.PerformClick())
+            CerrarReportes()
+            frm.Close()
+            Dim id = CInt(Val(presupuesto.FillById(p.id, conn).vFotoIdAdic))
+            Dim f = EntidadBase.FillOne(Of foto)("SELECT * FROM foto WHERE id = @p0", conn, Nothing, id)
+            Assert.True(f IsNot Nothing)
+            modWebServices.ClsFoto.GetWsFotosReales(New List(Of foto) From {f}, False)
+            Assert.Equal("PRESUPUESTO " & p.nro_presupuesto & ".pdf", f.vAdicNombreArchivo)
+            Assert.True(f.fotoReal.Length > 0)
+        Finally
+            Ajustar("USA WEBSERVICE FOTOS", "0")
+        End Try
+    End Sub
+
+    ''' <summary>While the action runs, each modal T that opens is accepted, answering Yes to the dialogs its accept opens.</summary>
+    Private Shared Function Aceptando(Of T As Form)(aceptar As Func(Of T, Button), accion As Action) As List(Of String)
+        Dim vistos As New List(Of String)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f In Application.OpenForms.OfType(Of T).Where(Function(x) x.Visible AndAlso x.Modal).ToList
+                                    vistos.AddRange(Dialogos.Responder(DialogResult.Yes, Sub() aceptar(f).PerformClick()))
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            accion()
+        Finally
+            tm.Dispose()
+        End Try
+        Return vistos
+    End Function
+
+    <Fact>
+    Public Sub Cargar_orden_de_trabajo_desde_el_presupuesto_la_guarda_con_sus_lineas()
+        For Each equipo In {False, True}
+            Dim p = NuevoPresupuesto(NuevoCliente(), 500, equipo)
+            Dim vistos As List(Of String)
+            If equipo Then
+                Dim frm = AbrirEquipos(p)
+                vistos = Aceptando(Of FrmOrdenEquipo)(Function(f) f.btnAceptar, Sub() frm.btnOrdenTrabajo.PerformClick())
+                frm.Close()
+            Else
+                ConVueltaAlAuto(p, 1000)
+                Dim frm = AbrirVehiculos(p)
+                vistos = Aceptando(Of FrmOrdenVehiculo)(Function(f) f.btnAceptar, Sub() frm.btnOrdenTrabajo.PerformClick())
+                frm.Close()
+            End If
+            CerrarReportes()
+            Dim o = EntidadBase.FillOne(Of orden)("SELECT o.* FROM orden o JOIN orden_trabajo t ON t.orden_id = o.id WHERE t.presupuesto_linea_id = @p0", conn, Nothing, p.lstPresupuestoLinea.Single.id)
+            Assert.True(o IsNot Nothing, String.Join(" | ", vistos))
+            Assert.Equal(p.entidad_id, o.cliente_id)
+            Assert.Equal(If(equipo, p.equipo_id, p.vehiculo_id), If(equipo, o.equipo_id, o.vehiculo_id))
+            Assert.False(presupuesto.FillById(p.id, conn).vPendiente)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Cargar_factura_de_prueba_la_guarda_sin_conciliar()
+        Dim cli = NuevoCliente()
+        Dim p = NuevoPresupuesto(cli, 250)
+        Dim frm = AbrirVehiculos(p)
+        Dim vistos = PresupuestosTests.Aceptar(Sub() frm.btnCargarFacturaPrueba.PerformClick())
+        frm.Close()
+        Dim f = EntidadBase.FillOne(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0", conn, Nothing, cli.id)
+        Assert.True(f IsNot Nothing, String.Join(" | ", vistos))
+        Assert.False(f.conciliado)
+        Assert.Equal(250D, f.lst_FacturaLinea.Sum(Function(x) x.cantidad * x.precio))
+    End Sub
+
+    ''' <summary>The quote's check-in, saved and linked as the quote screen saves it.</summary>
+    Private Sub ConVueltaAlAuto(p As presupuesto, km As Decimal)
+        Dim ve = Nuevo(Of vehiculo_estado)(Sub(x)
+                                               x.vehiculo_id = p.vehiculo_id
+                                               x.km_actual = km
+                                               x.fechahora = Now
+                                           End Sub)
+        Nuevo(Of vehiculo_estado_presupuesto)(Sub(x)
+                                                  x.vehiculo_estado_id = ve.id
+                                                  x.presupuesto_id = p.id
+                                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Ver_vuelta_al_auto_y_estado_del_equipo_del_presupuesto()
+        Dim pv = NuevoPresupuesto(NuevoCliente(), 100)
+        ConVueltaAlAuto(pv, 42317)
+        Dim pe = NuevoPresupuesto(NuevoCliente(), 100, True)
+        Dim ee = Nuevo(Of equipo_estado)(Sub(x)
+                                             x.equipo_id = pe.equipo_id
+                                             x.fechahora = Now
+                                             x.proximo_servicio = Date.Today.AddMonths(6)
+                                         End Sub)
+        Nuevo(Of equipo_estado_operacion)(Sub(x)
+                                              x.equipo_estado_id = ee.id
+                                              x.presupuesto_id = pe.id
+                                          End Sub)
+
+        Dim fv = AbrirVehiculos(pv)
+        fv.btnVueltaAuto.PerformClick()
+        Dim frmVe = Application.OpenForms.OfType(Of FrmVehiculoEstado).Single
+        Assert.Equal(42317D, CDec(frmVe.txtkmActual.Text))
+        frmVe.Close()
+        fv.Close()
+        Dim fe = AbrirEquipos(pe)
+        fe.btnEstadoEquipo.PerformClick()
+        Dim frmEe = Application.OpenForms.OfType(Of FrmEquipoEstado).Single
+        Assert.Equal(Date.Today.AddMonths(6), frmEe.dtpProximoServicio.Value.Date)
+        frmEe.Close()
+        fe.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Buscar_por_situacion_y_sucursal()
+        Dim sit = caracteristica.getCaracteristica("PRESUPUESTO.SITUACION", "A CONFIRMAR " & Codigo(), True, False)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        Dim con = NuevoPresupuesto(NuevoCliente(), 100, True)
+        Dim sin = NuevoPresupuesto(NuevoCliente(), 100, True)
+        Nuevo(Of presupuesto_caracteristica)(Sub(x)
+                                                 x.presupuesto_id = con.id
+                                                 x.caracteristica_id = sit.id
+                                                 x.inicio = Now
+                                             End Sub)
+        Dim frm = AbrirEquipos(con)
+        Dim item = frm.btnSituacion.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = sit.descripcion)
+        item.PerformClick()
+        frm.btnBuscar.PerformClick()
+        Dim ids = frm.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id).ToList
+        Assert.Contains(con.id, ids)
+        Assert.DoesNotContain(sin.id, ids)
+        Dim otra = Nuevo(Of sucursal)(Sub(x)
+                                          x.nombre = "Sucursal " & Codigo()
+                                          x.nro = 9
+                                          x.empresa_id = 1
+                                      End Sub)
+        EntidadBase.Ejecutar("UPDATE presupuesto SET sucursal_id = @p0 WHERE id = @p1", conn, Nothing, otra.id, sin.id)
+        item.PerformClick()
+        frm.btnBuscar.PerformClick()
+        ids = frm.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id).ToList
+        Assert.Contains(con.id, ids)
+        Assert.DoesNotContain(sin.id, ids)
+        frm.Close()
+    End Sub
+
 End Class
