@@ -110,11 +110,11 @@ Partial Public Class FrmOrdenEquipo
                         .PromocionLineaCliente = oFr.Tag
                         .promocion_linea_cliente_id = .PromocionLineaCliente.id
 
-                        ' For labour, the percentage is computed as descuento * 100 /
-                        ' vSubTotalPrecio. For example, 15 on a subtotal of 300 gives 5.
+                        ' For labour, the percentage is taken of vSubTotalPrecio. For example, 15 on
+                        ' a subtotal of 300 gives 45.
                         If .PromocionLineaCliente.tipo.ToUpper = "PORCENTAJE" Then
                             .bonificacion_cliente = 0
-                            .bonificacion_cliente = .PromocionLineaCliente.descuento * 100 / .vSubTotalPrecio
+                            .bonificacion_cliente = .PromocionLineaCliente.descuento * .vSubTotalPrecio / 100
                         Else
                             .bonificacion_cliente = .PromocionLineaCliente.descuento
                         End If

@@ -129,10 +129,10 @@ Public Class orden_producto_stk
 
     Public Property vOrdenAdic As Integer
         Get
-            Return CInt(Val(Me.getAdicional("orden")))
+            Return CInt(Val(Me.getAdicional("nro_orden")))
         End Get
         Set(value As Integer)
-            Me.setAdicional("orden", value)
+            Me.setAdicional("nro_orden", value)
         End Set
     End Property
 

@@ -105,10 +105,10 @@ Public Class orden_trabajo
     ''' <summary>The line's place among the order's lines (kept in adicionales).</summary>
     Public Property vOrdenAdic As Integer
         Get
-            Return CInt(Val(Me.getAdicional("orden")))
+            Return CInt(Val(Me.getAdicional("nro_orden")))
         End Get
         Set(value As Integer)
-            Me.setAdicional("orden", value)
+            Me.setAdicional("nro_orden", value)
         End Set
     End Property
 

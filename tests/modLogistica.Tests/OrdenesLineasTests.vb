@@ -128,6 +128,14 @@ Partial Public Class OrdenesTests
                                                                      (productoId > 0 AndAlso CType(r.DataBoundItem, orden_linea_vista).OrdenProducto.vProducto.id = productoId)).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
     End Sub
 
+    ''' <summary>A client whose orders may take new lines and prices (CLIENTE.PERMITE MODIFICAR ORDEN = SI).</summary>
+    Private Function ClienteModificable() As cliente
+        Dim cli = NuevoCliente()
+        Dim car = caracteristica.getCaracteristica("CLIENTE.PERMITE MODIFICAR ORDEN", "SI", True)
+        Call New entidad_caracteristica With {.entidad_id = cli.id, .caracteristica_id = car.id}.Insert(conn, Nothing)
+        Return cli
+    End Function
+
     Private Shared Sub Tecla(frm As Form, handler As String, txt As TextBox, texto As String)
         txt.Text = texto
         frm.GetType.GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {txt, New KeyEventArgs(Keys.Enter)})
@@ -135,9 +143,7 @@ Partial Public Class OrdenesTests
 
     <Fact>
     Public Sub Orden_de_vehiculo_acciones_de_linea_se_guardan()
-        Dim cli = NuevoCliente()
-        Dim car = caracteristica.getCaracteristica("CLIENTE.PERMITE MODIFICAR ORDEN", "SI", True)
-        Call New entidad_caracteristica With {.entidad_id = cli.id, .caracteristica_id = car.id}.Insert(conn, Nothing)
+        Dim cli = ClienteModificable()
         Dim v = NuevoVehiculo(cli)
         Dim t1 = NuevoTrabajo(), t2 = NuevoTrabajo(), t3 = NuevoTrabajo()
         EntidadBase.Ejecutar("UPDATE trabajo_precio SET marca = 'PRECIO MODIFICABLE' WHERE id = @p0", conn, Nothing, t1.id)
@@ -218,6 +224,65 @@ Partial Public Class OrdenesTests
         Assert.Equal("Cambio de aceite", CStr(EntidadBase.Escalar("SELECT observaciones FROM orden WHERE id = @p0", conn, Nothing, o.id)))
         Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM foto WHERE orden_id = @p0", conn, Nothing, o.id)))
         Assert.Equal(42000D, CDec(EntidadBase.Escalar("SELECT MAX(km_actual) FROM vehiculo_estado WHERE vehiculo_id = @p0", conn, Nothing, o.vehiculo_id)))
+        Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Assert.Equal(o.nro_orden, CType(rep.ReportViewer1.Report.DataSource, DataTable).Rows(0)("nro_orden"))
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_orden_de_equipo_orden_de_lineas_promociones_anular_e_imagen()
+        Dim cli = ClienteModificable()
+        Dim eq As New equipo With {.codigo = "EQ" & Id6()}
+        eq.Insert(conn, Nothing)
+        Call New cliente_equipo With {.cliente_id = cli.id, .equipo_id = eq.id}.Insert(conn, Nothing)
+        Dim t1 = NuevoTrabajo(), t2 = NuevoTrabajo(), t3 = NuevoTrabajo()
+        EntidadBase.Ejecutar("UPDATE trabajo_precio SET marca = 'PRECIO MODIFICABLE' WHERE id = @p0", conn, Nothing, t1.id)
+        Dim cls As New ClsServicios
+        With cls.Orden
+            .Cliente = cli
+            .Equipo = eq
+            .equipo_id = eq.id
+            .nro_orden = "0001-" & .ReturnLastNro(.sucursal_id).ToString("00000000")
+        End With
+        For Each t In {t1, t2, t3}
+            cls.AgregarLinea(t, Nothing, Nothing, 0, Nothing, Nothing, 0)
+        Next
+        cls.IniciarTrn()
+        cls.PersistirOrdenBasica()
+        cls.gettrn.Commit()
+        Dim o As New orden
+        o.FillByorden(cls.Orden.id, conn)
+        Dim dto = Promo("NORMAL", 10), global5 = Promo("NORMAL", 5)
+        Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "ot_" & Id6() & ".png")
+        Using b As New Bitmap(4, 4)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        Dim frm As New FrmOrdenEquipo(o.Clone, True)
+        frm.Show()
+        Fila(frm.dgvLineas, t2.id, 0)
+        frm.btnArriba.PerformClick()
+        Fila(frm.dgvLineas, t1.id, 0)
+        Contestar(Sub() frm.btnModificarPrecio.PerformClick(), Nothing, "900")
+        Fila(frm.dgvLineas, t2.id, 0)
+        Contestar(Sub() frm.btnDescuento.PerformClick(), dto)
+        Fila(frm.dgvLineas, t3.id, 0)
+        Contestar(Sub() frm.btnAnularTrabajo.PerformClick(), Nothing, "Repetido")
+        Contestar(Sub() frm.btnAgregarDescuentos.PerformClick(), global5)
+        Contestar(Sub() frm.btnImportarFoto.PerformClick(), Sub(f)
+                                                                  CType(f, modImagenes.FrmImagenesOrden).AgregarArchivos({png})
+                                                                  f.Close()
+                                                              End Sub, Nothing)
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
+        Dim ots = EntidadBase.FillList(Of orden_trabajo)("SELECT * FROM orden_trabajo WHERE orden_id = @p0", conn, Nothing, o.id)
+        Dim uno = Function(t As trabajo_precio) ots.Single(Function(x) x.trabajo_precio_id = t.id)
+        Assert.True(uno(t2).vOrdenAdic < uno(t1).vOrdenAdic)
+        Assert.Equal(900D, uno(t1).precio_pactado)
+        Assert.Equal(100D, uno(t2).bonificacion_cliente)
+        Assert.Equal("Repetido", uno(t3).getAdicional("anulado_motivo"))
+        Assert.Equal(Math.Round((900D + 900D) * 5 / 100, 2), ots.Single(Function(x) x.trabajo_precio_id = 0).bonificacion_cliente)
+        Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM foto WHERE orden_id = @p0", conn, Nothing, o.id)))
         Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
         Assert.Equal(o.nro_orden, CType(rep.ReportViewer1.Report.DataSource, DataTable).Rows(0)("nro_orden"))
         CerrarReportes()
