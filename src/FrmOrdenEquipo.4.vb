@@ -63,11 +63,11 @@ Partial Public Class FrmOrdenEquipo
                         .PromocionLinea = oFr.Tag
                         .promocion_linea_id = .PromocionLinea.id
 
-                        ' The percentage is taken from the agreed price. For example, price 200 at
-                        ' 15 gives 30. Other types use descuento as a fixed amount.
+                        ' The percentage is taken from the agreed price times the quantity. For
+                        ' example, 2 at 200 at 15 gives 60. Other types use descuento as a fixed amount.
                         If .PromocionLinea.tipo.ToUpper = "PORCENTAJE" Then
                             .bonificacion = 0
-                            .bonificacion = .precio_pactado * .PromocionLinea.descuento / 100
+                            .bonificacion = .precio_pactado * .cantidad * .PromocionLinea.descuento / 100
                         Else
                             .bonificacion = .PromocionLinea.descuento
                         End If

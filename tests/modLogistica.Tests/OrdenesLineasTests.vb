@@ -232,27 +232,9 @@ Partial Public Class OrdenesTests
 
     <Fact>
     Public Sub Modificar_orden_de_equipo_orden_de_lineas_promociones_anular_e_imagen()
-        Dim cli = ClienteModificable()
-        Dim eq As New equipo With {.codigo = "EQ" & Id6()}
-        eq.Insert(conn, Nothing)
-        Call New cliente_equipo With {.cliente_id = cli.id, .equipo_id = eq.id}.Insert(conn, Nothing)
         Dim t1 = NuevoTrabajo(), t2 = NuevoTrabajo(), t3 = NuevoTrabajo()
         EntidadBase.Ejecutar("UPDATE trabajo_precio SET marca = 'PRECIO MODIFICABLE' WHERE id = @p0", conn, Nothing, t1.id)
-        Dim cls As New ClsServicios
-        With cls.Orden
-            .Cliente = cli
-            .Equipo = eq
-            .equipo_id = eq.id
-            .nro_orden = "0001-" & .ReturnLastNro(.sucursal_id).ToString("00000000")
-        End With
-        For Each t In {t1, t2, t3}
-            cls.AgregarLinea(t, Nothing, Nothing, 0, Nothing, Nothing, 0)
-        Next
-        cls.IniciarTrn()
-        cls.PersistirOrdenBasica()
-        cls.gettrn.Commit()
-        Dim o As New orden
-        o.FillByorden(cls.Orden.id, conn)
+        Dim o = OrdenDeEquipo(ClienteModificable(), t1, t2, t3)
         Dim dto = Promo("NORMAL", 10), global5 = Promo("NORMAL", 5)
         Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "ot_" & Id6() & ".png")
         Using b As New Bitmap(4, 4)
@@ -285,6 +267,64 @@ Partial Public Class OrdenesTests
         Assert.Equal(1, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM foto WHERE orden_id = @p0", conn, Nothing, o.id)))
         Dim rep = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
         Assert.Equal(o.nro_orden, CType(rep.ReportViewer1.Report.DataSource, DataTable).Rows(0)("nro_orden"))
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    ''' <summary>An equipment order of the client with the jobs, saved, read back as the orders screen reads it.</summary>
+    Private Function OrdenDeEquipo(cli As cliente, ParamArray trabajos As trabajo_precio()) As orden
+        Dim eq As New equipo With {.codigo = "EQ" & Id6()}
+        eq.Insert(conn, Nothing)
+        Call New cliente_equipo With {.cliente_id = cli.id, .equipo_id = eq.id}.Insert(conn, Nothing)
+        Dim cls As New ClsServicios
+        With cls.Orden
+            .Cliente = cli
+            .Equipo = eq
+            .equipo_id = eq.id
+            .nro_orden = "0001-" & .ReturnLastNro(.sucursal_id).ToString("00000000")
+        End With
+        For Each t In trabajos
+            cls.AgregarLinea(t, Nothing, Nothing, 0, Nothing, Nothing, 0)
+        Next
+        cls.IniciarTrn()
+        cls.PersistirOrdenBasica()
+        cls.gettrn.Commit()
+        Dim o As New orden
+        o.FillByorden(cls.Orden.id, conn)
+        Return o
+    End Function
+
+    <Fact>
+    Public Sub Orden_de_equipo_productos_cantidad_descuento_y_stock()
+        Dim o = OrdenDeEquipo(ClienteModificable(), NuevoTrabajo())
+        Dim dto = Promo("NORMAL", 10)
+        Dim dep As deposito = Nothing, depOT As deposito = Nothing
+        Dim pStk As New producto With {.descripcion = "Compresor", .cod_bar = "P" & Id6(), .es_producto_stk = True, .precio = 500}
+        pStk.Insert(conn, Nothing)
+        Dim pCant As New producto With {.descripcion = "Gas " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100}
+        pCant.Insert(conn, Nothing)
+        Dim frm As New FrmOrdenEquipo(o.Clone, True)
+        frm.Show()
+        Tecla(frm, "txtProducto_KeyDown", frm.txtProducto, pStk.cod_bar)
+        Dim ps = UnidadEnDeposito(dep, depOT, pStk)
+        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        frm.txtProducto.Text = pCant.descripcion
+        Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, 0, pStk.id)
+        Contestar(Sub() frm.btnProductoStk.PerformClick(), Nothing)
+        Fila(frm.dgvLineas, 0, pCant.id)
+        Contestar(Sub() frm.btnModificarCantidad.PerformClick(), Nothing, "1")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        Contestar(Sub() frm.btnDescuento.PerformClick(), dto)
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
+        Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0", conn, Nothing, o.id)
+        Assert.Equal(ps.id, ops.Single(Function(x) x.producto_id = pStk.id).producto_stk_id)
+        Assert.Equal(depOT.id, New producto_stk With {.id = ps.id}.v_deposito_id)
+        Dim q = ops.Single(Function(x) x.producto_id = pCant.id)
+        Assert.Equal(2D, q.cantidad)
+        Assert.Equal(20D, q.bonificacion)
+        Assert.Equal(3D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
         CerrarReportes()
         frm.Close()
     End Sub
