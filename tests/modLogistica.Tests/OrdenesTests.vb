@@ -253,6 +253,25 @@ Public Class OrdenesTests
     End Sub
 
     <Fact>
+    Public Sub Factura_de_prueba_a_otro_cliente_queda_sin_conciliar_a_nombre_del_elegido()
+        Dim o = OrdenEn("SUPERVISADA"), otro = NuevoCliente()
+        Dim frm = Pantalla(o)
+        Contestar(Sub() frm.btnOrdFacturaOtroCli_PruebaV.PerformClick(),
+                  Sub(f)
+                      If TypeOf f Is modEntidad.DlgCliente Then
+                          CType(f, modEntidad.DlgCliente).txtBuscar.Text = otro.ApeyNom
+                          CType(f, modEntidad.DlgCliente).btnAceptar.PerformClick()
+                      Else
+                          f.DialogResult = DialogResult.Yes
+                      End If
+                  End Sub, Nothing)
+        Dim fac = EntidadBase.FillOne(Of factura)("SELECT f.* FROM factura f JOIN factura_linea l ON l.factura_id = f.id WHERE l.orden_id = @p0", conn, Nothing, o.id)
+        Assert.False(fac.conciliado)
+        Assert.Equal(CType(otro, entidad).id, fac.entidad_id)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Imprimir_muestra_las_lineas_de_la_orden_y_el_historial_sus_estados()
         Dim o = OrdenEn("EN CURSO")
         Dim frm = Pantalla(o)
