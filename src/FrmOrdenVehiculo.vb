@@ -672,6 +672,8 @@ Public Class FrmOrdenVehiculo
                             opAux.EstadoFila = "N"
                             opAux.cantidad = op.cantidad - cant
                             op.cantidad = cant
+                            opAux.ProductoCantidad.cantidad = opAux.cantidad
+                            op.ProductoCantidad.cantidad = op.cantidad
                             Cls.Orden.lst_OrdenProducto_stk.Add(opAux)
                         End If
                         With op
