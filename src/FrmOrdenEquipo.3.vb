@@ -163,10 +163,12 @@ Partial Public Class FrmOrdenEquipo
                                     Dim row = New orden_producto_stk
                                     row = Cls.Orden_producto_stk.Clone
                                     row.cantidad -= CantNueva
+                                    row.ProductoCantidad.cantidad = row.cantidad
                                     row.setAdicional("nro_orden", nro_orden)
                                     Cls.Orden.lst_OrdenProducto_stk.Add(row)
                                 End If
                                 Cls.Orden_producto_stk.cantidad = CantNueva
+                                Cls.Orden_producto_stk.ProductoCantidad.cantidad = CantNueva
                                 Cls.Orden_producto_stk.descripcion = D.Tag
                             End If
                         End If
@@ -271,10 +273,12 @@ Partial Public Class FrmOrdenEquipo
                                     Dim row = New orden_producto_stk
                                     row = Cls.Orden_producto_stk.Clone
                                     row.cantidad -= CantNueva
+                                    row.ProductoCantidad.cantidad = row.cantidad
                                     row.setAdicional("nro_orden", nro_orden)
                                     Cls.Orden.lst_OrdenProducto_stk.Add(row)
                                 End If
                                 Cls.Orden_producto_stk.cantidad = CantNueva
+                                Cls.Orden_producto_stk.ProductoCantidad.cantidad = CantNueva
                                 Cls.Orden_producto_stk.precio_pactado = D.Tag
                             End If
                         End If

@@ -571,9 +571,11 @@ Public Class FrmOrdenVehiculo
                                 Dim nLinea = New orden_producto_stk
                                 nLinea = Cls.Orden_producto_stk.Clone
                                 nLinea.cantidad -= iCant
+                                nLinea.ProductoCantidad.cantidad = nLinea.cantidad
                                 Cls.Orden.lst_OrdenProducto_stk.Add(nLinea)
                             End If
                             Cls.Orden_producto_stk.cantidad = iCant
+                            Cls.Orden_producto_stk.ProductoCantidad.cantidad = iCant
                             Cls.Orden_producto_stk.descripcion = frmDesc.Tag
                         End If
                     End If

@@ -218,6 +218,29 @@ Partial Public Class OrdenesTests
     End Sub
 
     <Fact>
+    Public Sub Orden_de_vehiculo_descripcion_en_parte_de_la_linea_de_un_producto_modificable()
+        Dim cli = ClienteModificable()
+        Dim dep As deposito = Nothing, depOT As deposito = Nothing
+        UnidadEnDeposito(dep, depOT)
+        Dim pCant As New producto With {.descripcion = "Aceite " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100, .MarKa = "DESCRIPCION MODIFICABLE"}
+        pCant.Insert(conn, Nothing)
+        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        Dim frm As New FrmOrdenVehiculo(cli, NuevoVehiculo(cli))
+        frm.Show()
+        frm.txtProducto.Text = pCant.descripcion
+        Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        Contestar(Sub() frm.btnModificarDescripcion.PerformClick(), Nothing, "Aceite sintético", "1")
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
+        Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0 ORDER BY cantidad", conn, Nothing, CType(frm.Tag, orden).id)
+        Assert.Equal({"1:Aceite sintético", "2:"}, ops.Select(Function(x) CInt(x.cantidad) & ":" & x.descripcion))
+        Assert.Equal(2D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Modificar_orden_de_vehiculo_con_vuelta_al_auto_e_imagen_guarda_e_imprime()
         Dim o = NuevaOrden()
         Dim png = IO.Path.Combine(IO.Path.GetTempPath(), "ot_" & Id6() & ".png")
@@ -348,6 +371,29 @@ Partial Public Class OrdenesTests
         Assert.Equal(2D, q.cantidad)
         Assert.Equal(20D, q.bonificacion)
         Assert.Equal(3D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Orden_de_equipo_precio_en_parte_de_la_linea_de_un_producto_modificable()
+        Dim o = OrdenDeEquipo(ClienteModificable(), NuevoTrabajo())
+        Dim dep As deposito = Nothing, depOT As deposito = Nothing
+        UnidadEnDeposito(dep, depOT)
+        Dim pCant As New producto With {.descripcion = "Gas " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100, .MarKa = "PRECIO MODIFICABLE"}
+        pCant.Insert(conn, Nothing)
+        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        Dim frm As New FrmOrdenEquipo(o.Clone, True)
+        frm.Show()
+        frm.txtProducto.Text = pCant.descripcion
+        Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        Contestar(Sub() frm.btnModificarPrecio.PerformClick(), Nothing, "150", "1")
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
+        Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0 AND producto_id = @p1 ORDER BY cantidad", conn, Nothing, o.id, pCant.id)
+        Assert.Equal({"1:150", "2:100"}, ops.Select(Function(x) CInt(x.cantidad) & ":" & CInt(x.precio_pactado)))
+        Assert.Equal(2D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
         CerrarReportes()
         frm.Close()
     End Sub
