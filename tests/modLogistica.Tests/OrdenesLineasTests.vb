@@ -122,6 +122,14 @@ Partial Public Class OrdenesTests
         Return pl
     End Function
 
+    ''' <summary>A quantity product (its flags in marca) with 5 units in the deposit.</summary>
+    Private Function ProductoConCinco(dep As deposito, Optional marca As String = "") As producto
+        Dim p As New producto With {.descripcion = "Aceite " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100, .MarKa = marca}
+        p.Insert(conn, Nothing)
+        Call New producto_cantidad With {.producto_id = p.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        Return p
+    End Function
+
     ''' <summary>Makes the grid row of the line (job or product) the current one.</summary>
     Private Shared Sub Fila(dgv As DataGridView, trabajoId As Integer, productoId As Integer)
         dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) (trabajoId > 0 AndAlso CType(r.DataBoundItem, orden_linea_vista).OrdenTrabajo.trabajo_precio_id = trabajoId) OrElse
@@ -199,9 +207,7 @@ Partial Public Class OrdenesTests
         Dim cli = ClienteModificable()
         Dim dep As deposito = Nothing, depOT As deposito = Nothing
         UnidadEnDeposito(dep, depOT)
-        Dim pCant As New producto With {.descripcion = "Aceite " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100}
-        pCant.Insert(conn, Nothing)
-        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        Dim pCant = ProductoConCinco(dep)
         Dim frm As New FrmOrdenVehiculo(cli, NuevoVehiculo(cli))
         frm.Show()
         frm.txtProducto.Text = pCant.descripcion
@@ -222,9 +228,7 @@ Partial Public Class OrdenesTests
         Dim cli = ClienteModificable()
         Dim dep As deposito = Nothing, depOT As deposito = Nothing
         UnidadEnDeposito(dep, depOT)
-        Dim pCant As New producto With {.descripcion = "Aceite " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100, .MarKa = "DESCRIPCION MODIFICABLE"}
-        pCant.Insert(conn, Nothing)
-        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        Dim pCant = ProductoConCinco(dep, "DESCRIPCION MODIFICABLE")
         Dim frm As New FrmOrdenVehiculo(cli, NuevoVehiculo(cli))
         frm.Show()
         frm.txtProducto.Text = pCant.descripcion
@@ -380,9 +384,7 @@ Partial Public Class OrdenesTests
         Dim o = OrdenDeEquipo(ClienteModificable(), NuevoTrabajo())
         Dim dep As deposito = Nothing, depOT As deposito = Nothing
         UnidadEnDeposito(dep, depOT)
-        Dim pCant As New producto With {.descripcion = "Gas " & Id6(), .cod_bar = "Q" & Id6(), .precio = 100, .MarKa = "PRECIO MODIFICABLE"}
-        pCant.Insert(conn, Nothing)
-        Call New producto_cantidad With {.producto_id = pCant.id, .deposito_id = dep.id, .cantidad = 5}.Insert(conn, Nothing)
+        Dim pCant = ProductoConCinco(dep, "PRECIO MODIFICABLE")
         Dim frm As New FrmOrdenEquipo(o.Clone, True)
         frm.Show()
         frm.txtProducto.Text = pCant.descripcion

@@ -322,11 +322,7 @@ Public Class OrdenesTests
 
     ''' <summary>A client that is its entity (the entity takes the client's id, one no entity has), with an e-mail and a phone for messages.</summary>
     Private Function ClienteConContacto() As cliente
-        Dim c As cliente
-        Do
-            c = NuevoCliente()
-        Loop While entidad.FillById(c.id, conn) IsNot Nothing
-        Call New entidad With {.id = c.id, .ApeyNom = c.ApeyNom, .email = "ot" & c.id & "@example.com"}.Insert(conn, Nothing)
+        Dim c = ClienteConEntidad("Cliente OT " & Guid.NewGuid.ToString("N").Substring(0, 6), "ot@example.com")
         Call New telefono With {.entidad_id = c.id, .cod_area = "0351", .numero = "154" & c.id.ToString("000000"), .mensajes_default = True}.Insert(conn, Nothing)
         Return c
     End Function

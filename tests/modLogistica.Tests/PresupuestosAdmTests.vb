@@ -20,21 +20,8 @@ Public Class PresupuestosAdmTests
         Return "A" & Guid.NewGuid.ToString("N").Substring(0, 7).ToUpper
     End Function
 
-    ''' <summary>
-    ''' A client whose entity (same id) has the e-mail. The entity takes the client's number (one no entity has),
-    ''' so neither table's numbering moves into the other's.
-    ''' </summary>
     Private Function NuevoCliente(Optional email As String = "") As cliente
-        Dim c As cliente
-        Do
-            c = Nuevo(Of cliente)(Sub(x) x.ApeyNom = "Cliente " & Codigo())
-        Loop While entidad.FillById(c.id, conn, Nothing) IsNot Nothing
-        Nuevo(Of entidad)(Sub(x)
-                              x.id = c.id
-                              x.ApeyNom = c.ApeyNom
-                              x.email = email
-                          End Sub)
-        Return c
+        Return ClienteConEntidad("Cliente " & Codigo(), email)
     End Function
 
     Private Function NuevoModelo() As modelo
