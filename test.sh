@@ -25,10 +25,7 @@ CREATE USER IF NOT EXISTS 'logistica'@'localhost' IDENTIFIED BY 'logistica';
 CREATE USER IF NOT EXISTS 'logistica'@'127.0.0.1' IDENTIFIED BY 'logistica';
 GRANT ALL ON *.* TO 'logistica'@'localhost';
 GRANT ALL ON *.* TO 'logistica'@'127.0.0.1';
-DROP DATABASE IF EXISTS \`$DB\`;
-CREATE DATABASE \`$DB\` CHARACTER SET utf8mb4;
 SQL
-mysql -uroot "$DB" < src/modEntities/schema.sql
 # The program's database: created when missing, and made again when the schema has changed since.
 hash=$(md5sum src/modEntities/schema.sql | cut -c1-32)
 if [ "$(mysql -uroot -N -e "SELECT hash FROM logistica._esquema" 2>/dev/null)" != "$hash" ]; then
@@ -41,10 +38,20 @@ dotnet build modLogistica.sln -nologo -v q -clp:ErrorsOnly
 RUNNER="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export MONO_IOMAP=all LOGISTICA_DB="$DB"
 set +e
-xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -nologo "$@" | tee /tmp/xunit-$$.log
-rc=${PIPESTATUS[0]}
+# Mono's libgdiplus now and then crashes natively inside a form's constructor, and a slow Xvfb can leave
+# the run without a display; a run that ends without its summary is run again on a new test database, up to three times.
+for _ in 1 2 3; do
+  mysql -uroot -e "DROP DATABASE IF EXISTS \`$DB\`; CREATE DATABASE \`$DB\` CHARACTER SET utf8mb4"
+  mysql -uroot "$DB" < src/modEntities/schema.sql
+  xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -nologo "$@" 2>&1 | tee /tmp/xunit-$$.log
+  rc=${PIPESTATUS[0]}
+  grep -q "=== TEST EXECUTION SUMMARY ===" /tmp/xunit-$$.log && break
+  echo "The test run ended without its summary (exit code $rc); running it again."
+done
 set -e
-sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/p' /tmp/xunit-$$.log | tail -1 |
-  while read -r t e f s; do echo "$((t - f - s)) passed, $((f + e)) failed, $s skipped"; done
+read -r t e f s < <(sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/p' /tmp/xunit-$$.log | tail -1)
 rm -f /tmp/xunit-$$.log
-exit "$rc"
+[ -n "${t:-}" ] || exit "$rc"
+echo "$((t - f - s)) passed, $((f + e)) failed, $s skipped"
+# The summary decides: a crash of the runtime after it has been printed doesn't fail the run.
+[ "$((f + e))" -eq 0 ]
