@@ -8,8 +8,6 @@ Partial Public Class ClsLogistica
         ClsEnumerados.Instancia.lst_Usuario = Nothing
         ClsEnumerados.Instancia.lstZonaTodas = Nothing
         Dim activos = ClsEnumerados.Instancia.lst_UsuariosActivos
-        ' Emptied first: a grid under Mono keeps a row position past the end of a shorter new list.
-        bsUsuarios.DataSource = Nothing : bsVendedores.DataSource = Nothing : bsZonasNoAsignadas.DataSource = Nothing
         bsUsuarios.DataSource = activos.FindAll(Function(u) u.lst_Zona.Count = 0)
         bsVendedores.DataSource = activos.FindAll(Function(u) u.lst_Zona.Count > 0)
         bsZonasNoAsignadas.DataSource = ClsEnumerados.Instancia.lstZonaTodas.FindAll(Function(z) z.usuario_id = 0 AndAlso Not z.vEsBaja)

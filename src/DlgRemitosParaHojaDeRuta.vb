@@ -47,7 +47,6 @@ Public Class DlgRemitosParaHojaDeRuta
 
     Private Sub DlgRemitosParaHojaDeRuta_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         AplicarEstilo(Me, ClsVariablesSesion.Instancia)
-        EnlazarGrillas(Me)
 
         ' Guardo los colores originales del form
         colBack = dgvRemitos.DefaultCellStyle.ForeColor

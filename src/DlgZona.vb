@@ -20,10 +20,12 @@ Public Class DlgZona
         ClsVariablesSesion.Instancia = ClsVarS
         Cls = New ClsZona
         Cls.Zona = New zona
+        dgvZona.AutoGenerateColumns = False
         BuscarZona()
     End Sub
 
     Private Sub FrmZona_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        modEstilos.ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
         dgvZona.AutoGenerateColumns = False
 
         ' Keeps the grid's default colours so PintarGrilla can give active rows their normal look.

@@ -30,6 +30,7 @@ Public Class FrmDescargarHojaRuta
         dgvComprobantes.DataSource = bgsComprobantes
         dgvLineas.DataSource = bgsLineas
         Controls.AddRange({dgvComprobantes, dgvLineas, btnDevolver, btnGuardar})
+        modEstilos.ClsEstilo.AplicarEstilo(Me, sesion)
         MostrarComprobantesFiltrados(cls.HojaDeRuta.v_ComprobantesHojaRuta)
         btnGuardar.Enabled = Not cls.HojaDeRuta.v_descargaValidada
         btnDevolver.Enabled = btnGuardar.Enabled

@@ -56,7 +56,6 @@ Public Class FrmHojaRutaCeramica
     Private Sub FrmHojaRutaCeramica_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
         modEstilos.ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
-        modEstilos.ClsEstilo.EnlazarGrillas(Me)
 
         ' Despite its name, colBack holds the default text color. It is used to undo the highlight
         ' colors.

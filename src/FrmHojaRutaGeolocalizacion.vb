@@ -53,7 +53,6 @@ Public Class FrmHojaRutaGeolocalizacion
 
     Private Sub FrmHojaRutaAlrero_Load(sender As Object, e As EventArgs) Handles Me.Load
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
-        ClsEstilo.EnlazarGrillas(Me)
         Me.dtpFecha.Value = ClsMain.FechaHora
         ' A settled sheet cannot be edited.
         If Cls.HojaDeRuta.v_liquidada = True Then

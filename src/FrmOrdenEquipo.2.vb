@@ -121,7 +121,6 @@ Partial Public Class FrmOrdenEquipo
 
         Dim ClsE As New ClsEstilo(Nothing)
         ClsE.AplicarEstilo(Me, False)
-        ClsEstilo.EnlazarGrillas(Me)
 
         ClsE.AddHotKey(Me, btnTraerPresupuesto, "BUSCAR", "Buscar presupuestos")
 

@@ -82,7 +82,6 @@ Public Class FrmOrdenVehiculo
         Dim cEsti As New modEstilos.ClsEstilo(Nothing)
         cEsti.AplicarEstilo(Me, False)
         cEsti.AddHotKey(Me, btnTraerPresupuesto, "BUSCAR", "Buscar presupuestos")
-        modEstilos.ClsEstilo.EnlazarGrillas(Me)
 
         ' Only the designer columns are shown; they bind through DataPropertyName. The grid is
         ' bound before CargarOrden so its first ActualizarSource raises DataBindingComplete.

@@ -7,6 +7,7 @@ Public Class FrmVendedorZona
     Dim bgsZonasVededores As New BindingSource
 
     Private Sub FrmAdmLogistica_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        modEstilos.ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
         ' Set before the DataSource assignments so only the designer columns, bound by "codigo"
         ' and "nombre", are shown.
         dgvZonasVendedor.AutoGenerateColumns = False

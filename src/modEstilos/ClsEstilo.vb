@@ -27,7 +27,8 @@ Public Class ClsEstilo
         AplicarEstilo(c, esDialogo, ClsVariablesSesion.Instancia)
     End Sub
 
-    ''' <summary>Styles the control and all its children: the grids get the system's header and alternating row colours.</summary>
+    ''' <summary>Styles the control and all its children: the grids get the system's header and alternating row colours, and
+    ''' under Mono the binding that the .NET grid does by itself (EnlazarColumnas).</summary>
     Public Shared Sub AplicarEstilo(c As Control, esDialogo As Boolean, sesion As ClsVariablesSesion)
         If c Is Nothing Then Return
         Dim frm = TryCast(c, Form)
@@ -38,6 +39,7 @@ Public Class ClsEstilo
             dgv.ColumnHeadersDefaultCellStyle.BackColor = ColorEncabezado
             dgv.ColumnHeadersDefaultCellStyle.ForeColor = Color.White
             dgv.AlternatingRowsDefaultCellStyle.BackColor = ColorAlternado
+            EnlazarColumnas(dgv)
         End If
         For Each h As Control In c.Controls
             AplicarEstilo(h, False, sesion)

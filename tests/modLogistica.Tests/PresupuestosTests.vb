@@ -111,6 +111,7 @@ Public Class PresupuestosTests
         Aceptar(Sub() Tecla(frm.txtPatente, Keys.Enter))
         frm.txtTrabajo.Text = tp.nro_trabajo
         Tecla(frm.txtTrabajo, Keys.Enter)
+        Assert.Equal(String.Format("{0:c}", 1000D), frm.lblTotal.Text)
         Dim vistos = Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
         Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
         Assert.True(p IsNot Nothing, String.Join(" | ", vistos))
