@@ -36,7 +36,8 @@ fi
 
 dotnet build modLogistica.sln -nologo -v q -clp:ErrorsOnly
 RUNNER="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-export MONO_IOMAP=all LOGISTICA_DB="$DB"
+# The users' culture (Argentina): day names, amounts and typed numbers as they see them.
+export MONO_IOMAP=all LOGISTICA_DB="$DB" LANG=es_AR.UTF-8
 set +e
 # Mono's libgdiplus now and then crashes natively inside a form's constructor, and a slow Xvfb can leave
 # the run without a display; a run that ends without its summary is run again on a new test database, up to three times.

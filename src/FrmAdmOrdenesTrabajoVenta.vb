@@ -3,7 +3,7 @@ Imports modFunciones
 Imports modVentas
 
 ''' <summary>
-''' The orders screen the program opens: all the orders, with "Nueva OT", and the two jobs the base form leaves to
+''' The orders screen the program opens: all the orders, or those of a client (where "Nueva OT" makes one), and the two jobs the base form leaves to
 ''' the form that derives from it: invoicing the selected orders (ClsFacturaVta.CargarFacturaOrdenesVehiculos, shown
 ''' for confirmation and saved with PersistirFacturaVenta) and e-mailing the order (ClsServicios' order e-mail).
 ''' </summary>
@@ -12,8 +12,10 @@ Public Class FrmAdmOrdenesTrabajoVenta
 
     Public Sub New()
         MyBase.New(True)
-        btnAgregar.DropDownItems.Add(btnOTNueva)
-        If Not tsOTrabajo.Items.Contains(btnAgregar) Then tsOTrabajo.Items.Insert(0, btnAgregar)
+    End Sub
+
+    Public Sub New(cliente As cliente)
+        MyBase.New(cliente)
     End Sub
 
     ''' <summary>Invoices the selected orders: a test invoice (not conciliado) or not, to the orders' client or to another one.</summary>

@@ -18,13 +18,13 @@ Public Module Inicio
     ''' <summary>Entries that are not opened by their plain constructor: a job, or a screen that needs a pick first.</summary>
     Friend ReadOnly Acciones As New Dictionary(Of String, Func(Of Form)) From {
         {"FrmFrecuenciaVisita", AddressOf FrecuenciaVisitaSucursal},
-        {"FrmAdmOrdenesTrabajo", Function() New FrmAdmOrdenesTrabajoVenta},
+        {"FrmAdmOrdenesTrabajo", Function() SegunCliente(Function(c) New FrmAdmOrdenesTrabajoVenta(c), Function() New FrmAdmOrdenesTrabajoVenta)},
         {"ClsControlarEstCarrito", Function()
                                        Call New ClsControlarEstCarrito().controlar()
                                        Return Nothing
                                    End Function},
         {"FrmAdmPresupuestosVehiculos", Function() New FrmAdmPresupuestosVehiculosInicio}, {"FrmAdmPresupuestosEquipos", Function() New FrmAdmPresupuestosEquiposInicio},
-        {"FrmAdmTramites", AddressOf TramitesCliente}}
+        {"FrmAdmTramites", Function() SegunCliente(Function(c) New FrmAdmTramites(c, False), Function() New FrmAdmTramites(False))}}
 
     ''' <summary>FrmFrecuenciaVisita in branch mode, for the branch picked with DlgClienteSucursal (Nothing when none is picked).</summary>
     Private Function FrecuenciaVisitaSucursal() As Form
@@ -33,10 +33,11 @@ Public Module Inicio
         Return New FrmFrecuenciaVisita With {.listaClienteSucursal = New List(Of cliente_sucursal) From {CType(dlg.Tag, cliente_sucursal)}}
     End Function
 
-    ''' <summary>The procedures of the client picked first (client mode), or all of them when none is picked.</summary>
-    Private Function TramitesCliente() As Form
+    ''' <summary>The screen of the client picked first (its client mode, where new orders and procedures are made), or of all
+    ''' the clients when none is picked.</summary>
+    Private Function SegunCliente(conCliente As Func(Of cliente, Form), sinCliente As Func(Of Form)) As Form
         Dim dlg As New modEntidad.DlgCliente
-        Return If(dlg.ShowDialog = DialogResult.OK, New FrmAdmTramites(CType(dlg.Tag, cliente), False), New FrmAdmTramites())
+        Return If(dlg.ShowDialog = DialogResult.OK, conCliente(CType(dlg.Tag, cliente)), sinCliente())
     End Function
 
     Public Function Main(args As String()) As Integer
@@ -74,14 +75,15 @@ Public Module Inicio
         Return t
     End Function
 
-    ''' <summary>Creates the screen (with the session where its constructor takes it) or runs the job; Nothing when there is nothing to show.</summary>
+    ''' <summary>Creates the screen with a constructor that needs nothing but the session (given first where it takes it,
+    ''' its optional parameters left at their defaults) or runs the job; Nothing when there is nothing to show.</summary>
     Public Function Abrir(nombre As String) As Form
         If Acciones.ContainsKey(nombre) Then Return Acciones(nombre)()
         Dim t = TipoForm(nombre)
         If t Is Nothing Then Throw New ArgumentException("No existe la pantalla " & nombre)
-        Dim cSesion = t.GetConstructor({GetType(ClsVariablesSesion)})
-        If cSesion IsNot Nothing Then Return CType(cSesion.Invoke({ClsVariablesSesion.Instancia}), Form)
-        Return CType(Activator.CreateInstance(t), Form)
+        Dim conSesion = Function(c As ConstructorInfo) c.GetParameters.Length > 0 AndAlso c.GetParameters(0).ParameterType Is GetType(ClsVariablesSesion)
+        Dim ctor = t.GetConstructors.Where(Function(c) c.GetParameters.Skip(If(conSesion(c), 1, 0)).All(Function(p) p.IsOptional)).OrderBy(Function(c) If(conSesion(c), 0, 1)).First
+        Return CType(ctor.Invoke(ctor.GetParameters.Select(Function(p, i) If(i = 0 AndAlso conSesion(ctor), ClsVariablesSesion.Instancia, p.DefaultValue)).ToArray), Form)
     End Function
 
 End Module

@@ -19,10 +19,11 @@ Partial Public Class adicional
         Return If(d.ContainsKey(clave), d(clave), "")
     End Function
 
-    ''' <summary>The text of the column with the key set to the value (Nothing removes it).</summary>
+    ''' <summary>The text of the column with the key set to the value (Nothing removes it); a number is written with a dot,
+    ''' as its readers (Val) read it whatever the culture.</summary>
     Public Shared Function setValor(adicionales As String, clave As String, valor As Object) As String
         Dim d = Leer(adicionales)
-        If valor Is Nothing Then d.Remove(clave) Else d(clave) = CStr(valor)
+        If valor Is Nothing Then d.Remove(clave) Else d(clave) = If(TypeOf valor Is Date, CStr(valor), Convert.ToString(valor, Globalization.CultureInfo.InvariantCulture))
         Return Json.Serialize(d)
     End Function
 

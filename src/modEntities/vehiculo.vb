@@ -43,7 +43,7 @@ Public Class vehiculo
     End Property
 
     Private Shared Function Numero(v As String) As Decimal
-        Return If(IsNumeric(v), CDec(v), 0D)
+        Return CDec(Val(v))
     End Function
 
     Public ReadOnly Property vMarcaModelo As String

@@ -14,6 +14,19 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub Cada_entrada_del_menu_abre_su_pantalla()
+        For Each nombre In modLogistica.Inicio.Disponibles.Except({"ClsControlarEstCarrito"})
+            Dim frm As Form = Nothing
+            Dialogos.Responder(DialogResult.Cancel, Sub() frm = modLogistica.Inicio.Abrir(nombre))
+            If frm Is Nothing Then Continue For
+            Dialogos.Responder(DialogResult.Cancel, Sub() frm.Show())
+            ' With no client picked, the procedures list offers no new procedure.
+            If TypeOf frm Is modLogistica.FrmAdmTramites Then Assert.False(CType(frm, modLogistica.FrmAdmTramites).btnTramiteNuevo.Available)
+            frm.Close()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Parametro_faltante_se_crea_con_su_valor_por_defecto_y_luego_se_lee_de_la_base()
         Dim nombre = "TEST PARAM " & Guid.NewGuid.ToString("N")
         Assert.Equal("7", parametro.GetValor(nombre, 7, "prueba"))

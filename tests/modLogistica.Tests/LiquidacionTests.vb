@@ -31,7 +31,7 @@ Public Class LiquidacionTests
         Dim pto = ClsEnumerados.Instancia.lstPtoVtaSucursal.First
         Dim f As New factura With {.entidad_id = ent.id, .sucursal_id = 1, .usuario_id = 1, .pto_vta_id = pto.id, .tipo = "B", .conciliado = True, .nro_factura = "0003-" & Guid.NewGuid.ToString("N").Substring(0, 8)}
         f.Insert(c, Nothing)
-        Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .descripcion = prod.descripcion, .cantidad = 3, .precio = 100}.Insert(c, Nothing)
+        Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .descripcion = prod.descripcion, .cantidad = 3, .precio = 100, .adicionales = "{""importe_financiado"":""31.5""}"}.Insert(c, Nothing)
         Call New pago With {.factura_id = f.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "CTA CTE").id, .importe = 300}.Insert(c, Nothing)
         ' A day no other test's sheets use, so these sheets stay out of their lists.
         Dim hr = HojaRutaTests.NuevaHoja(Date.Today.AddDays(-3), "D"c)
@@ -89,6 +89,8 @@ Public Class LiquidacionTests
         Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
         Dim nc = CInt(Escalar("SELECT nota_credito_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id))
         Assert.Equal(-100D, Escalar("SELECT SUM(precio * cantidad) FROM factura_linea WHERE factura_id = @p0", nc))
+        ' The financed amount of the line, prorated to the unit returned.
+        Assert.Equal(-10.5D, EntidadBase.FillOne(Of factura_linea)("SELECT * FROM factura_linea WHERE factura_id = @p0", Conn, Nothing, nc).vAdicImporteFinanciado)
         Assert.Equal(1D, Escalar("SELECT COUNT(*) FROM cred_deb d JOIN factura_linea l ON l.id = d.factura_linea_id WHERE l.factura_id = @p0", f.id))
         Assert.Equal(1D, Escalar("SELECT SUM(cantidad) FROM producto_cantidad WHERE producto_id = @p0", f.lst_FacturaLinea.First.producto_id))
         Assert.True(Escalar("SELECT COUNT(*) FROM libro_diario WHERE proceso_id = (SELECT proceso_id FROM factura WHERE id = @p0)", nc) > 0)

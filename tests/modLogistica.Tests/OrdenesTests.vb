@@ -45,8 +45,10 @@ Public Class OrdenesTests
         Return cls.Orden
     End Function
 
+    ''' <summary>The orders screen as the menu opens it with no client picked: all the orders, on the order given.</summary>
     Private Function Pantalla(o As orden) As FrmAdmOrdenesTrabajoVenta
-        Dim frm = CType(Inicio.Abrir("FrmAdmOrdenesTrabajo"), FrmAdmOrdenesTrabajoVenta)
+        Dim frm As FrmAdmOrdenesTrabajoVenta = Nothing
+        Dialogos.Responder(DialogResult.Cancel, Sub() frm = CType(Inicio.Abrir("FrmAdmOrdenesTrabajo"), FrmAdmOrdenesTrabajoVenta))
         frm.Show()
         frm.dtpDesde.Value = Date.Today.AddDays(-1)
         frm.dtpHasta.Value = Date.Today
@@ -61,6 +63,34 @@ Public Class OrdenesTests
     Private Function Estado(o As orden) As String
         Return CStr(EntidadBase.Escalar("SELECT estado FROM orden_linea WHERE orden_id = @p0 ORDER BY orden DESC, id DESC LIMIT 1", conn, Nothing, o.id))
     End Function
+
+    <Fact>
+    Public Sub Menu_con_cliente_hace_una_orden_de_vehiculo_con_sus_lineas()
+        Dim cli = NuevoCliente(), v = NuevoVehiculo(cli), t = NuevoTrabajo()
+        Dim elegir = Sub(f As Form)
+                         If TypeOf f Is modEntidad.DlgCliente Then
+                             CType(f, modEntidad.DlgCliente).txtBuscar.Text = cli.ApeyNom
+                             CType(f, modEntidad.DlgCliente).btnAceptar.PerformClick()
+                         ElseIf TypeOf f Is FrmVehiculo Then
+                             CType(f, FrmVehiculo).btnAceptarSel.PerformClick()
+                         ElseIf TypeOf f Is FrmOrdenVehiculo Then
+                             Tecla(f, "txtTrabajo_KeyDown", CType(f, FrmOrdenVehiculo).txtTrabajo, t.nro_trabajo)
+                             CType(f, FrmOrdenVehiculo).btnAceptar.PerformClick()
+                         ElseIf TypeOf f Is FrmVehiculoEstado Then
+                             CType(f, FrmVehiculoEstado).txtkmActual.Text = "42000"
+                             CType(f, FrmVehiculoEstado).btnAceptar.PerformClick()
+                         End If
+                     End Sub
+        Dim frm As FrmAdmOrdenesTrabajoVenta = Nothing
+        Contestar(Sub() frm = CType(Inicio.Abrir("FrmAdmOrdenesTrabajo"), FrmAdmOrdenesTrabajoVenta), elegir, Nothing)
+        frm.Show()
+        Dim vistos = Contestar(Sub() frm.btnOTNueva.PerformClick(), elegir, Nothing)
+        Dim o = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
+        Assert.True(o IsNot Nothing, String.Join(" / ", vistos))
+        Assert.Equal(v.id, o.vehiculo_id)
+        Assert.Equal(t.id, o.lst_OrdenTrabajo.Single.trabajo_precio_id)
+        frm.Close()
+    End Sub
 
     <Fact>
     Public Sub Menu_busca_las_ordenes_ingresadas_con_sus_lineas()

@@ -61,9 +61,7 @@ Public Class VentasTests
 
     <Fact>
     Public Sub LaFacturaDeOrdenesSupervisadasSeGuardaYEntregaLasOrdenes()
-        Dim ent As New entidad With {.ApeyNom = "Taller cliente"}
-        ent.Insert(Conn, Nothing)
-        Call New cliente With {.id = ent.id, .entidad_id = ent.id, .ApeyNom = ent.ApeyNom}.Insert(Conn, Nothing)
+        Dim ent = ClienteConEntidad("Taller cliente", "")
         Dim tp As New trabajo_precio With {.nro_trabajo = "T-ACE", .descripcion = "Cambio de aceite", .costo = 300, .precio_vta = 1000}
         tp.Insert(Conn, Nothing)
         Dim o As New orden With {.nro_orden = "OT-" & ent.id, .fecha_hora = Now, .sucursal_id = 1, .cliente_id = ent.id}
@@ -96,9 +94,7 @@ Public Class VentasTests
 
     <Fact>
     Public Sub ElPresupuestoDeUnTramiteSeFacturaConElServicioConfigurado()
-        Dim ent As New entidad With {.ApeyNom = "Asegurado"}
-        ent.Insert(Conn, Nothing)
-        Call New cliente With {.id = ent.id, .entidad_id = ent.id, .ApeyNom = ent.ApeyNom}.Insert(Conn, Nothing)
+        Dim ent = ClienteConEntidad("Asegurado", "")
         Dim srv As New servicio With {.nombre = "Trámite de seguro", .iva = 10.5D}
         srv.Insert(Conn, Nothing)
         EntidadBase.Ejecutar("DELETE FROM parametro WHERE nombre = 'ID_SERVICIO_PARA_FACTURA_TRAMITE_CLIENTE'", Conn, Nothing)
@@ -163,6 +159,40 @@ Public Class VentasTests
             Dim fila = frm.dgvVendedorZona.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(frm.VendedorNombreCol.Index).Value) = vend.AyN)
             Assert.Equal(1, CInt(fila.Cells(frm.VendedorPedidosConGPSCol.Index).Value))
             Assert.Equal(1, CInt(fila.Cells(frm.VendedorVisitasConGPSCol.Index).Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LosClientesAVisitarDelVendedorSonLosDeSuDiaDeVisita()
+        Dim lunes = "[{""tipo"":""PREVENTISTA"",""lunes"":true}]"
+        Dim vend As New usuario With {.nombre = "Pre", .apellido = "Ventista " & Guid.NewGuid.ToString("N").Substring(0, 6)}
+        vend.Insert(Conn, Nothing)
+        Dim z As New zona With {.codigo = "ZL", .nombre = "Zona lunes", .usuario_id = vend.id, .json = lunes}
+        z.Insert(Conn, Nothing)
+        ClsEnumerados.Instancia.lstZonaTodas = Nothing
+        Dim cs As New cliente_sucursal With {.nombre = "Almacén", .zona_id = z.id, .json = lunes}
+        cs.Insert(Conn, Nothing)
+        Dim dia = #11/30/2026#
+        Call New pedido With {.cliente_sucursal_id = cs.id, .vendedor_id = vend.id, .fechahora = dia.AddHours(10)}.Insert(Conn, Nothing)
+        Using frm = CType(modLogistica.Inicio.Abrir("FrmPedidosMapa"), FrmPedidosMapa)
+            frm.Show()
+            frm.dtpDesde.Value = dia : frm.dtpHasta.Value = dia
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnBuscar.PerformClick())
+            Dim fila = frm.dgvVendedorZona.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(frm.VendedorNombreCol.Index).Value) = vend.AyN)
+            frm.dgvVendedorZona.CurrentCell = fila.Cells(frm.VendedorCheckCol.Index)
+            frm.GetType.GetMethod("dgvVendedores_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.dgvVendedorZona, New DataGridViewCellEventArgs(frm.VendedorCheckCol.Index, fila.Index)})
+            Dim clientes = -1, zonas = -1
+            Using tm As New Timer With {.Interval = 50}
+                AddHandler tm.Tick, Sub()
+                                        For Each d In Application.OpenForms.OfType(Of modLogistica.DlgClienteSucursalZona).ToList
+                                            clientes = d.dgvClientes.Rows.Count : zonas = d.dgvZonas.Rows.Count
+                                            d.Close()
+                                        Next
+                                    End Sub
+                tm.Start()
+                frm.btnClientAVisitar.PerformClick()
+            End Using
+            Assert.Equal({1, 1}, {clientes, zonas})
         End Using
     End Sub
 
