@@ -81,9 +81,9 @@ Public Class FrmMapa
         ' Needs at least one overlay on the map, and paints only the first polygon of the first
         ' overlay.
         If myMap.Overlays.First.Polygons.Count > 0 Then
-            ' The fill goes back through ConvertToRbg to get the translucent version, while the
+            ' The fill is the translucent version of the colour (alpha 50, as ConvertToRbg gives), while the
             ' stroke keeps the colour as passed, so the outline stays stronger than the fill.
-            myMap.Overlays.First.Polygons.First.Fill = New SolidBrush(ConvertToRbg(ColorTranslator.ToHtml(color)))
+            myMap.Overlays.First.Polygons.First.Fill = New SolidBrush(Color.FromArgb(50, color))
             myMap.Overlays.First.Polygons.First.Stroke = New Pen(color)
         End If
     End Sub
@@ -94,7 +94,7 @@ Public Class FrmMapa
         polygons.Polygons.Clear()
         polygons.Polygons.Add(polygon)
         myMap.UpdatePolygonLocalPosition(polygons.Polygons.First)
-        PintarZona(ConvertToRbg(Cls.Zona.color))
+        PintarZona(ConvertToRbg(Cls.Zona.HtmlColor))
         myMap.Refresh()
     End Sub
 

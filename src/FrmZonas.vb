@@ -55,6 +55,8 @@ Public Class FrmZonas
         Else
             bgsZonas.DataSource = ClsEnumerados.Instancia.lstZona
         End If
+        ' PersistirZona changes lstZona in place, which the source, already holding it, would not read again.
+        bgsZonas.ResetBindings(False)
         PintarGrilla()
     End Sub
 

@@ -112,9 +112,9 @@ Namespace GMap.NET.WindowsForms
         End Sub
 
         ''' <summary>Centres on the markers of the overlay with that id (all overlays for Nothing) and takes
-        ''' the closest zoom that shows them all.</summary>
+        ''' the closest zoom that shows them all; a marker that can't be placed (NaN) is skipped.</summary>
         Public Function ZoomAndCenterMarkers(overlayId As String) As Boolean
-            Dim puntos = Overlays.Where(Function(o) overlayId Is Nothing OrElse o.Id = overlayId).SelectMany(Function(o) o.Markers).Select(Function(m) m.Position).ToList()
+            Dim puntos = Overlays.Where(Function(o) overlayId Is Nothing OrElse o.Id = overlayId).SelectMany(Function(o) o.Markers).Select(Function(m) m.Position).Where(Function(p) Not Double.IsNaN(p.Lat + p.Lng)).ToList()
             If puntos.Count = 0 Then Return False
             Dim alto = puntos.Max(Function(p) p.Lat) - puntos.Min(Function(p) p.Lat)
             Dim ancho = puntos.Max(Function(p) p.Lng) - puntos.Min(Function(p) p.Lng)

@@ -57,7 +57,23 @@ Public Class MapasTests
         Dim centro = frm.myMap.FromLatLngToLocal(New GMap.NET.PointLatLng(suc.latitud + 0.0013, suc.longitud - 0.0003))
         Dim img = CType(frm.myMap.ToImage(), Bitmap)
         Assert.NotEqual(frm.myMap.BackColor.ToArgb, img.GetPixel(centro.X, centro.Y).ToArgb)
+        Assert.Equal(Color.FromArgb(50, Color.Red).ToArgb, CType(capa.Polygons.Single.Fill, SolidBrush).Color.ToArgb)
         frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Mapa_de_sucursales_ubica_la_sucursal_aunque_su_zona_no_tenga_puntos()
+        Dim conn = ClsVariablesSesion.Instancia.getConn
+        Dim z As New zona With {.codigo = "ZSP", .nombre = "Sin puntos"}
+        z.Insert(conn, Nothing)
+        Dim cs As New cliente_sucursal With {.nombre = "Depósito", .zona_id = z.id, .latitud = -31.4, .longitud = -64.2}
+        cs.Insert(conn, Nothing)
+        ' The zone's centre marker can't be placed (NaN); the branch still shows on the map.
+        Using dlg As New modLogistica.DlgClienteSucursal(New List(Of cliente_sucursal) From {cs}, False)
+            dlg.Show()
+            dlg.myMap.ToImage()
+            Assert.True(dlg.myMap.ClientRectangle.Contains(dlg.myMap.Overlays.First.Markers.First.LocalPosition))
+        End Using
     End Sub
 
 End Class

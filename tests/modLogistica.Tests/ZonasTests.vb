@@ -38,7 +38,8 @@ Public Class ZonasTests
     <Fact>
     Public Sub FrmZonas_alta_modificacion_y_baja_de_una_zona()
         Dim c = Cod()
-        Using frm As New FrmZonas(ClsVariablesSesion.Instancia)
+        Dim enGrilla = Function(frm As FrmZonas) frm.dgvZonas.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CStr(r.Cells(frm.fecha_celebracion.Index).Value) = c)
+        Using frm = CType(Inicio.Abrir("FrmZonas"), FrmZonas)
             frm.Show()
             frm.btnNuevo.PerformClick()
             frm.txtNombre.Text = "Norte" : frm.txtCodigo.Text = c : frm.txtDescripcion.Text = "Barrio norte" : frm.txtImporte.Text = "15"
@@ -47,6 +48,7 @@ Public Class ZonasTests
             Assert.Equal(15D, CDec(Campo("SELECT importe FROM zona WHERE codigo = @p0", c)))
             Dim z = ClsEnumerados.Instancia.lstZona.Find(Function(x) x.codigo = c)
             Assert.True(z.vEsZonaDefecto)
+            Assert.NotNull(enGrilla(frm))
 
             frm.txtbuscar.Text = c : frm.btnBuscar.PerformClick()
             frm.btnEditar.PerformClick()
@@ -54,9 +56,12 @@ Public Class ZonasTests
             Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
             Assert.Equal("Norte 2", Campo("SELECT nombre FROM zona WHERE codigo = @p0", c))
 
-            frm.txtbuscar.Text = c : frm.btnBuscar.PerformClick()
+            ' Deleted from the whole list, it leaves the grid.
+            frm.txtbuscar.Text = "" : frm.btnBuscar.PerformClick()
+            frm.dgvZonas.CurrentCell = enGrilla(frm).Cells(frm.fecha_celebracion.Index)
             Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEliminar.PerformClick())
             Assert.Equal(0L, CLng(Campo("SELECT COUNT(*) FROM zona WHERE codigo = @p0", c)))
+            Assert.Null(enGrilla(frm))
         End Using
     End Sub
 
