@@ -235,6 +235,7 @@ Partial Public Class ClsLogistica
         Try
             GuardarNotaCredito(Nothing)
             SaveRecibo()
+            SaveResponsableCtaCte()
 
             ' liquidada is stamped only after the credit notes and receipts are saved without
             ' error.

@@ -39,16 +39,16 @@ Partial Public Class ClsLogistica
         Next
     End Sub
 
-    ''' <summary>Each stop with a sales invoice and no receipt gets a new receipt with one line for what is left to collect.</summary>
+    ''' <summary>Each stop with a sales invoice, not left undelivered, and no receipt gets a new receipt with one line for what is left to collect.</summary>
     Public Sub CargarRecibosAutomaticamente()
-        For Each h In HojaDeRuta.lstHojaRutaComprobante.Where(Function(x) x.factura_id > 0 AndAlso x.recibo_id = 0 AndAlso x.EstadoFila <> "D" AndAlso
+        For Each h In HojaDeRuta.lstHojaRutaComprobante.Where(Function(x) x.factura_id > 0 AndAlso x.recibo_id = 0 AndAlso x.EstadoFila <> "D" AndAlso x.estado <> "NO ENTREGADO" AndAlso
                                                                     x.Factura.anulado = 0 AndAlso Not x.Factura.tipo_factura.ToUpper.Contains("COMPRA"))
             If h.Recibo.lst_ReciboLinea.Exists(Function(l) l.factura_id = h.factura_id) Then Continue For
             CrearNotaCredito(h)
         Next
     End Sub
 
-    ''' <summary>Readies a stop for settlement: a line of its receipt for what is left to collect of its invoice.</summary>
+    ''' <summary>Readies a stop for settlement: a line of its receipt, made out to the invoice's client, for what is left to collect of its invoice.</summary>
     Public Sub CrearNotaCredito(h As hoja_ruta_comprobante)
         Dim l = lstReciboLinea.Find(Function(x) x.factura_id = h.factura_id)
         If l Is Nothing Then l = CrearReciboLinea(h)
@@ -58,6 +58,7 @@ Partial Public Class ClsLogistica
         If ctaCte IsNot Nothing Then l.cuenta_id = ctaCte.cuenta_id
         l.vencimiento = FechaHoy
         If Not h.Recibo.lst_ReciboLinea.Contains(l) Then h.Recibo.lst_ReciboLinea.Add(l)
+        h.Recibo.cliente_id = h.Factura.Cliente.id
     End Sub
 
     ''' <summary>The sheet's invoices that are not conciliated take the point of sale given; those left out come back in the list.</summary>

@@ -50,6 +50,7 @@ Public Class FrmAdmLiqHojaRuta
 
             TableLayoutPanel2.Visible = False
         End If
+        cargarTotales()
     End Sub
 
     Private Sub FrmAdmLiqHojaRuta_Shown(sender As Object, e As EventArgs) Handles Me.Shown

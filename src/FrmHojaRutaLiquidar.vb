@@ -370,7 +370,6 @@ Public Class FrmHojaRutaLiquidar
         If cell.IsInEditMode Then
             ' While the current invoice is marked No Paga, every receipt edit is rejected.
             If CBool(dgvComprobantes.SelectedCells(1).Value) Then
-                Dim facturaEliminada As Boolean = Cls.HojaRutaComprobante.Factura.EstadoFila
                 msg = "No puede modificar El importe del recibo., verifique."
             ElseIf dgvReciboLinea.CurrentCell.ColumnIndex = 2 Then
                 If control.Text.Trim = "" Then

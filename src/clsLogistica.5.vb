@@ -292,6 +292,10 @@ Partial Public Class ClsLogistica
                     Next
                     ClsCobr.PersistirCobranza(True)
                     lstReciboYaGuardado.Add(hojacomp.Recibo)
+                    For Each c In HojaDeRuta.lstHojaRutaComprobante.FindAll(Function(x) x.Recibo Is ClsCobr.Recibo)
+                        c.recibo_id = ClsCobr.Recibo.id
+                        c.Update(getConn, gettrn)
+                    Next
                 End If
             End If
         Next
@@ -315,6 +319,7 @@ Partial Public Class ClsLogistica
                 Dim vResponsable As String = hojacomp.Factura.vResponsable
                 hojacomp.Factura.Refresh()
                 hojacomp.Factura.vResponsable = vResponsable
+                hojacomp.Factura.marcado = True
                 hojacomp.Factura.Update(getConn, gettrn)
             End If
         Next

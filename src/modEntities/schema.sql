@@ -82,7 +82,7 @@ CREATE TABLE proceso (id INT AUTO_INCREMENT PRIMARY KEY, tipo VARCHAR(100) NOT N
 CREATE TABLE factura (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, cliente_sucursal_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
   usuario_id INT NOT NULL DEFAULT 0, proceso_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo_factura VARCHAR(50) NOT NULL DEFAULT 'VENTA',
   tipo VARCHAR(5) NOT NULL DEFAULT '', conciliado TINYINT(1) NOT NULL DEFAULT 0, anulado INT NOT NULL DEFAULT 0, fecha DATE NULL, vencimiento DATE NULL,
-  nro_factura VARCHAR(30) NOT NULL DEFAULT '', observacion TEXT, adicionales TEXT);
+  nro_factura VARCHAR(30) NOT NULL DEFAULT '', observacion TEXT, adicionales TEXT, marcado TINYINT(1) NOT NULL DEFAULT 0);
 CREATE TABLE factura_linea (id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0,
   servicio_id INT NOT NULL DEFAULT 0, trabajo_precio_id INT NOT NULL DEFAULT 0, orden_id INT NOT NULL DEFAULT 0, presupuesto_linea_id INT NOT NULL DEFAULT 0,
   promocion_linea_id INT NOT NULL DEFAULT 0, moneda_id INT NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(500) NOT NULL DEFAULT '',

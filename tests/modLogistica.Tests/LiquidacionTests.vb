@@ -12,8 +12,8 @@ Public Class LiquidacionTests
         Return If(v Is Nothing OrElse IsDBNull(v), 0D, CDec(v))
     End Function
 
-    ''' <summary>A dispatched sheet with one invoice on account: 3 units at 100 of a product, for a client.</summary>
-    Private Shared Function HojaConFactura() As hoja_ruta
+    ''' <summary>A dispatched sheet with invoices on account (one unless asked): each 3 units at 100 of a product, for a client.</summary>
+    Private Shared Function HojaConFactura(Optional facturas As Integer = 1) As hoja_ruta
         Dim c = Conn()
         If Escalar("SELECT COUNT(*) FROM pto_vta WHERE sucursal_id = 1") = 0 Then Call New pto_vta With {.nro = 3, .sucursal_id = 1, .conciliado = True}.Insert(c, Nothing)
         For Each fp In {New forma_pago With {.nombre = "EFECTIVO", .tipo = "EFECTIVO", .cuenta_id = 11}, New forma_pago With {.nombre = "CTA CTE", .tipo = "CTA CTE", .cuenta_id = 12}}
@@ -24,20 +24,25 @@ Public Class LiquidacionTests
         With ClsEnumerados.Instancia
             .Formas_Pago = Nothing : .lst_Deposito = Nothing : .lstCaracteristica = Nothing : .lstPtoVtaSucursal = Nothing
         End With
-        Dim ent As New entidad With {.ApeyNom = "Almacén Liquidado"}
-        ent.Insert(c, Nothing)
+        Dim ent = ClienteConEntidad("Almacén Liquidado", "")
         Dim prod As New producto With {.descripcion = "Yerba 1kg", .cod_bar = "YER1", .precio = 100}
         prod.Insert(c, Nothing)
         Dim pto = ClsEnumerados.Instancia.lstPtoVtaSucursal.First
-        Dim f As New factura With {.entidad_id = ent.id, .sucursal_id = 1, .usuario_id = 1, .pto_vta_id = pto.id, .tipo = "B", .conciliado = True, .nro_factura = "0003-" & Guid.NewGuid.ToString("N").Substring(0, 8)}
-        f.Insert(c, Nothing)
-        Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .descripcion = prod.descripcion, .cantidad = 3, .precio = 100, .adicionales = "{""importe_financiado"":""31.5""}"}.Insert(c, Nothing)
-        Call New pago With {.factura_id = f.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "CTA CTE").id, .importe = 300}.Insert(c, Nothing)
         ' A day no other test's sheets use, so these sheets stay out of their lists.
         Dim hr = HojaRutaTests.NuevaHoja(Date.Today.AddDays(-3), "D"c)
-        Dim hrc As New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = f.id}
-        hrc.Insert(c, Nothing)
-        Return EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", c, Nothing, hr.id)
+        For i = 1 To facturas
+            Dim f As New factura With {.entidad_id = ent.id, .sucursal_id = 1, .usuario_id = 1, .pto_vta_id = pto.id, .tipo = "B", .conciliado = True, .nro_factura = "0003-" & Guid.NewGuid.ToString("N").Substring(0, 8)}
+            f.Insert(c, Nothing)
+            Call New factura_linea With {.factura_id = f.id, .producto_id = prod.id, .descripcion = prod.descripcion, .cantidad = 3, .precio = 100, .adicionales = "{""importe_financiado"":""31.5""}"}.Insert(c, Nothing)
+            Call New pago With {.factura_id = f.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "CTA CTE").id, .importe = 300}.Insert(c, Nothing)
+            Call New hoja_ruta_comprobante With {.hoja_ruta_id = hr.id, .factura_id = f.id}.Insert(c, Nothing)
+        Next
+        Return Recargada(hr)
+    End Function
+
+    ''' <summary>The sheet as the screens get it from the database.</summary>
+    Private Shared Function Recargada(hr As hoja_ruta) As hoja_ruta
+        Return EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", Conn, Nothing, hr.id)
     End Function
 
     ''' <summary>While the action runs, each modal dialog of type T that opens is filled and accepted by the step given.</summary>
@@ -97,27 +102,38 @@ Public Class LiquidacionTests
         Assert.Equal(200D, Escalar("SELECT SUM(rl.importe) FROM recibo_linea rl WHERE rl.factura_id = @p0", f.id))
         Assert.Equal(200D, Escalar("SELECT SUM(p.importe) FROM pago p JOIN recibo_linea rl ON rl.recibo_id = p.recibo_id WHERE rl.factura_id = @p0", f.id))
         Assert.Equal("ENTREGADO", CStr(EntidadBase.Escalar("SELECT estado FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", Conn, Nothing, hr.id)))
+        ' The stop keeps its receipt.
+        Assert.Equal(200D, Escalar("SELECT SUM(rl.importe) FROM recibo_linea rl JOIN hoja_ruta_comprobante h ON h.recibo_id = rl.recibo_id WHERE h.hoja_ruta_id = @p0", hr.id))
 
         ' Settled, the same button prints the settlement.
         Assert.Equal("Imprimir", frm.btnAceptar.Text)
         frm.btnAceptar.PerformClick()
         Dim rpt = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
         Assert.IsType(Of modReportes.rptHojaRutaLiquidar)(rpt.ReportViewer1.Report)
+        Assert.Equal(200D.ToString("N2"), rpt.ReportViewer1.Grilla.Rows(0).Cells("cobrado").FormattedValue)
         rpt.Close()
         frm.Close()
+        ' Opened again, the settled sheet shows the receipt.
+        Using otra As New FrmHojaRutaLiquidar(Recargada(hr), ClsVariablesSesion.Instancia)
+            otra.Show()
+            Assert.Equal(200D, CDec(otra.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+        End Using
     End Sub
 
     <Fact>
     Public Sub Descargar_y_liquidar_desde_la_administracion_de_la_liquidacion()
-        Dim hr = HojaConFactura()
+        Dim hr = HojaConFactura(2)
         Dim f = hr.lstHojaRutaComprobante.First.Factura
         Dim frm As New FrmAdmLiqHojaRuta(hr, ClsVariablesSesion.Instancia)
         frm.Show()
+        Assert.Equal(String.Format(" {0:c}", 600D), frm.lblTotalFactura.Text)
         ' Settlement waits for the unloading.
         Dialogos.Responder(DialogResult.OK, Sub() frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion)
         Assert.Same(frm.tbpDescarga, frm.tbcAdmHojaRuta.SelectedTab)
 
         Dim desc = frm.tabDescargar
+        ' The second invoice did not reach the client.
+        desc.dgvComprobantes.Rows(1).Cells("colEstado").Value = "NO ENTREGADO"
         desc.dgvLineas.Rows(0).Selected = True
         DevolviendoCantidad(2, Sub() desc.btnDevolver.PerformClick())
         Dialogos.Responder(DialogResult.OK, Sub() desc.btnGuardar.PerformClick())
@@ -130,14 +146,17 @@ Public Class LiquidacionTests
         frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion
         Dim liq = frm.tabLiquidar
         Assert.NotNull(liq)
+        ' One receipt, made out to the client: none for what was not delivered.
+        Assert.Equal({"Recibo · Almacén Liquidado"}, liq.dgvRecibos.Rows.Cast(Of DataGridViewRow).Where(Function(r) CType(r.DataBoundItem, ClsFilaRecibo).EsCabecera).Select(Function(r) r.Cells(0).FormattedValue).ToArray)
         frm.txtFacturaNro.Text = f.nro_factura
         frm.btnBuscar.PerformClick()
         Assert.Equal(100D, CType(liq.dgvRecibos.Rows(0).DataBoundItem, ClsFilaRecibo).importe)
         Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() liq.btnLiquidar.PerformClick())
         Assert.Contains(vistos, Function(v) v.Contains("liquidado con éxito"))
         Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
-        Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)
+        Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0 AND factura_id = @p1", hr.id, f.id)
         Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM pago WHERE recibo_id = @p0", reciboId))
+        Assert.Equal(0D, Escalar("SELECT COUNT(*) FROM recibo_linea WHERE factura_id = @p0", hr.lstHojaRutaComprobante(1).factura_id))
         Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM recibo_linea WHERE recibo_id = @p0 AND factura_id = @p1", reciboId, f.id))
         Assert.Equal("Imprimir", liq.btnLiquidar.Text)
         ' The payment methods of the sheet's receipts, added up.
@@ -159,6 +178,13 @@ Public Class LiquidacionTests
         clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
         Assert.Equal(0D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
         Assert.Equal((0D).ToString("c"), frm.lblTotalRendir.Text.Trim)
+        ' Its receipt can't be given an amount.
+        frm.dgvReciboLinea.CurrentCell = frm.dgvReciboLinea.Rows(0).Cells("colImporte")
+        frm.dgvReciboLinea.BeginEdit(True)
+        frm.dgvReciboLinea.EditingControl.Text = "50"
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.dgvReciboLinea.EndEdit())
+        Assert.Contains(vistos, Function(v) v.Contains("No puede modificar El importe del recibo"))
+        frm.dgvReciboLinea.CancelEdit()
         ' Paying after all brings the receipt back to what is left after the credit.
         CType(frm.dgvComprobantes.Rows(0).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = False
         clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
@@ -169,6 +195,12 @@ Public Class LiquidacionTests
         Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
         Assert.Equal(0D, Escalar("SELECT COUNT(*) FROM recibo_linea WHERE factura_id = @p0", hr.lstHojaRutaComprobante.First.factura_id))
         frm.Close()
+        ' Opened again, it is still on account and nothing is to hand in for it.
+        Using otra As New FrmHojaRutaLiquidar(Recargada(hr), ClsVariablesSesion.Instancia)
+            otra.Show()
+            Assert.True(CBool(otra.dgvComprobantes.Rows(0).Cells("ColCtacte").Value))
+            Assert.Equal({(300D).ToString("c"), (0D).ToString("c")}, {otra.lblTotalCtaCte.Text.Trim, otra.lblTotalRendir.Text.Trim})
+        End Using
     End Sub
 
     <Fact>
