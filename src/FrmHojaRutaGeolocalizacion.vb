@@ -790,7 +790,9 @@ Public Class FrmHojaRutaGeolocalizacion
                 'Se agregan los comprobantes seleccionados que aun no estan vinculados a la hoja de ruta
                 If pertenece.ToUpper = "VNL" Then
                     ' On a saved sheet, only selected documents without a link get a new one.
-                    ' Existing links keep the "U" or "D" set while ticking.
+                    ' Existing links keep the "U" or "D" set while ticking, and their documents
+                    ' (the grid's own objects) are written with the order the grid shows.
+                    Cls.HojaDeRuta.lstHojaRutaComprobante.FindAll(Function(x) x.remito_id > 0).ForEach(Sub(x) x.Remito.EstadoFila = "U")
                     For Each remito As remito In Cls.lstRemitos.FindAll(Function(x) x.v_Seleccionada)
                         If Not Cls.HojaDeRuta.lstHojaRutaComprobante.Exists(Function(x) x.remito_id = remito.id) Then
                             Cls.HojaRutaComprobante = New hoja_ruta_comprobante
@@ -805,6 +807,7 @@ Public Class FrmHojaRutaGeolocalizacion
                         End If
                     Next
                 ElseIf pertenece.ToUpper = "FACTURA" Then
+                    Cls.HojaDeRuta.lstHojaRutaComprobante.FindAll(Function(x) x.factura_id > 0).ForEach(Sub(x) x.Factura.EstadoFila = "U")
                     For Each factura As factura In Cls.lstFacturaNoAsignadas.FindAll(Function(x) x.v_Seleccionada)
                         If Not Cls.HojaDeRuta.lstHojaRutaComprobante.Exists(Function(x) x.factura_id = factura.id) Then
                             Cls.HojaRutaComprobante = New hoja_ruta_comprobante
@@ -822,17 +825,19 @@ Public Class FrmHojaRutaGeolocalizacion
             End If
 
             ' The sheet and its links are written in one transaction. On error it is rolled back
-            ' and the form keeps its state so the user can retry.
+            ' and the form keeps its state so the user can retry; what follows the commit is
+            ' outside it.
             Cls.IniciarTrn()
             Try
                 Cls.PersistirHojaDeRuta()
                 Cls.gettrn.Commit()
-                MessageBox.Show("La Hoja de Ruta se guardó correctamente", "Hoja de Ruta", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                ReiniciarHojaRuta()
             Catch ex As Exception
                 Cls.gettrn.Rollback()
                 MessageBox.Show("Ha ocurrido un error al intentar guardar los datos. " + ex.Message, "Atención", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return
             End Try
+            MessageBox.Show("La Hoja de Ruta se guardó correctamente", "Hoja de Ruta", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+            ReiniciarHojaRuta()
         End If
     End Sub
 

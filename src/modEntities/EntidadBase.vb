@@ -72,7 +72,6 @@ Public MustInherit Class EntidadBase
             For Each p In props : cmd.Parameters.AddWithValue("@" & p.Name, ValorDb(p.GetValue(Me))) : Next
             cmd.ExecuteNonQuery()
         End Using
-        EstadoFila = "N"
     End Sub
 
     Public Overridable Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)

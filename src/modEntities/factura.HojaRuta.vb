@@ -77,6 +77,27 @@ Partial Public Class factura
             Return vZonaCliente
         End Get
     End Property
+    ''' <summary>The route planner's grid: the client, the address, the zone and the goods' quantity.</summary>
+    Public ReadOnly Property vStrSucursalCliente As String
+        Get
+            Return vEntidadApeYNom
+        End Get
+    End Property
+    Public ReadOnly Property vDireccion As String
+        Get
+            Return vDireccCliente
+        End Get
+    End Property
+    Public ReadOnly Property vZona As String
+        Get
+            Return vZonaCliente
+        End Get
+    End Property
+    Public ReadOnly Property vCant As Decimal
+        Get
+            Return vCantProductos
+        End Get
+    End Property
     Public Property vAdicOrdenVisita As Integer
         Get
             Return CInt(Val(getAdicional("orden_visita")))

@@ -78,6 +78,39 @@ Public Class remito
         End Set
     End Property
 
+    ''' <summary>
+    ''' The route planner's grid: the note, where it goes (the client's branch, else another branch of ours),
+    ''' its address and zone (for another branch, the zone whose area holds it, as the planner's zone filter
+    ''' matches it) and the goods' quantity.
+    ''' </summary>
+    Public ReadOnly Property vNroComprobante As String
+        Get
+            Return num_remito
+        End Get
+    End Property
+    Public ReadOnly Property vStrSucursalCliente As String
+        Get
+            Return If(cliente_sucursal_id > 0, ClienteSucursal.vClienteProveedorApeyNom, Sucursal_destino.nombre)
+        End Get
+    End Property
+    Public ReadOnly Property vDireccion As String
+        Get
+            Return If(cliente_sucursal_id > 0, ClienteSucursal.direccion, Sucursal_destino.direccion)
+        End Get
+    End Property
+    Public ReadOnly Property vZona As String
+        Get
+            If cliente_sucursal_id > 0 Then Return ClienteSucursal.Zona.nombre
+            Dim p As New punto(Sucursal_destino.latitud, Sucursal_destino.longitud)
+            Return If(ClsEnumerados.Instancia.lstZona.Find(Function(z) p.inZona(z))?.nombre, "")
+        End Get
+    End Property
+    Public ReadOnly Property vCant As Decimal
+        Get
+            Return lst_RemitoLinea.Sum(Function(l) l.cantidad)
+        End Get
+    End Property
+
     ''' <summary>The bags of the note (distinct bag codes of its lines).</summary>
     Public ReadOnly Property vCantBultos As Integer
         Get

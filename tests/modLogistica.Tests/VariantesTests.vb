@@ -309,6 +309,9 @@ Public Class VariantesTests
             Dim mios = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, remito)).Where(Function(r) r.id = cerca.id OrElse r.id = lejos.id).ToList
             Assert.True(mios.All(Function(r) r.v_Seleccionada))
             Assert.Equal(cerca.id, mios.OrderBy(Function(r) r.vAdicOrdenVisita).First.id)
+            Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, remito).id = cerca.id)
+            Assert.Equal({cerca.num_remito, cerca.ClienteSucursal.vClienteProveedorApeyNom, cerca.ClienteSucursal.direccion}, {frm.colNroComprobante, frm.colCliente, frm.colDomicilio}.Select(Function(c) CStr(fila.Cells(c.Index).FormattedValue)))
+            Assert.Equal(1D, Decimal.Parse(CStr(fila.Cells(frm.colCantProd.Index).FormattedValue)))
             frm.btnReiniciarHR.PerformClick()
             TildarComprobante(frm, lejos.id)
             TildarComprobante(frm, cerca.id)
@@ -345,6 +348,57 @@ Public Class VariantesTests
             Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
         End Using
         Assert.Equal(facturas(1).id, CInt(Campo("SELECT factura_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)))
+    End Sub
+
+    <Fact>
+    Public Sub Planificador_de_facturas_muestra_cliente_domicilio_zona_y_cantidad()
+        Dim z As New zona With {.codigo = "V" & Cod(), .nombre = "Zona " & Cod()}
+        z.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lstZonaTodas = Nothing
+        Dim f = HojaRutaTests.NuevaFactura(z.id, 3)
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("FACTURA"))
+            Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = f.id)
+            Assert.Equal({f.Entidad.ApeyNom, "Calle 1 nro 10", z.nombre}, {frm.colCliente, frm.colDomicilio, frm.colZona}.Select(Function(c) CStr(fila.Cells(c.Index).FormattedValue)))
+            Assert.Equal(3D, Decimal.Parse(CStr(fila.Cells(frm.colCantProd.Index).FormattedValue)))
+        End Using
+    End Sub
+
+    ''' <summary>The Orden each invoice shows in the planner's grid (0 when it is not there).</summary>
+    Private Shared Function OrdenesEnGrilla(frm As FrmHojaRutaGeolocalizacion, fs As IEnumerable(Of factura)) As Integer()
+        Dim filas = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).ToList
+        Return fs.Select(Function(f) CInt(If(filas.FirstOrDefault(Function(r) CType(r.DataBoundItem, factura).id = f.id)?.Cells(frm.colOrden.Index).FormattedValue, 0))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub Planificador_guarda_la_hoja_nueva_queda_listo_y_al_modificarla_guarda_el_orden_que_muestra()
+        Dim fs = Enumerable.Range(0, 4).Select(Function(i) HojaRutaTests.NuevaFactura()).ToList
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("FACTURA"))
+            fs.Take(3).ToList.ForEach(Sub(f) TildarComprobante(frm, f.id))
+            Dim nro = frm.txtNumero.Text
+            Assert.Contains(Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick()), Function(x) x.Contains("se guardó correctamente"))
+            ' Ready for the next sheet: the next number, the saved invoices gone, the rest unticked.
+            Assert.True(frm.Visible)
+            Assert.Equal(CInt(nro) + 1, CInt(frm.txtNumero.Text))
+            Assert.Equal({0, 0, 0, 0}, OrdenesEnGrilla(frm, fs))
+            Assert.Contains(frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow), Function(r) CType(r.DataBoundItem, factura).id = fs(3).id)
+        End Using
+        Dim hrId = CInt(Campo("SELECT hoja_ruta_id FROM hoja_ruta_comprobante WHERE factura_id = @p0", fs(0).id))
+        Dim abrir = Function()
+                        Dim f As FrmHojaRutaGeolocalizacion = Nothing
+                        Dialogos.Responder(DialogResult.OK, Sub() f = AbrirPlanificador(New FrmHojaRutaGeolocalizacion(EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", conn, Nothing, hrId), "FACTURA")))
+                        Return f
+                    End Function
+        Using frm = abrir()
+            Assert.Equal({1, 2, 3}, OrdenesEnGrilla(frm, fs.Take(3)))
+            TildarComprobante(frm, fs(1).id)
+            Assert.Equal({1, 0, 2}, OrdenesEnGrilla(frm, fs.Take(3)))
+            Assert.Contains(Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick()), Function(x) x.Contains("se guardó correctamente"))
+            Assert.False(frm.Visible)
+        End Using
+        Using frm = abrir()
+            Assert.Equal({1, 0, 2}, OrdenesEnGrilla(frm, fs.Take(3)))
+        End Using
+        Assert.Equal({1, 0, 2}, fs.Take(3).Select(Function(f) factura.FillById(f.id, conn).vAdicOrdenVisita))
     End Sub
 
     <Fact>
