@@ -499,12 +499,22 @@ Partial Public Class HojaRutaTests
         Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm.btnDespacharHR.PerformClick())
         Assert.Contains(vistos, Function(v) v.Contains("fue despachada correctamente"))
         Assert.True(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id).v_despachada)
+        ' Its invoice carries the visit order the route planner gives the stops it saves.
+        Dim fac = otra.lstHojaRutaComprobante.Single.Factura
+        fac.vAdicOrdenVisita = 1
+        fac.Update(Conn(), Nothing)
         elegir(otra)
         vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEliminar.PerformClick())
         Assert.Contains(vistos, Function(v) v.Contains("Se ha eliminado la Hoja de Ruta"))
         Assert.False(hoja_ruta.FillListByFecha(Date.Today, Conn()).Exists(Function(h) h.id = otra.id))
         Assert.Empty(hoja_ruta_comprobante.FillListByHRIds(New List(Of Integer) From {otra.id}, Conn()))
         frm.Close()
+        ' The planner shows the freed invoice with no visit order.
+        Using plan As New FrmHojaRutaGeolocalizacion("FACTURA")
+            modPermisos.ClsPermisos.loadForm(plan, True).Show()
+            Dim fila = plan.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = fac.id)
+            Assert.Equal("0", CStr(fila.Cells(plan.colOrden.Index).FormattedValue))
+        End Using
     End Sub
 
     <Fact>
