@@ -216,7 +216,9 @@ Public Class ClsControlarEstCarrito
         ' Each message waits two seconds, so a run takes at least two seconds per cart plus the
         ' final summary.
         Threading.Thread.Sleep(2000)
-        ' Appends, so earlier runs stay in the file on the current user's desktop.
+        ' Appends, so earlier runs stay in the file on the current user's desktop (made first if
+        ' the machine has none).
+        My.Computer.FileSystem.CreateDirectory(My.Computer.FileSystem.SpecialDirectories.Desktop)
         My.Computer.FileSystem.WriteAllText($"{My.Computer.FileSystem.SpecialDirectories.Desktop}\log_facturacion_carritos.txt", $"{mensaje} {vbNewLine}", True)
     End Sub
 

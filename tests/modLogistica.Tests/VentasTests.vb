@@ -37,11 +37,16 @@ Public Class VentasTests
     <Fact>
     Public Sub ElLoteFacturaLosCarritosPagadosYLosMarcaFacturados()
         Dim c = CarritoPagado(121, 2)
-        ' The batch appends its log to the user's desktop folder.
-        Dim escritorio = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory, Environment.SpecialFolderOption.DoNotVerify)
-        IO.Directory.CreateDirectory(escritorio)
-
-        Inicio.Acciones("ClsControlarEstCarrito")()
+        ' The batch appends its log to the user's desktop folder, which this machine does not have yet.
+        Dim escritorio = IO.Path.Combine(IO.Path.GetTempPath, "escritorio-" & Guid.NewGuid.ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", escritorio)
+        Try
+            Inicio.Acciones("ClsControlarEstCarrito")()
+            Inicio.Acciones("ClsControlarEstCarrito")()
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Nothing)
+        End Try
+        Assert.Equal(1, CInt(Escalar("SELECT COUNT(*) FROM factura WHERE entidad_id = @p0", c.entidad_id)))
 
         c = carrito.FillById(Conn, c.id).First
         Assert.True(c.factura_id > 0)
