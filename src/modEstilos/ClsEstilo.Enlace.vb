@@ -23,9 +23,10 @@ Partial Public Class ClsEstilo
                                           dgv.DataSource = Nothing
                                           dgv.DataSource = bs
                                       End Sub
-        Dim completar As ComponentModel.ListChangedEventHandler = Sub(s, e)
-                                                       If e.ListChangedType <= ComponentModel.ListChangedType.ItemChanged Then AlCompletar.Invoke(dgv, {New DataGridViewBindingCompleteEventArgs(e.ListChangedType)})
-                                                   End Sub
+        Dim completar As ComponentModel.ListChangedEventHandler =
+            Sub(s, e)
+                If e.ListChangedType <= ComponentModel.ListChangedType.ItemChanged Then AlCompletar.Invoke(dgv, {New DataGridViewBindingCompleteEventArgs(e.ListChangedType)})
+            End Sub
         Dim fuente As BindingSource = Nothing
         Dim cambio As EventHandler = Sub(s, e)
                                          If fuente IsNot Nothing Then
