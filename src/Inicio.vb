@@ -24,6 +24,7 @@ Public Module Inicio
                                        Return Nothing
                                    End Function},
         {"FrmAdmPresupuestosVehiculos", Function() New FrmAdmPresupuestosVehiculosInicio}, {"FrmAdmPresupuestosEquipos", Function() New FrmAdmPresupuestosEquiposInicio},
+        {"FrmPresupuestoVehiculo", Function() New FrmPresupuestoVehiculoInicio}, {"FrmPresupuestoEquipo", Function() New FrmPresupuestoEquipoInicio},
         {"FrmAdmTramites", Function() SegunCliente(Function(c) New FrmAdmTramites(c, False), Function() New FrmAdmTramites(False))}}
 
     ''' <summary>FrmFrecuenciaVisita in branch mode, for the branch picked with DlgClienteSucursal (Nothing when none is picked).</summary>

@@ -539,14 +539,14 @@ Public Class PresupuestosTests
         Respondiendo(Of modWebServices.FrmTelefonoSeleccion)(Sub(f)
                                                                  f.dgvTelefonos.Rows(0).Cells("colNumero").Value = "4222222"
                                                                  f.Close()
-                                                             End Sub, Sub() frm.GetType.GetMethod("LinkLblTelefono_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.LinkLblTelefono, Nothing}))
+                                                             End Sub, Sub() GetType(FrmPresupuestoVehiculo).GetMethod("LinkLblTelefono_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.LinkLblTelefono, Nothing}))
         Assert.Equal("4222222", EntidadBase.FillOne(Of telefono)("SELECT * FROM telefono WHERE id = @p0", conn, Nothing, tel.id).numero)
         Assert.Contains("4222222", frm.LinkLblTelefono.Text)
         frm.Close()
     End Sub
 
     <Fact>
-    Public Sub Presupuesto_de_vehiculo_muestra_las_ordenes_recientes_del_vehiculo()
+    Public Sub Presupuesto_de_vehiculo_muestra_las_ordenes_recientes_del_vehiculo_y_va_a_las_del_cliente()
         Dim cli = NuevoCliente("Cliente ")
         Dim v = NuevoVehiculo(cli)
         Dim o = Nuevo(Of orden)(Sub(x)
@@ -562,6 +562,14 @@ Public Class PresupuestosTests
         Aceptar(Sub() Tecla(frm.txtPatente, Keys.Enter))
         Assert.True(frm.dgvOrdenesTrabajo.Visible)
         Assert.Equal(o.id, CType(frm.dgvOrdenesTrabajo.Rows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+        ' "Ir a Gestion Cliente": the client's orders (client mode, where new ones are made) on the order.
+        frm.dgvOrdenesTrabajo.CurrentCell = frm.dgvOrdenesTrabajo.Rows(0).Cells(0)
+        Dim abiertas = Application.OpenForms.OfType(Of FrmAdmOrdenesTrabajoVenta).ToList
+        frm.btnGestionClienteOT.PerformClick()
+        Dim adm = Application.OpenForms.OfType(Of FrmAdmOrdenesTrabajoVenta).Single(Function(f) Not abiertas.Contains(f))
+        Assert.Contains(adm.btnAgregar, adm.tsOTrabajo.Items.Cast(Of ToolStripItem))
+        Assert.Equal(o.id, CType(adm.dgvOTrabajo.SelectedRows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+        adm.Close()
         frm.Close()
     End Sub
 
@@ -608,6 +616,57 @@ Public Class PresupuestosTests
             frm?.frmImg?.Close()
             frm?.Close()
         End Try
+    End Sub
+
+    ''' <summary>A client with an invoice of 1000, a credit note of 200 and a receipt of 500, on three days in that order.</summary>
+    Private Function ClienteConCuenta() As cliente
+        Dim cli = NuevoCliente("Cliente ")
+        For Each d In {({"VENTA", -10, 1000D}), ({"NOTA DE CREDITO", -5, 200D})}
+            Dim f = Nuevo(Of factura)(Sub(x)
+                                          x.entidad_id = cli.id
+                                          x.tipo_factura = CStr(d(0))
+                                          x.tipo = "B"
+                                          x.nro_factura = "0001-" & Codigo()
+                                          x.fecha = Date.Today.AddDays(CInt(d(1)))
+                                      End Sub)
+            Nuevo(Of factura_linea)(Sub(x)
+                                        x.factura_id = f.id
+                                        x.cantidad = 1
+                                        x.precio = CDec(d(2))
+                                    End Sub)
+        Next
+        Dim r = Nuevo(Of recibo)(Sub(x)
+                                     x.cliente_id = cli.id
+                                     x.nro_recibo = "0001-" & Codigo()
+                                     x.fechahora = Now.AddDays(-2)
+                                 End Sub)
+        Nuevo(Of recibo_linea)(Sub(x)
+                                   x.recibo_id = r.id
+                                   x.importe = 500
+                               End Sub)
+        Return cli
+    End Function
+
+    <Fact>
+    Public Sub Estado_de_cuenta_desde_los_presupuestos_de_vehiculo_y_de_equipo()
+        Dim cli = ClienteConCuenta()
+        Dim docs = EntidadBase.FillList(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0 ORDER BY id", conn, Nothing, cli.id)
+        Dim rec = EntidadBase.FillOne(Of recibo)("SELECT * FROM recibo WHERE cliente_id = @p0", conn, Nothing, cli.id)
+        Dim fila = Function(fecha As Date, doc As String, debe As Decimal, haber As Decimal, saldo As Decimal) String.Format("{0:d}|{1}|{2:c2}|{3:c2}|{4:c2}", fecha, doc, debe, haber, saldo)
+        Dim esperado = {fila(docs(0).fecha, "FACTURA " & docs(0).vNroComprobante, 1000, 0, 1000), fila(docs(1).fecha, "NOTA DE CREDITO " & docs(1).vNroComprobante, 0, 200, 800),
+                        fila(rec.fechahora.Date, "RECIBO " & rec.nro_recibo, 0, 500, 300)}
+        Dim frmV = FormVehiculo(cli, 100)
+        Dim frmE = FormEquipo(NuevoEquipo(cli), 100)
+        For Each b In {frmV.btnEstadoCuenta, frmE.btnEstadoCuenta}
+            Assert.NotNull(b.FindForm())
+            b.PerformClick()
+            Dim ec = Application.OpenForms.OfType(Of modTesoreria.FrmEstadoCuentaCliente).Single
+            Assert.Equal(esperado, ec.dgvMovimientos.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.FormattedValue))))
+            Assert.Equal("Saldo: " & 300D.ToString("c2"), ec.lblSaldo.Text)
+            ec.Close()
+        Next
+        frmV.Close()
+        frmE.Close()
     End Sub
 
     Private Shared Function Total(dgv As DataGridView) As Decimal
