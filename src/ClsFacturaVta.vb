@@ -77,7 +77,7 @@ Public Class ClsFacturaVta
                 ' Oldest orders come first. Within each order, works are added before products.
                 For Each orden As orden In MyBase.lstOrden.Select(Function(x) x).OrderBy(Function(x) x.fecha_hora)
                     For Each o_t As orden_trabajo In orden.lst_OrdenTrabajo.FindAll(Function(x) x.vAnulado = False)
-                        Dim observacion As String = o_t.observacion
+                        Dim observacion As String = o_t.v_trabajoObservacion
                         If orden.equipo_id > 0 Then
                             ' The equipment code is appended, for example "Cambio de aceite |
                             ' EQ01".

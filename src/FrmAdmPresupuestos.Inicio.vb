@@ -16,7 +16,7 @@ Public Class FrmAdmPresupuestosVehiculosInicio
     Protected Overrides Sub btnPresupNuevo_Click(sender As Object, e As EventArgs)
         Dim frm = ClsPermisos.loadForm(New FrmPresupuestoVehiculo, False)
         frm.MdiParent = Nothing
-        If frm.ShowDialog = DialogResult.OK AndAlso TypeOf frm.Tag Is presupuesto Then RefrescarPresupuestos(CType(frm.Tag, presupuesto))
+        If frm.ShowDialog = DialogResult.OK Then RefrescarPresupuestos()
     End Sub
 
     Protected Overrides Sub btnFacturarTramite_Click(sender As Object, e As EventArgs)

@@ -501,17 +501,18 @@ Public Class ClsServicios
     ''' </summary>
     Public Function DesasignarProductosStk(lst As List(Of orden_producto_stk), generarMovimientos As Boolean, quitarDeLinea As Boolean, trn As MySqlTransaction, textoEgreso As String, textoIngreso As String) As Boolean
         Dim propia = trn Is Nothing
+        Dim lineaId = Orden.vUltimaLinea.id
         If propia Then IniciarTrn()
         Try
             For Each op In lst
                 If generarMovimientos Then
                     If op.producto_stk_id > 0 Then
                         Dim destino = DepositoAnterior(op)
-                        Movimiento(If(textoEgreso <> "", textoEgreso, "EGRESO - QUITAR DE ORDEN"), "EGRESO", op.producto_stk_id, op.Producto_stk.producto_id, 1, DepositoOrden.id, OrdenLinea.id)
-                        Movimiento(If(textoIngreso <> "", textoIngreso, "INGRESO - QUITAR DE ORDEN"), "INGRESO", op.producto_stk_id, op.Producto_stk.producto_id, 1, destino, OrdenLinea.id)
+                        Movimiento(If(textoEgreso <> "", textoEgreso, "EGRESO - QUITAR DE ORDEN"), "EGRESO", op.producto_stk_id, op.Producto_stk.producto_id, 1, DepositoOrden.id, lineaId)
+                        Movimiento(If(textoIngreso <> "", textoIngreso, "INGRESO - QUITAR DE ORDEN"), "INGRESO", op.producto_stk_id, op.Producto_stk.producto_id, 1, destino, lineaId)
                     ElseIf op.deposito_id > 0 AndAlso op.producto_id > 0 Then
-                        Movimiento(If(textoEgreso <> "", textoEgreso, "EGRESO - QUITAR DE ORDEN"), "EGRESO", 0, op.producto_id, op.cantidad, DepositoOrden.id, OrdenLinea.id)
-                        Movimiento(If(textoIngreso <> "", textoIngreso, "INGRESO - QUITAR DE ORDEN"), "INGRESO", 0, op.producto_id, op.cantidad, op.deposito_id, OrdenLinea.id)
+                        Movimiento(If(textoEgreso <> "", textoEgreso, "EGRESO - QUITAR DE ORDEN"), "EGRESO", 0, op.producto_id, op.cantidad, DepositoOrden.id, lineaId)
+                        Movimiento(If(textoIngreso <> "", textoIngreso, "INGRESO - QUITAR DE ORDEN"), "INGRESO", 0, op.producto_id, op.cantidad, op.deposito_id, lineaId)
                         MoverCantidad(op.producto_id, DepositoOrden.id, op.deposito_id, op.cantidad)
                     End If
                 End If
@@ -558,7 +559,7 @@ Public Class ClsServicios
                 l.Producto_stk = ps
                 l.deposito_id = ps.v_deposito_id
                 If persistir Then Guardar(Sub()
-                                              GenerarMovimientosOrden(ps, OrdenLinea, True, "", "")
+                                              GenerarMovimientosOrden(ps, If(ord, Orden).vUltimaLinea, True, "", "")
                                               l.Update(getConn, gettrn)
                                           End Sub)
             Next
@@ -573,7 +574,7 @@ Public Class ClsServicios
                 l.deposito_id = pc.deposito_id
                 l.ProductoCantidad = New producto_cantidad With {.producto_id = prod.id, .deposito_id = pc.deposito_id, .cantidad = l.cantidad, .v_orden_linea_id = l.id}
                 If persistir Then Guardar(Sub()
-                                              GenerarMovimientosCantidadOrden(New List(Of producto_cantidad) From {l.ProductoCantidad}, OrdenLinea, True, "", "")
+                                              GenerarMovimientosCantidadOrden(New List(Of producto_cantidad) From {l.ProductoCantidad}, If(ord, Orden).vUltimaLinea, True, "", "")
                                               l.Update(getConn, gettrn)
                                           End Sub)
             Next

@@ -77,7 +77,10 @@ Public Class ClsPresupuesto
         Return p
     End Function
 
-    ''' <summary>Adds one unit of the job or product as a new line at position ordenAdic (0: none) and makes it the current line.</summary>
+    ''' <summary>
+    ''' Adds one unit of the job or product as a new line at position ordenAdic (0: after the last line, as the screens' search
+    ''' buttons number it) and makes it the current line.
+    ''' </summary>
     Public Sub AgregarLinea(trabajoPrecio As trabajo_precio, producto As producto, ordenAdic As Integer)
         Dim l As New presupuesto_linea With {.EstadoFila = "N", .cantidad = 1, .Presupuesto = Presupuesto, .presupuesto_id = Presupuesto.id}
         If trabajoPrecio IsNot Nothing Then
@@ -93,6 +96,7 @@ Public Class ClsPresupuesto
         Else
             Return
         End If
+        If ordenAdic = 0 AndAlso Presupuesto.lstPresupuestoLinea.Any Then ordenAdic = Presupuesto.lstPresupuestoLinea.Max(Function(x) x.vOrdenAdic) + 1
         If ordenAdic <> 0 Then l.setAdicional("nro_orden", ordenAdic)
         Presupuesto.lstPresupuestoLinea.Add(l)
         PresupuestoLinea = l

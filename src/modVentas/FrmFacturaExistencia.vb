@@ -27,8 +27,9 @@ Public Class FrmFacturaExistencia
         Me.duplicado = duplicado
         Me.mostrarImportes = MostrarImportes
         Cls.Presupuesto = presupuesto
+        Dim nro = presupuesto.nro_presupuesto
         If duplicado Then Duplicar(presupuesto)
-        Armar(If(duplicado, "Nuevo presupuesto (copia de " & presupuesto.nro_presupuesto & ")", "Modificar presupuesto " & presupuesto.nro_presupuesto))
+        Armar(If(duplicado, "Nuevo presupuesto (copia de " & nro & ")", "Modificar presupuesto " & nro))
     End Sub
 
     ''' <summary>The notice of the quote just saved, left open for the caller to close.</summary>

@@ -62,6 +62,9 @@ Partial Public Class OrdenesTests
         Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnLiberarStockBloqueado.PerformClick())
         Assert.Equal(dep.id, lugar())
         Assert.Contains(vistos, Function(v) v.Contains("Se liberaron 1"))
+        ' The eight moves (two for each step) belong to the order's current state line.
+        Dim linea = CInt(EntidadBase.Escalar("SELECT MAX(id) FROM orden_linea WHERE orden_id = @p0", conn, Nothing, o.id))
+        Assert.Equal(8, CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM movimiento WHERE producto_stk_id = @p0 AND orden_linea_id = @p1", conn, Nothing, ps.id, linea)))
         frm.Close()
     End Sub
 

@@ -279,6 +279,9 @@ Public Class OrdenesTests
         Dim frm = Pantalla(o)
         Dim vistos = Dialogos.Responder(DialogResult.Yes, Sub() frm.btnOrdFactura.PerformClick())
         Assert.True(CInt(EntidadBase.Escalar("SELECT COUNT(*) FROM factura_linea WHERE orden_id = @p0", conn, Nothing, o.id)) > 0, String.Join(" / ", vistos))
+        ' Each line carries the description the order shows for its job, in the confirmation too.
+        Assert.Equal({"Alineación"}, EntidadBase.LlenarTabla("SELECT descripcion FROM factura_linea WHERE orden_id = @p0", conn, Nothing, o.id).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).Distinct)
+        Assert.Contains(vistos, Function(v) v.Contains("1 x Alineación: "))
         frm.Close()
     End Sub
 

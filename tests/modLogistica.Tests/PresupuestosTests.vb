@@ -228,7 +228,8 @@ Public Class PresupuestosTests
 
         Aceptar(Sub() frm.btnModificar.PerformClick())
         Seleccionar(frm.dgvPresupuestos, p)
-        Aceptar(Sub() frm.btnDuplicar.PerformClick())
+        Dim vistos = Aceptar(Sub() frm.btnDuplicar.PerformClick())
+        Assert.Contains("Nuevo presupuesto (copia de " & p.nro_presupuesto & "): ", vistos)
         Dim copias = EntidadBase.FillList(Of presupuesto)("SELECT * FROM presupuesto WHERE entidad_id = @p0 ORDER BY id", conn, Nothing, cli.id)
         Assert.Equal(2, copias.Count)
         Assert.NotEqual(p.nro_presupuesto, copias(1).nro_presupuesto)
@@ -240,6 +241,36 @@ Public Class PresupuestosTests
         Assert.True(f IsNot Nothing)
         Assert.True(f.conciliado)
         Assert.False(presupuesto.FillById(p.id, conn).v_NoFacturado)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_nuevo_desde_la_administracion_se_suma_a_lo_buscado()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim p = NuevoPresupuesto(cli, 300), otro = NuevoPresupuesto(cli, 400)
+        Dim v = NuevoVehiculo(cli), tp = NuevoTrabajo(500)
+        Nuevo(Of vehiculo_estado)(Sub(x)
+                                      x.vehiculo_id = v.id
+                                      x.fechahora = Now
+                                  End Sub)
+        Dim frm = AbrirAdmVehiculos(p)
+        Dim antes = frm.dgvPresupuestos.Rows.Count
+        Dim hecho = False
+        Aceptando(Of FrmPresupuestoVehiculo)(Sub(f)
+                                                 If hecho Then Return
+                                                 hecho = True
+                                                 f.txtPatente.Text = v.chapa
+                                                 Aceptar(Sub() Tecla(f.txtPatente, Keys.Enter))
+                                                 f.txtTrabajo.Text = tp.nro_trabajo
+                                                 Tecla(f.txtTrabajo, Keys.Enter)
+                                                 Aceptar(Sub() f.btnAceptar.PerformButtonClick())
+                                             End Sub, Sub() frm.btnPresupNuevo.PerformClick())
+        Dim creado = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE entidad_id = @p0 ORDER BY id DESC LIMIT 1", conn, Nothing, cli.id)
+        Dim ids = frm.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id).ToList
+        Assert.Equal(antes + 1, ids.Count)
+        Assert.Contains(otro.id, ids)
+        Assert.Contains(creado.id, ids)
+        CerrarReportes()
         frm.Close()
     End Sub
 
@@ -570,6 +601,26 @@ Public Class PresupuestosTests
         Assert.Contains(adm.btnAgregar, adm.tsOTrabajo.Items.Cast(Of ToolStripItem))
         Assert.Equal(o.id, CType(adm.dgvOTrabajo.SelectedRows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
         adm.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_equipo_sube_una_linea_cargada_con_Enter_y_la_guarda_en_su_lugar()
+        Dim frm = FormEquipo(NuevoEquipo(NuevoCliente("Cliente ")), 100)
+        Dim nro = frm.lblNroPresup.Text
+        Dim b = NuevoTrabajo(200), c = NuevoTrabajo(300)
+        For Each t In {b, c}
+            frm.txtTrabajo.Text = t.nro_trabajo
+            Tecla(frm.txtTrabajo, Keys.Enter)
+        Next
+        Dim a = CStr(frm.dgvPresupuestoLinea.Rows(0).Cells(frm.colCodigo.Index).FormattedValue)
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(2).Cells(frm.colCodigo.Index)
+        frm.btnArriba.PerformClick()
+        Assert.Equal({a, c.nro_trabajo, b.nro_trabajo}, frm.dgvPresupuestoLinea.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(frm.colCodigo.Index).FormattedValue)))
+        Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.Equal({a, c.nro_trabajo, b.nro_trabajo}, p.lstPresupuestoLinea.OrderBy(Function(l) l.vOrdenAdic).Select(Function(l) l.v_Codigo))
+        CerrarReportes()
         frm.Close()
     End Sub
 
