@@ -1,8 +1,9 @@
 Imports modEntities
 
 ''' <summary>
-''' A client's account statement, read-only: its sales invoices (debit), credit notes and receipts (credit), oldest
-''' first, each with the running balance, and the balance at the end.
+''' A client's account statement, read-only: its sales invoices (debit), credit notes (credit, whichever sign their lines
+''' carry: the route sheet's unloading writes them negative) and receipts (credit), oldest first, each with the running
+''' balance, and the balance at the end.
 ''' </summary>
 Public Class FrmEstadoCuentaCliente
     Inherits Form
@@ -19,7 +20,7 @@ Public Class FrmEstadoCuentaCliente
                                                         s.getConn, s.getTrn, cliente.Entidad.id, "VENTA", "NOTA DE CREDITO")
         Dim recibos = EntidadBase.FillList(Of recibo)("SELECT * FROM recibo WHERE cliente_id = @p0 ORDER BY fechahora, id", s.getConn, s.getTrn, cliente.id)
         Dim nc = Function(f As factura) f.tipo_factura = "NOTA DE CREDITO"
-        Dim movimientos = facturas.Select(Function(f) Tuple.Create(f.fecha, If(nc(f), "NOTA DE CREDITO ", "FACTURA ") & f.vNroComprobante, If(nc(f), 0D, f.v_TotalFactura), If(nc(f), f.v_TotalFactura, 0D))) _
+        Dim movimientos = facturas.Select(Function(f) Tuple.Create(f.fecha, If(nc(f), "NOTA DE CREDITO ", "FACTURA ") & f.vNroComprobante, If(nc(f), 0D, f.v_TotalFactura), If(nc(f), Math.Abs(f.v_TotalFactura), 0D))) _
             .Concat(recibos.Select(Function(r) Tuple.Create(r.fechahora.Date, "RECIBO " & (r.tipo & " " & r.nro_recibo).Trim, 0D, r.lst_ReciboLinea.Sum(Function(l) l.importe)))) _
             .OrderBy(Function(m) m.Item1)
         Dim t As New DataTable

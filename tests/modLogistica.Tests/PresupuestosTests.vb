@@ -672,7 +672,8 @@ Public Class PresupuestosTests
     ''' <summary>A client with an invoice of 1000, a credit note of 200 and a receipt of 500, on three days in that order.</summary>
     Private Function ClienteConCuenta() As cliente
         Dim cli = NuevoCliente("Cliente ")
-        For Each d In {({"VENTA", -10, 1000D}), ({"NOTA DE CREDITO", -5, 200D})}
+        ' The credit note's line is negative, as the unloading of a route sheet writes it.
+        For Each d In {({"VENTA", -10, 1000D}), ({"NOTA DE CREDITO", -5, -200D})}
             Dim f = Nuevo(Of factura)(Sub(x)
                                           x.entidad_id = cli.id
                                           x.tipo_factura = CStr(d(0))
