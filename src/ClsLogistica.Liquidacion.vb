@@ -39,9 +39,9 @@ Partial Public Class ClsLogistica
         Next
     End Sub
 
-    ''' <summary>Each stop with a sales invoice, not left undelivered, and no receipt gets a new receipt with one line for what is left to collect.</summary>
+    ''' <summary>Each stop with a sales invoice and no receipt gets a new receipt with one line for what is left to collect.</summary>
     Public Sub CargarRecibosAutomaticamente()
-        For Each h In HojaDeRuta.lstHojaRutaComprobante.Where(Function(x) x.factura_id > 0 AndAlso x.recibo_id = 0 AndAlso x.EstadoFila <> "D" AndAlso x.estado <> "NO ENTREGADO" AndAlso
+        For Each h In HojaDeRuta.lstHojaRutaComprobante.Where(Function(x) x.factura_id > 0 AndAlso x.recibo_id = 0 AndAlso x.EstadoFila <> "D" AndAlso
                                                                     x.Factura.anulado = 0 AndAlso Not x.Factura.tipo_factura.ToUpper.Contains("COMPRA"))
             If h.Recibo.lst_ReciboLinea.Exists(Function(l) l.factura_id = h.factura_id) Then Continue For
             CrearNotaCredito(h)

@@ -40,13 +40,13 @@ Public Class FrmLiquidarHojaRuta
         Mostrar()
     End Sub
 
-    ''' <summary>The receipts of the stops shown (all, or those filtered).</summary>
-    Private Function Recibos() As List(Of recibo)
+    ''' <summary>The receipts of the stops shown (all, or those filtered unless all are asked for).</summary>
+    Private Function Recibos(Optional todos As Boolean = False) As List(Of recibo)
         Dim lst = ClsLogistica.RecibosDeLaHoja(Cls.HojaDeRuta, False)
         For Each h In Cls.HojaDeRuta.lstHojaRutaComprobante.Where(Function(x) x.factura_id > 0 AndAlso x.Recibo.lst_ReciboLinea.Count > 0)
             If Not lst.Exists(Function(r) r Is h.Recibo OrElse (r.id > 0 AndAlso r.id = h.Recibo.id)) Then lst.Add(h.Recibo)
         Next
-        If _filtro IsNot Nothing Then
+        If _filtro IsNot Nothing AndAlso Not todos Then
             Dim ids = _filtro.Select(Function(h) h.factura_id).ToList
             lst = lst.FindAll(Function(r) r.lst_ReciboLinea.Exists(Function(l) ids.Contains(l.factura_id)))
         End If
@@ -171,8 +171,8 @@ Public Class FrmLiquidarHojaRuta
             MessageBox.Show("Falta el punto de venta de la sucursal o la forma de pago EFECTIVO.", "Liquidación", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
-        ' A receipt with no payment method chosen is collected in cash.
-        For Each r In Recibos().FindAll(Function(x) x.id = 0 AndAlso x.lst_Pago.Count = 0)
+        ' A receipt with no payment method chosen is collected in cash, those filtered out too: the whole sheet is settled.
+        For Each r In Recibos(True).FindAll(Function(x) x.id = 0 AndAlso x.lst_Pago.Count = 0)
             r.lst_Pago.Add(New pago With {.forma_pago_id = efectivo.id, .Forma_pago = efectivo, .importe = r.lst_ReciboLinea.Where(Function(l) l.EstadoFila <> "D").Sum(Function(l) l.importe)})
         Next
         Cls.IniciarTrn()

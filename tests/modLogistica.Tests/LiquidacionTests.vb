@@ -146,8 +146,8 @@ Public Class LiquidacionTests
         frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion
         Dim liq = frm.tabLiquidar
         Assert.NotNull(liq)
-        ' One receipt, made out to the client: none for what was not delivered.
-        Assert.Equal({"Recibo · Almacén Liquidado"}, liq.dgvRecibos.Rows.Cast(Of DataGridViewRow).Where(Function(r) CType(r.DataBoundItem, ClsFilaRecibo).EsCabecera).Select(Function(r) r.Cells(0).FormattedValue).ToArray)
+        ' A receipt for each stop, the undelivered one too, made out to the client.
+        Assert.Equal({"Recibo · Almacén Liquidado", "Recibo · Almacén Liquidado"}, liq.dgvRecibos.Rows.Cast(Of DataGridViewRow).Where(Function(r) CType(r.DataBoundItem, ClsFilaRecibo).EsCabecera).Select(Function(r) r.Cells(0).FormattedValue).ToArray)
         frm.txtFacturaNro.Text = f.nro_factura
         frm.btnBuscar.PerformClick()
         Assert.Equal(100D, CType(liq.dgvRecibos.Rows(0).DataBoundItem, ClsFilaRecibo).importe)
@@ -156,7 +156,8 @@ Public Class LiquidacionTests
         Assert.True(Escalar("SELECT COUNT(*) FROM hoja_ruta WHERE id = @p0 AND liquidada IS NOT NULL", hr.id) = 1)
         Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0 AND factura_id = @p1", hr.id, f.id)
         Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM pago WHERE recibo_id = @p0", reciboId))
-        Assert.Equal(0D, Escalar("SELECT COUNT(*) FROM recibo_linea WHERE factura_id = @p0", hr.lstHojaRutaComprobante(1).factura_id))
+        ' To hand in: the payments (100 + 300) less the undelivered invoice.
+        Assert.Equal(String.Format(" {0:c}", 100D), frm.lblTotalRendir.Text)
         Assert.Equal(100D, Escalar("SELECT SUM(importe) FROM recibo_linea WHERE recibo_id = @p0 AND factura_id = @p1", reciboId, f.id))
         Assert.Equal("Imprimir", liq.btnLiquidar.Text)
         ' The payment methods of the sheet's receipts, added up.
@@ -201,6 +202,24 @@ Public Class LiquidacionTests
             Assert.True(CBool(otra.dgvComprobantes.Rows(0).Cells("ColCtacte").Value))
             Assert.Equal({(300D).ToString("c"), (0D).ToString("c")}, {otra.lblTotalCtaCte.Text.Trim, otra.lblTotalRendir.Text.Trim})
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Una_parada_no_entregada_tiene_su_linea_de_recibo_y_puede_no_pagar()
+        Dim hr = HojaConFactura(2)
+        EntidadBase.Ejecutar("UPDATE hoja_ruta_comprobante SET estado = 'NO ENTREGADO' WHERE id = @p0", Conn, Nothing, hr.lstHojaRutaComprobante(1).id)
+        Dim frm As New FrmHojaRutaLiquidar(Recargada(hr), ClsVariablesSesion.Instancia)
+        frm.Show()
+        frm.dgvComprobantes.CurrentCell = frm.dgvComprobantes.Rows(1).Cells(0)
+        Assert.Equal(300D, CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+        Dim clic = frm.GetType.GetMethod("dgvComprobante_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each noPaga In {True, False}
+            CType(frm.dgvComprobantes.Rows(1).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = noPaga
+            clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 1)})
+            Assert.Equal(If(noPaga, 0D, 300D), CDec(frm.dgvReciboLinea.Rows(0).Cells("colImporte").Value))
+            Assert.Equal({If(noPaga, 300D, 0D).ToString("c"), If(noPaga, 300D, 600D).ToString("c")}, {frm.lblTotalCtaCte.Text.Trim, frm.lblTotalRendir.Text.Trim})
+        Next
+        frm.Close()
     End Sub
 
     <Fact>
