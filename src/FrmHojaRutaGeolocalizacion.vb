@@ -419,6 +419,9 @@ Public Class FrmHojaRutaGeolocalizacion
 
             ' This pushes the changed tick and order into the grid. The map is not rebuilt because
             ' the marker was already added or removed above.
+            ' A click on the check cell leaves the Orden cell (made current above) in edit with the old order, which
+            ' Mono's grid would commit again on the reset.
+            Me.dgvComprobantes.CancelEdit()
             Me.bgsLstComprobantes.ResetBindings(False)
             Me.Refrescar(False, False)
         End If
@@ -512,8 +515,11 @@ Public Class FrmHojaRutaGeolocalizacion
                 End If
 
                 ' This redraws the stop markers from the lists but does not rebuild the map.
-                Me.bgsLstComprobantes.ResetBindings(False)
-                Me.Refrescar(True, False)
+                ' Once the edit has ended: Mono's grid commits the cell being edited again when its rows are reset.
+                Me.BeginInvoke(Sub()
+                                   Me.bgsLstComprobantes.ResetBindings(False)
+                                   Me.Refrescar(True, False)
+                               End Sub)
             End If
         ElseIf pertenece.ToUpper = "FACTURA" Then
             If Cls.Factura.v_Seleccionada = True Then
@@ -577,8 +583,11 @@ Public Class FrmHojaRutaGeolocalizacion
                     End If
                 End If
 
-                Me.bgsLstComprobantes.ResetBindings(False)
-                Me.Refrescar(True, False)
+                ' Once the edit has ended: Mono's grid commits the cell being edited again when its rows are reset.
+                Me.BeginInvoke(Sub()
+                                   Me.bgsLstComprobantes.ResetBindings(False)
+                                   Me.Refrescar(True, False)
+                               End Sub)
             End If
         End If
     End Sub
@@ -646,7 +655,7 @@ Public Class FrmHojaRutaGeolocalizacion
         If Me.Cls.HojaDeRuta.id > 0 Then
             Dim chofer As usuario = Cls.getChoferes(False).Find(Function(x) x.id = Cls.HojaDeRuta.chofer_id)
             If chofer IsNot Nothing AndAlso CInt(chofer.id) > 0 Then
-                Me.cbxChofer.SelectedItem = chofer.id
+                Me.cbxChofer.SelectedItem = chofer
             End If
         End If
 

@@ -402,6 +402,57 @@ Public Class VariantesTests
     End Sub
 
     <Fact>
+    Public Sub Planificador_toma_el_orden_tecleado_en_la_grilla()
+        Dim fs = Enumerable.Range(0, 3).Select(Function(i) HojaRutaTests.NuevaFactura()).ToList
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("FACTURA"))
+            fs.ForEach(Sub(f) TildarComprobante(frm, f.id))
+            Assert.Equal({1, 2, 3}, OrdenesEnGrilla(frm, fs))
+            Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = fs(2).id)
+            frm.dgvComprobantes.CurrentCell = fila.Cells(frm.colOrden.Index)
+            frm.dgvComprobantes.BeginEdit(True)
+            frm.dgvComprobantes.EditingControl.Text = "1"
+            frm.dgvComprobantes.EndEdit()
+            Application.DoEvents()
+            Assert.Equal({3, 2, 1}, OrdenesEnGrilla(frm, fs))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Planificador_modifica_la_hoja_con_su_chofer_y_la_parada_quitada_queda_en_cero()
+        Dim chofer As New usuario With {.nombre = "Ana", .apellido = "Chofer " & Cod(), .roles = "CHOFER"}
+        chofer.Insert(conn, Nothing)
+        ' The driver first in the list has no zone.
+        Call New usuario With {.nombre = "Sin zona", .apellido = "0" & Cod(), .roles = "CHOFER"}.Insert(conn, Nothing)
+        Dim z As New zona With {.codigo = "C" & Cod(), .nombre = "Zona " & Cod(), .usuario_chofer_id = chofer.id}
+        z.Insert(conn, Nothing)
+        Dim fs = Enumerable.Range(0, 2).Select(Function(i) HojaRutaTests.NuevaFactura(z.id)).ToList
+        ClsEnumerados.Instancia.lst_Usuario = Nothing : ClsEnumerados.Instancia.lstZona = Nothing : ClsEnumerados.Instancia.lstZonaTodas = Nothing
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("FACTURA"))
+            frm.cbxChofer.SelectedValue = chofer.id
+            fs.ForEach(Sub(f) TildarComprobante(frm, f.id))
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        End Using
+        Dim hrId = CInt(Campo("SELECT hoja_ruta_id FROM hoja_ruta_comprobante WHERE factura_id = @p0", fs(0).id))
+        Dim frm2 As FrmHojaRutaGeolocalizacion = Nothing
+        Dim vistos = Dialogos.Responder(DialogResult.OK, Sub() frm2 = AbrirPlanificador(New FrmHojaRutaGeolocalizacion(EntidadBase.FillOne(Of hoja_ruta)("SELECT * FROM hoja_ruta WHERE id = @p0", conn, Nothing, hrId), "FACTURA")))
+        Using frm2
+            Assert.Empty(vistos)
+            Assert.Equal(chofer.id, CInt(frm2.cbxChofer.SelectedValue))
+            Dim g = frm2.dgvComprobantes
+            Dim fila = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = fs(0).id)
+            Dim rc = g.GetCellDisplayRectangle(frm2.colCheck.Index, fila.Index, False)
+            Dim pt = New Point(rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2)
+            For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Left, 1, pt.X, pt.Y, 0)})
+            Next
+            Application.DoEvents()
+            Assert.Equal({0, 1}, OrdenesEnGrilla(frm2, fs))
+            Dialogos.Responder(DialogResult.OK, Sub() frm2.btnAceptar.PerformClick())
+        End Using
+        Assert.Equal({0, 1}, fs.Select(Function(f) factura.FillById(f.id, conn).vAdicOrdenVisita))
+    End Sub
+
+    <Fact>
     Public Sub Planificador_quitar_la_ultima_parada_con_orden_cero_no_corre_las_demas()
         Dim rs = Enumerable.Range(0, 3).Select(Function(i) NuevoRemitoVNL(NuevaSucursalCliente(-31.4 - i / 100, -64.2), 1)).ToList
         Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("VNL"))
