@@ -14,7 +14,7 @@ Public Class FrmAdmPresupuestosVehiculosInicio
     End Sub
 
     Protected Overrides Sub btnPresupNuevo_Click(sender As Object, e As EventArgs)
-        Dim frm = ClsPermisos.loadForm(New FrmPresupuestoVehiculo, False)
+        Dim frm = ClsPermisos.loadForm(New FrmPresupuestoVehiculoInicio, False)
         frm.MdiParent = Nothing
         If frm.ShowDialog = DialogResult.OK Then RefrescarPresupuestos()
     End Sub

@@ -153,13 +153,13 @@ Public Class FrmZonaPuntoNueva
     Private Sub PintarZona(colorZona As Color)
         ' The polygon is painted once it exists; the button keeps the colour chosen before that too.
         If myMap.Overlays.First.Polygons.Count > 0 Then
-            ' The fill uses the translucent version from ConvertToRbg and the stroke uses the
+            ' The fill is the translucent version (alpha 50, as ConvertToRbg gives) and the stroke uses the
             ' opaque colour. btnColor.FlatAppearance.BorderColor keeps the opaque colour, and
             ' redraw, drag, the colour dialog and save all read it from there.
-            myMap.Overlays.First.Polygons.First.Fill = New SolidBrush(ConvertToRbg(ColorTranslator.ToHtml(colorZona)))
+            myMap.Overlays.First.Polygons.First.Fill = New SolidBrush(Color.FromArgb(50, colorZona))
             myMap.Overlays.First.Polygons.First.Stroke = New Pen(colorZona)
         End If
-        btnColor.BackColor = ConvertToRbg(ColorTranslator.ToHtml(colorZona))
+        btnColor.BackColor = Color.FromArgb(50, colorZona)
         btnColor.FlatAppearance.BorderColor = colorZona
 
     End Sub

@@ -154,6 +154,11 @@ Public Class hoja_ruta
             Return Vehiculo.vChapaMarcaModelo
         End Get
     End Property
+    Public ReadOnly Property vVehiculoChapa As String
+        Get
+            Return Vehiculo.chapa
+        End Get
+    End Property
     ''' <summary>The driver's name, whether chofer_id names a user or a staff member.</summary>
     Public ReadOnly Property vChoferNombre As String
         Get

@@ -102,14 +102,18 @@ Public Class ClsPresupuesto
         PresupuestoLinea = l
     End Sub
 
-    ''' <summary>Takes the current line out: a saved one is marked "D" for saving, a new one is dropped. True when removed.</summary>
+    ''' <summary>Takes the current line out: a saved one is marked "D" for saving, a new one is dropped; the lines after it move up one. True when removed.</summary>
     Public Function QuitarLinea() As Boolean
         If PresupuestoLinea Is Nothing Then Return False
+        Dim orden = PresupuestoLinea.vOrdenAdic
         If PresupuestoLinea.id > 0 Then
             PresupuestoLinea.EstadoFila = "D"
         Else
             Presupuesto.lstPresupuestoLinea.Remove(PresupuestoLinea)
         End If
+        For Each l In Presupuesto.lstPresupuestoLinea.Where(Function(x) x.EstadoFila <> "D" AndAlso x.vOrdenAdic > orden)
+            l.setAdicional("nro_orden", l.vOrdenAdic - 1)
+        Next
         PresupuestoLinea = Nothing
         Return True
     End Function

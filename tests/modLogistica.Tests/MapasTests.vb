@@ -59,6 +59,12 @@ Public Class MapasTests
         Assert.NotEqual(frm.myMap.BackColor.ToArgb, img.GetPixel(centro.X, centro.Y).ToArgb)
         Assert.Equal(Color.FromArgb(50, Color.Red).ToArgb, CType(capa.Polygons.Single.Fill, SolidBrush).Color.ToArgb)
         frm.Close()
+        ' The polygon editor (DlgZona, Modificar) fills the zone and its colour button with the zone's colour too.
+        Using ed As New modLogistica.FrmZonaPuntoNueva(z)
+            ed.Show()
+            Assert.Equal(Color.FromArgb(50, Color.Red).ToArgb, CType(ed.myMap.Overlays.First.Polygons.Single.Fill, SolidBrush).Color.ToArgb)
+            Assert.Equal(Color.FromArgb(50, Color.Red).ToArgb, ed.btnColor.BackColor.ToArgb)
+        End Using
     End Sub
 
     <Fact>

@@ -275,6 +275,34 @@ Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub Presupuesto_nuevo_desde_la_administracion_va_a_las_ordenes_del_cliente()
+        Dim cli = NuevoCliente("Cliente ")
+        Dim p = NuevoPresupuesto(cli, 300), v = NuevoVehiculo(cli)
+        Dim o = Nuevo(Of orden)(Sub(x)
+                                    x.nro_orden = Codigo()
+                                    x.vehiculo_id = v.id
+                                    x.cliente_id = cli.id
+                                    x.fecha_hora = Now
+                                End Sub)
+        Dim frm = AbrirAdmVehiculos(p)
+        Dim abiertas = Application.OpenForms.OfType(Of FrmAdmOrdenesTrabajoVenta).ToList
+        Aceptando(Of FrmPresupuestoVehiculo)(Sub(f)
+                                                 Try
+                                                     f.txtPatente.Text = v.chapa
+                                                     Aceptar(Sub() Tecla(f.txtPatente, Keys.Enter))
+                                                     f.dgvOrdenesTrabajo.CurrentCell = f.dgvOrdenesTrabajo.Rows(0).Cells(0)
+                                                     f.btnGestionClienteOT.PerformClick()
+                                                 Finally
+                                                     f.Close()
+                                                 End Try
+                                             End Sub, Sub() frm.btnPresupNuevo.PerformClick())
+        Dim adm = Application.OpenForms.OfType(Of FrmAdmOrdenesTrabajoVenta).Single(Function(f) Not abiertas.Contains(f))
+        Assert.Equal(o.id, CType(adm.dgvOTrabajo.SelectedRows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+        adm.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Administrar_presupuestos_de_equipos_busca_imprime_muestra_historial_exporta_y_abre_uno_nuevo()
         Dim cli = NuevoCliente("Cliente ")
         Dim c As New ClsPresupuesto
@@ -620,6 +648,31 @@ Public Class PresupuestosTests
         Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
         Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
         Assert.Equal({a, c.nro_trabajo, b.nro_trabajo}, p.lstPresupuestoLinea.OrderBy(Function(l) l.vOrdenAdic).Select(Function(l) l.v_Codigo))
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Presupuesto_de_equipo_quita_una_linea_y_mueve_las_otras_con_su_orden()
+        Dim frm = FormEquipo(NuevoEquipo(NuevoCliente("Cliente ")), 100)
+        Dim nro = frm.lblNroPresup.Text
+        For Each precio In {200D, 300D, 400D}
+            frm.txtTrabajo.Text = NuevoTrabajo(precio).nro_trabajo
+            Tecla(frm.txtTrabajo, Keys.Enter)
+        Next
+        Dim filas = Function() frm.dgvPresupuestoLinea.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(frm.colCodigo.Index).FormattedValue)).ToArray
+        Dim t = filas()
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(1).Cells(frm.colCodigo.Index)
+        frm.btnQuitarLinea.PerformClick()
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(0).Cells(frm.colCodigo.Index)
+        frm.btnAbajo.PerformClick()
+        Assert.Equal({t(2), t(0), t(3)}, filas())
+        frm.dgvPresupuestoLinea.CurrentCell = frm.dgvPresupuestoLinea.Rows(2).Cells(frm.colCodigo.Index)
+        frm.btnArriba.PerformClick()
+        Assert.Equal({t(2), t(3), t(0)}, filas())
+        Aceptar(Sub() frm.btnAceptar.PerformButtonClick())
+        Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
+        Assert.Equal({t(2) & 0, t(3) & 1, t(0) & 2}, p.lstPresupuestoLinea.OrderBy(Function(l) l.vOrdenAdic).Select(Function(l) l.v_Codigo & l.vOrdenAdic))
         CerrarReportes()
         frm.Close()
     End Sub

@@ -144,6 +144,20 @@ Public Class VariantesTests
     End Sub
 
     <Fact>
+    Public Sub Alrero_muestra_la_chapa_del_vehiculo_de_la_hoja()
+        Dim dia = New Date(2033, 2, 9), v = NuevoVehiculo()
+        Dim hr = HojaRutaTests.NuevaHoja(dia)
+        hr.vehiculo_id = v.id : hr.Update(conn, Nothing)
+        ClsEnumerados.Instancia.lstVehiculo = Nothing
+        Using frm = CType(Inicio.Abrir("FrmHojaRutaAlrero"), FrmHojaRutaAlrero)
+            frm.Show()
+            frm.dtpDesde.Value = dia : frm.dtpHasta.Value = dia
+            frm.btnBuscar.PerformClick()
+            Assert.Equal(v.chapa, CStr(frm.dgvHojasRuta.Rows(0).Cells(frm.clmVehiculo.Index).FormattedValue))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Alrero_establece_la_ubicacion_y_la_zona_del_cliente_desde_la_visita()
         Dim dia = New Date(2033, 2, 8)
         Dim z = NuevaZona(-30.5, -63.5)
