@@ -448,7 +448,7 @@ Partial Class FrmAdmLiqHojaRuta
         'lklMasDetalles
         '
         Me.lklMasDetalles.AutoSize = True
-        Me.lklMasDetalles.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lklMasDetalles.Anchor = System.Windows.Forms.AnchorStyles.Right
         Me.lklMasDetalles.Location = New System.Drawing.Point(128, 65)
         Me.lklMasDetalles.Name = "lklMasDetalles"
         Me.lklMasDetalles.Size = New System.Drawing.Size(151, 15)

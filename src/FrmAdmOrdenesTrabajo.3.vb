@@ -85,7 +85,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
 			' Assumes the grid is bound to orden objects. If no row matches, the grid is left with
 			' no row selected.
 			If CType(row.DataBoundItem, orden).id = unaOrden.id Then
-				row.Selected = True : Exit Sub
+				row.Selected = True : UbicarOrden(unaOrden.id) : Exit Sub
 			End If
 		Next
 	End Sub

@@ -213,6 +213,9 @@ Public Class FrmHojaRutaGeolocalizacion
         Dim latlng As New GMap.NET.PointLatLng
         Dim descripcion As String
 
+        ' The stops are redrawn: the markers drawn before go first, the branch's stays.
+        MarkerOverlay.Markers.Where(Function(m) m IsNot Sucursal).ToList.ForEach(Sub(m) MarkerOverlay.Markers.Remove(m))
+
         'GRILLA DE REMITOS
         If Cls.lstRemitos.Any Then
             For Each objRemito As remito In Cls.lstRemitos
@@ -478,10 +481,14 @@ Public Class FrmHojaRutaGeolocalizacion
                             End If
                         End If
                     Else
-                        ' The typed number is free. It is not taken as typed; the item takes the
-                        ' current highest order instead.
-                        Dim lastOrden As Integer = Cls.lstRemitos.Max(Function(r) r.vAdicOrdenVisita)
-                        valOrdenAux = lastOrden
+                        ' The typed number is free. Its own number changes nothing; any other is not
+                        ' taken as typed: the item takes the last place (the number of ticked items)
+                        ' and the items after its old place move up one.
+                        If valOrdenAux <> nroVisita Then
+                            Cls.Remito.vAdicOrdenVisita = 0
+                            ReordenarNroVisitas(nroVisita + 1)
+                            valOrdenAux = Cls.lstRemitos.FindAll(Function(r) r.v_Seleccionada).Count
+                        End If
                         Cls.Remito.vAdicOrdenVisita = valOrdenAux
 
                         If Cls.HojaDeRuta.id > 0 Then
@@ -490,8 +497,6 @@ Public Class FrmHojaRutaGeolocalizacion
                                 hojaRutaCV.Remito.vAdicOrdenVisita = valOrdenAux
                             End If
                         End If
-
-                        ReordenarNroVisitas(0)
                     End If
                 Else
                     'Falta el orden, lo desactivo y elimino su vinculo
@@ -549,8 +554,11 @@ Public Class FrmHojaRutaGeolocalizacion
                             End If
                         End If
                     Else
-                        Dim lastOrden As Integer = Cls.lstFacturaNoAsignadas.Max(Function(r) r.vAdicOrdenVisita)
-                        valOrdenAux = lastOrden
+                        If valOrdenAux <> nroVisita Then
+                            Cls.Factura.vAdicOrdenVisita = 0
+                            ReordenarNroVisitas(nroVisita + 1)
+                            valOrdenAux = Cls.lstFacturaNoAsignadas.FindAll(Function(r) r.v_Seleccionada).Count
+                        End If
                         Cls.Factura.vAdicOrdenVisita = valOrdenAux
 
                         If Cls.HojaDeRuta.id > 0 Then
@@ -559,8 +567,6 @@ Public Class FrmHojaRutaGeolocalizacion
                                 hojaRutaCV.Factura.vAdicOrdenVisita = valOrdenAux
                             End If
                         End If
-
-                        ReordenarNroVisitas(0)
                     End If
                 Else
                     'Falta el orden, lo desactivo y elimino su vinculo

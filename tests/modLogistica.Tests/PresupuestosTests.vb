@@ -608,11 +608,22 @@ Public Class PresupuestosTests
     Public Sub Presupuesto_de_vehiculo_muestra_las_ordenes_recientes_del_vehiculo_y_va_a_las_del_cliente()
         Dim cli = NuevoCliente("Cliente ")
         Dim v = NuevoVehiculo(cli)
+        ' The client's first order of the day, of no vehicle, comes before the one gone to.
+        Nuevo(Of orden)(Sub(x)
+                            x.nro_orden = Codigo()
+                            x.cliente_id = cli.id
+                            x.fecha_hora = Date.Today
+                        End Sub)
         Dim o = Nuevo(Of orden)(Sub(x)
                                     x.nro_orden = Codigo()
                                     x.vehiculo_id = v.id
                                     x.cliente_id = cli.id
                                     x.fecha_hora = Now
+                                End Sub)
+        Dim tp = NuevoTrabajo(100)
+        Nuevo(Of orden_trabajo)(Sub(x)
+                                    x.orden_id = o.id
+                                    x.trabajo_precio_id = tp.id
                                 End Sub)
         Dim frm = CType(Inicio.Abrir("FrmPresupuestoVehiculo"), FrmPresupuestoVehiculo)
         frm.Show()
@@ -628,6 +639,8 @@ Public Class PresupuestosTests
         Dim adm = Application.OpenForms.OfType(Of FrmAdmOrdenesTrabajoVenta).Single(Function(f) Not abiertas.Contains(f))
         Assert.Contains(adm.btnAgregar, adm.tsOTrabajo.Items.Cast(Of ToolStripItem))
         Assert.Equal(o.id, CType(adm.dgvOTrabajo.SelectedRows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+        Assert.Equal(o.id, CType(adm.dgvOTrabajo.CurrentRow.DataBoundItem, orden).id)
+        Assert.Equal({tp.nro_trabajo}, adm.dgvOTrabLinea.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(adm.colCodigo.Index).FormattedValue)))
         adm.Close()
         frm.Close()
     End Sub

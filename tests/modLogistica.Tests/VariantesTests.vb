@@ -421,13 +421,46 @@ Public Class VariantesTests
         Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("FACTURA"))
             fs.ForEach(Sub(f) TildarComprobante(frm, f.id))
             Assert.Equal({1, 2, 3}, OrdenesEnGrilla(frm, fs))
-            Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = fs(2).id)
-            frm.dgvComprobantes.CurrentCell = fila.Cells(frm.colOrden.Index)
-            frm.dgvComprobantes.BeginEdit(True)
-            frm.dgvComprobantes.EditingControl.Text = "1"
-            frm.dgvComprobantes.EndEdit()
-            Application.DoEvents()
+            TeclearOrden(frm, fs(2).id, "1")
             Assert.Equal({3, 2, 1}, OrdenesEnGrilla(frm, fs))
+        End Using
+    End Sub
+
+    ''' <summary>Types the order in the document's Orden cell and presses Enter, which goes to the next row.</summary>
+    Private Shared Sub TeclearOrden(frm As FrmHojaRutaGeolocalizacion, id As Integer, orden As String)
+        Dim g = frm.dgvComprobantes
+        Dim fila = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(CallByName(r.DataBoundItem, "id", CallType.Get)) = id)
+        g.CurrentCell = fila.Cells(frm.colOrden.Index)
+        g.BeginEdit(True)
+        g.EditingControl.Text = orden
+        g.EndEdit()
+        g.CurrentCell = g.Rows((fila.Index + 1) Mod g.RowCount).Cells(frm.colOrden.Index)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Planificador_un_orden_mayor_que_las_paradas_va_al_ultimo_lugar_y_el_propio_no_cambia_nada()
+        Dim fs = Enumerable.Range(0, 3).Select(Function(i) HojaRutaTests.NuevaFactura()).ToList
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("FACTURA"))
+            fs.ForEach(Sub(f) TildarComprobante(frm, f.id))
+            TeclearOrden(frm, fs(0).id, "9")
+            Assert.Equal({3, 1, 2}, OrdenesEnGrilla(frm, fs))
+            TeclearOrden(frm, fs(1).id, "1")
+            Assert.Equal({3, 1, 2}, OrdenesEnGrilla(frm, fs))
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        End Using
+        Assert.Equal({3, 1, 2}, fs.Select(Function(f) factura.FillById(f.id, conn).vAdicOrdenVisita))
+    End Sub
+
+    <Fact>
+    Public Sub Planificador_redibuja_en_el_mapa_la_sucursal_y_las_paradas_tildadas()
+        Dim rs = Enumerable.Range(0, 3).Select(Function(i) NuevoRemitoVNL(NuevaSucursalCliente(-31.4 - i / 100, -64.2), 1)).ToList
+        Using frm = AbrirPlanificador(New FrmHojaRutaGeolocalizacion("VNL"))
+            rs.ForEach(Sub(r) TildarComprobante(frm, r.id))
+            TeclearOrden(frm, rs(2).id, "1")
+            TildarComprobante(frm, rs(1).id)
+            Dim lat = Function(r As remito) r.ClienteSucursal.punto.latitud
+            Assert.Equal({ClsVariablesSesion.Instancia.Sucursal.latitud, lat(rs(0)), lat(rs(2))}.OrderBy(Function(x) x), frm.myMap.Overlays.Distinct.SelectMany(Function(o) o.Markers).Select(Function(m) m.Position.Lat).OrderBy(Function(x) x))
         End Using
     End Sub
 
