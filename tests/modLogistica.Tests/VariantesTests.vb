@@ -293,9 +293,14 @@ Public Class VariantesTests
         Return r
     End Function
 
+    ''' <summary>The planner's grid row of the document.</summary>
+    Private Shared Function FilaDe(frm As FrmHojaRutaGeolocalizacion, id As Integer) As DataGridViewRow
+        Return frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(CallByName(r.DataBoundItem, "id", CallType.Get)) = id)
+    End Function
+
     ''' <summary>Ticks (or unticks) the document's row as a click on its check cell does.</summary>
     Private Shared Sub TildarComprobante(frm As FrmHojaRutaGeolocalizacion, id As Integer)
-        Dim fila = frm.dgvComprobantes.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(CallByName(r.DataBoundItem, "id", CallType.Get)) = id)
+        Dim fila = FilaDe(frm, id)
         frm.dgvComprobantes.CurrentCell = fila.Cells(frm.colCheck.Index)
         Invocar(frm, "dgvRemitos_CellContentClick", frm.dgvComprobantes, New DataGridViewCellEventArgs(frm.colCheck.Index, fila.Index))
     End Sub
@@ -429,7 +434,7 @@ Public Class VariantesTests
     ''' <summary>Types the order in the document's Orden cell and presses Enter, which goes to the next row.</summary>
     Private Shared Sub TeclearOrden(frm As FrmHojaRutaGeolocalizacion, id As Integer, orden As String)
         Dim g = frm.dgvComprobantes
-        Dim fila = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(CallByName(r.DataBoundItem, "id", CallType.Get)) = id)
+        Dim fila = FilaDe(frm, id)
         g.CurrentCell = fila.Cells(frm.colOrden.Index)
         g.BeginEdit(True)
         g.EditingControl.Text = orden
