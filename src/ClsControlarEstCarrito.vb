@@ -58,6 +58,7 @@ Public Class ClsControlarEstCarrito
                     Me.Cls.IniciarTrn()
                     ' Reset for each cart so an earlier cart's success is not carried over.
                     Me.exito = False
+                    facturasMessage = ""
 
                     Try
                         Console.WriteLine("Procesando factura..." & vbNewLine)
@@ -72,9 +73,10 @@ Public Class ClsControlarEstCarrito
 
                     Catch ex As Exception
                         facturasMessage = $"Error {ex.Message}"
+                        If Me.Cls.gettrn IsNot Nothing Then Me.Cls.gettrn.Rollback()
                     End Try
 
-                    Me.Cls.ImprimirReporteComprobanteVenta(True, False, False, True, flag, True, "", True, "")
+                    If Me.exito Then Me.Cls.ImprimirReporteComprobanteVenta(True, False, False, True, flag, True, "", True, "")
 
                     If Me.exito Then
                         GuardarLog($"Se realizó la factura correspondiente al carrito {estado.carrito_id}{vbNewLine}")
