@@ -339,13 +339,14 @@ Public Class ClsEquipo
                     objEquipoEstado.v_TelefonoDepurado = aux.cod_area & aux.numero
                 Else
                     'Verificar que el cliente tenga telefono
-                    Dim frm As New FrmTelefonoSeleccion(lst_telefonos, objEquipoEstado.vCliente.Entidad, False)
+                    Using frm As New FrmTelefonoSeleccion(lst_telefonos, objEquipoEstado.vCliente.Entidad, False)
                     modEstilos.ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
                     Dim telefono As String
                     If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         telefono = frm.Tag
                         objEquipoEstado.v_TelefonoDepurado = telefono
                     End If
+                    End Using
                 End If
             Next
             'Vuelvo a Cargar el listado que tiene telefono Definido ya sea por default o Elegido en el Formulario de Arriba
