@@ -111,7 +111,7 @@ Public Class ClsFilaRecibo
                 ' Líneas del recibo que pertenecen a la hoja
                 Dim lineasDeLaHoja As New List(Of modEntities.recibo_linea)
                 If r.lst_ReciboLinea IsNot Nothing Then
-                    lineasDeLaHoja = r.lst_ReciboLinea.FindAll(Function(l) EsDeLaHoja(l, idsHoja))
+                    lineasDeLaHoja = lineasValidas.FindAll(Function(l) EsDeLaHoja(l, idsHoja))
                 End If
 
                 Dim sumSaldos As Decimal = lineasDeLaHoja.Sum(Function(l) ClsLogistica.SaldoPendienteDeLinea(l))
@@ -123,15 +123,17 @@ Public Class ClsFilaRecibo
                 lstRet.Add(cabecera)
             End If
 
+            Dim pagoSinAplicar As Decimal = pagosAnteriores
             For Each l In lineasValidas
                 Dim det = New ClsFilaRecibo With {.EsCabecera = False, .Recibo = r, .Linea = l, ._plano = Not agrupado}
                 ' In grouped mode details keep an empty _saldoCtaCte, so the balance appears
                 ' only on the header.
                 If Not agrupado Then
                     If EsDeLaHoja(l, idsHoja) Then
-                        ' Each line of the hoja subtracts the full pagosAnteriores of its
-                        ' recibo.
-                        det._saldoCtaCte = Math.Round(ClsLogistica.SaldoPendienteDeLinea(l) - pagosAnteriores, 2, MidpointRounding.AwayFromZero).ToString("C2")
+                        ' pagosAnteriores of the recibo is subtracted once, on the first line
+                        ' of the hoja.
+                        det._saldoCtaCte = Math.Round(ClsLogistica.SaldoPendienteDeLinea(l) - pagoSinAplicar, 2, MidpointRounding.AwayFromZero).ToString("C2")
+                        pagoSinAplicar = 0D
                     Else
                         ' Línea de otra jornada/hoja: no arrastra saldo de ésta (igual que cabecera agrupada).
                         det._saldoCtaCte = String.Empty
