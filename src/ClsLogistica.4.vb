@@ -323,9 +323,21 @@ Partial Public Class ClsLogistica
                     lstFactNC.Add(FacturaNC)
                 End If
 
-                ' Each payment is set to the note's full total once all lines are on it.
+                ' Once all lines are on it, the note's total is split across the payments in
+                ' proportion to their amounts; the last payment takes the remainder.
+                Dim totalPagos As Decimal = FacturaNC.lst_Pago.Sum(Function(p) CDec(p.importe))
+                Dim restoNC As Decimal = CDec(FacturaNC.v_TotalFactura)
+                Dim nroPago As Integer = 0
                 For Each pagoFact As pago In FacturaNC.lst_Pago
-                    pagoFact.importe = FacturaNC.v_TotalFactura
+                    nroPago += 1
+                    If nroPago = FacturaNC.lst_Pago.Count Then
+                        pagoFact.importe = restoNC
+                    ElseIf totalPagos <> 0 Then
+                        pagoFact.importe = Round(CDec(FacturaNC.v_TotalFactura) * CDec(pagoFact.importe) / totalPagos, 2)
+                    Else
+                        pagoFact.importe = Round(CDec(FacturaNC.v_TotalFactura) / FacturaNC.lst_Pago.Count, 2)
+                    End If
+                    restoNC -= CDec(pagoFact.importe)
                 Next
 
                 Dim facturaVta As New ClsFacturaVta With {.Factura = FacturaNC}
