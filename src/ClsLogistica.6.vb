@@ -96,10 +96,15 @@ Partial Public Class ClsLogistica
                     ' Compared by reference, so every route document holding this same receipt
                     ' object gets the new receipt id.
                     Dim compr = HojaDeRuta.lstHojaRutaComprobante.FindAll(Function(x) x.Recibo Is ClsCobr.Recibo)
-                    For Each c In compr
-                        c.recibo_id = ClsCobr.Recibo.id
-                        c.Update(getConn, gettrn)
-                    Next
+                    Try
+                        For Each c In compr
+                            c.recibo_id = ClsCobr.Recibo.id
+                            c.Update(getConn, gettrn)
+                        Next
+                    Catch ex As Exception
+                        frmP.Close()
+                        Throw
+                    End Try
 
                 End If
             End If
@@ -178,10 +183,10 @@ Partial Public Class ClsLogistica
                 imp = rec.importe
                 rec.Update(getConn, gettrn)
             Else
-                ' IIf evaluates both arms, so Substring(2) runs even for numeric comprobantes, and
-                ' comprobante needs at least two characters. A leading non-digit drops the first
+                ' Only the chosen arm is evaluated; comprobantes shorter than two characters are
+                ' kept as they are. A leading non-digit drops the first
                 ' two characters, e.g. "A 0001-5" becomes "0001-5".
-                ld = New libro_diario(rec.cuenta_id, 0, rec.importe, Recibo.conciliado, rec.vencimiento, Recibo.proceso_id, Recibo.cliente_id, monId, True, IIf(Not (IsNumeric(rec.comprobante.Substring(0, 1))), rec.comprobante.Substring(2), rec.comprobante), rec.cuota, 1)
+                ld = New libro_diario(rec.cuenta_id, 0, rec.importe, Recibo.conciliado, rec.vencimiento, Recibo.proceso_id, Recibo.cliente_id, monId, True, If(rec.comprobante.Length > 1 AndAlso Not (IsNumeric(rec.comprobante.Substring(0, 1))), rec.comprobante.Substring(2), rec.comprobante), rec.cuota, 1)
                 lstLd.Add(ld)
             End If
 
@@ -351,10 +356,11 @@ Partial Public Class ClsLogistica
                 End If
             Next
         Catch ex As Exception
-            ' The error is not rethrown. The transaction is rolled back and a message shown, and
-            ' the caller continues.
+            ' The transaction is rolled back and a message shown, and the error is rethrown so
+            ' the caller stops.
             gettrn.Rollback()
             MessageBox.Show("Ha ocurrido un error al intentar guardar los datos. " & ex.Message, "Atención", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Throw
         End Try
     End Sub
 
