@@ -149,7 +149,7 @@ Public Class ClsTramite
     End Function
 
     Public Function TienePresupuestosAsignados() As Boolean
-        Return Not Me.Tramite.lstTramiteLinea.Exists(Function(x) x.presupuesto_id > 0)
+        Return Me.Tramite.lstTramiteLinea.Exists(Function(x) x.presupuesto_id > 0)
     End Function
 
     Public Function RelacionarPresupuesto(Pres As modEntities.presupuesto, caracteristica As caracteristica, Optional texto As String = "Estado Pendiente") As Boolean
