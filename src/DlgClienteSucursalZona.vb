@@ -64,7 +64,7 @@ Public Class DlgClienteSucursalZona
             SplitContainer1.Panel1Collapsed = True
             lblZonas.Visible = False
         End If
-        If SplitContainer1.Panel2Collapsed And SplitContainer1.Panel1Collapsed Then
+        If lstClientesConFrecuenciaVisita.Count = 0 And lstZonasVendedorConFrecuenciaVisita.Count = 0 Then
             SplitContainer2.Panel1Collapsed = True
         End If
     End Sub
