@@ -34,6 +34,11 @@ Public Class DlgRemitosParaHojaDeRuta
     Private colBack As Color
     Private colSelBack As Color
 
+    ''' <summary>
+    ''' Sucursales marcadas en la última búsqueda
+    ''' </summary>
+    Private sucursalesBuscadas As String = Nothing
+
     Public Sub New(ByVal VariableSesion As ClsVariablesSesion)
         InitializeComponent()
         ' This replaces the shared session instance that the rest of this form reads.
@@ -142,6 +147,7 @@ Public Class DlgRemitosParaHojaDeRuta
     ''' Busca los remitos de las sucursales seleccionadas
     ''' </summary>
     Private Sub BuscarRemitos()
+        sucursalesBuscadas = SucursalesMarcadas()
         ' The label is repainted at once because the queries below run on the UI thread and block
         ' painting until they finish.
         If lblNoSeEncontraronRemitosExternos.Visible Then
@@ -260,11 +266,21 @@ Public Class DlgRemitosParaHojaDeRuta
 
     ''' <summary>
     ''' Checking an item does not always change the selection, so leaving the list re-evaluates the
-    ''' checked items. Each call with anything checked runs the search again.
+    ''' checked items. The search runs again only when the checked items changed since the last
+    ''' search.
     ''' </summary>
     Private Sub clbSucursales_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles clbSucursales.MouseLeave
+        If SucursalesMarcadas() = sucursalesBuscadas Then Return
         ActivarBusqueda()
     End Sub
+
+    Private Function SucursalesMarcadas() As String
+        Dim marcadas As New List(Of String)
+        For Each S As String In clbSucursales.CheckedItems
+            marcadas.Add(S)
+        Next
+        Return String.Join("|", marcadas.ToArray())
+    End Function
 
     Private Sub ActivarBusqueda()
         If clbSucursales.CheckedItems.Count > 0 Then
