@@ -8,6 +8,9 @@ Public Class DlgZona
 
     Dim colBack As Drawing.Color
     Dim colSelBack As Drawing.Color
+    Dim fntBaja As Drawing.Font
+    Dim fntNormal As Drawing.Font
+    Dim fntSubrayada As Drawing.Font
 
     Sub New()
         InitializeComponent()
@@ -37,6 +40,9 @@ Public Class DlgZona
     End Sub
 
     Private Sub PintarGrilla()
+        If fntBaja Is Nothing Then fntBaja = New Drawing.Font(Me.dgvZona.DefaultCellStyle.Font, Drawing.FontStyle.Strikeout)
+        If fntNormal Is Nothing Then fntNormal = New Drawing.Font(Me.dgvZona.DefaultCellStyle.Font, Drawing.FontStyle.Regular)
+        If fntSubrayada Is Nothing Then fntSubrayada = New Drawing.Font(Me.dgvZona.DefaultCellStyle.Font, Drawing.FontStyle.Underline)
         For Each et In dgvZona.Rows
             Dim rw As DataGridViewRow = et
             With CType(rw.DataBoundItem, zona)
@@ -49,11 +55,11 @@ Public Class DlgZona
                     With rw.DefaultCellStyle
                         .ForeColor = Drawing.Color.Red
                         .SelectionForeColor = Drawing.Color.Red
-                        .Font = New Drawing.Font(Me.dgvZona.DefaultCellStyle.Font, Drawing.FontStyle.Strikeout)
+                        .Font = fntBaja
                     End With
                 Else
                     With rw.DefaultCellStyle
-                        .Font = New Drawing.Font(Me.dgvZona.DefaultCellStyle.Font, Drawing.FontStyle.Regular)
+                        .Font = fntNormal
                         .ForeColor = colBack
                         .SelectionForeColor = colSelBack
                     End With
@@ -61,7 +67,7 @@ Public Class DlgZona
             End With
 
         Next
-        dgvZona.Columns(colDescripcion.Index).DefaultCellStyle.Font = New Drawing.Font(Me.dgvZona.DefaultCellStyle.Font, Drawing.FontStyle.Underline)
+        dgvZona.Columns(colDescripcion.Index).DefaultCellStyle.Font = fntSubrayada
     End Sub
 
     Private Sub BuscarZona()
@@ -206,9 +212,10 @@ Public Class DlgZona
             MessageBox.Show("La nueva zona ha sido creada con éxito", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Cls.lstZona.Add(f.Tag)
             Cls.lstZona = Cls.lstZona.OrderBy(Function(x) x.v_CodNombre).ToList
-            bgsZona.DataSource = Cls.lstZona
+            bgsZona.DataSource = New SortList(Of zona)(Cls.lstZona)
             dgvZona.Refresh()
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btnModificarZona_Click(sender As Object, e As EventArgs) Handles btnModificarZona.Click
@@ -220,6 +227,7 @@ Public Class DlgZona
             ClsEnumerados.Instancia.lstZonaTodas = Nothing
             BuscarZona()
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btnBajaZona_Click(sender As Object, e As EventArgs) Handles btnBajaZona.Click
@@ -227,9 +235,9 @@ Public Class DlgZona
             BajaZona()
             ClsEnumerados.Instancia.lstZona = Nothing
             ' Setting the box to checked raises CheckedChanged, which reloads the grid so the
-            ' deactivated zone stays visible. If it was already checked, no event fires and the
-            ' grid is not reloaded.
-            chkVerBajas.Checked = True
+            ' deactivated zone stays visible. If it was already checked, no event fires, so the
+            ' grid is reloaded directly.
+            If chkVerBajas.Checked Then BuscarZona() Else chkVerBajas.Checked = True
         End If
     End Sub
 
