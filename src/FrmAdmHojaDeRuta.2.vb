@@ -92,6 +92,8 @@ Partial Public Class FrmAdmHojaDeRuta
 
   Private modoAgrupado As Boolean = False
   Private moviendoSeleccion As Boolean = False ' Bandera para evitar eventos anidados en la columna de LiquidadoBulto
+  Private buscando As Boolean = False ' Hay una búsqueda de hojas en curso
+  Private buscarDeNuevo As Boolean = False ' Se pidió otra búsqueda mientras había una en curso
 
   Private Sub FrmAdmHojaDeRuta_Load(sender As Object, e As System.EventArgs) Handles Me.Load
     Dim col1 As Date
@@ -169,17 +171,29 @@ Partial Public Class FrmAdmHojaDeRuta
       Me.ErrorProvider1.SetError(Me.dtpHastaHoja, Nothing)
     End If
 
+    If buscando Then
+      buscarDeNuevo = True
+      Exit Sub
+    End If
     ' barra starts as a plain Form so the Catch never passes Nothing if CargarBarraDeProgreso
     ' itself throws.
     Dim barra As New Form
+    buscando = True
     Try
       barra = FuncUtiles.CargarBarraDeProgreso()
 
-      HacerBusqueda()
+      Do
+        buscarDeNuevo = False
+        HacerBusqueda()
+      Loop While buscarDeNuevo
 
       FuncUtiles.CerrarBarraDeProgreso(barra)
     Catch ex As Exception
       FuncUtiles.CerrarBarraDeProgreso(barra)
+      MessageBox.Show(ex.GetBaseException().Message)
+      Exit Sub
+    Finally
+      buscando = False
     End Try
 
     ' An empty result clears the grid instead of binding an empty list.
@@ -209,9 +223,12 @@ Partial Public Class FrmAdmHojaDeRuta
   Private Sub HacerBusqueda()
     ' The load runs on a worker task while this thread keeps pumping messages, so the progress bar
     ' can repaint.
+    Dim desdeHoja As Date = Me.dtpDesdeHoja.Value
+    Dim hastaHoja As Date = Me.dtpHastaHoja.Value
+    Dim estados As New List(Of String)(Me.lstEstadoHR)
     Dim t As New Threading.Tasks.Task(Sub()
-                                        Cls.CargarHojas(Me.dtpDesdeHoja.Value, Me.dtpHastaHoja.Value, _
-                                                        Me.lstEstadoHR, True)
+                                        Cls.CargarHojas(desdeHoja, hastaHoja, _
+                                                        estados, True)
                                       End Sub)
     t.Start()
 
