@@ -85,7 +85,7 @@ Partial Public Class FrmAdmHojaDeRuta
             CargarGrillaComprobantesHoja(DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).v_ComprobantesHojaRuta)
             If DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante.Exists(Function(x) x.remito_id > 0) Then
                 dgvDetalle.DataSource = Cls.ArmarHRC(DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante)
-                btnIniciarCarga.Enabled = DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante.Exists(Function(hrc) hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
+                btnIniciarCarga.Enabled = DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante.Exists(Function(hrc) hrc.remito_id > 0 AndAlso hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
             Else
                 btnIniciarCarga.Enabled = False
                 dgvDetalle.DataSource = Nothing
@@ -168,14 +168,14 @@ Partial Public Class FrmAdmHojaDeRuta
                 btnLiquidarHR.Text = "Liquidar HR"
                 ' A remito line is pending while cantidad minus faltante_acumulado is above zero.
                 ' For example, 10 and 3 leave 7 pending, while 10 and 10 leave none.
-                btnHojaComprobantes.Enabled = .lstHojaRutaComprobante.Exists(Function(x) x.Remito.lst_RemitoLinea.Exists(Function(hrcl) hrcl.cantidad - hrcl.faltante_acumulado > 0))
+                btnHojaComprobantes.Enabled = .lstHojaRutaComprobante.Exists(Function(x) x.remito_id > 0 AndAlso x.Remito.lst_RemitoLinea.Exists(Function(hrcl) hrcl.cantidad - hrcl.faltante_acumulado > 0))
                 ' Loading needs a sheet that is neither dispatched nor liquidated, no invoice
                 ' without a remito (factura_id > 0 with remito_id = 0), and at least one pending
                 ' line.
-                btnIniciarCarga.Enabled = Not (.v_liquidada Or .v_despachada) AndAlso Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.factura_id > 0 AndAlso hrc.remito_id = 0) AndAlso .lstHojaRutaComprobante.Exists(Function(hrc) hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
+                btnIniciarCarga.Enabled = Not (.v_liquidada Or .v_despachada) AndAlso Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.factura_id > 0 AndAlso hrc.remito_id = 0) AndAlso .lstHojaRutaComprobante.Exists(Function(hrc) hrc.remito_id > 0 AndAlso hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
                 btnModifUsuarioResp.Enabled = .lstHojaRutaComprobante.Exists(Function(hrc) (hrc.remito_id = 0) OrElse (hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0) AndAlso hrc.estado <> "NO ENTREGADO"))
                 If Not .v_liquidada Then
-                    btnModificarHoja.Enabled = Not .v_despachada AndAlso Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
+                    btnModificarHoja.Enabled = Not .v_despachada AndAlso Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.remito_id > 0 AndAlso hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
                     btnHojaCarga.Enabled = True
                     ' Dispatch needs every document to have a remito and to be loaded, unless its
                     ' estado is "NO ENTREGADO".
@@ -222,7 +222,7 @@ Partial Public Class FrmAdmHojaDeRuta
                     ElseIf Not .v_despachada Then
                         ' Before dispatch, printing needs every document to have a remito and no
                         ' pending line left.
-                        btnImprimirComprobantes.Enabled = Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.remito_id = 0 Or hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
+                        btnImprimirComprobantes.Enabled = Not .lstHojaRutaComprobante.Exists(Function(hrc) hrc.remito_id = 0 OrElse hrc.Remito.lst_RemitoLinea.Exists(Function(det) det.cantidad - det.faltante_acumulado > 0))
                     End If
                 End If
             End With
@@ -319,7 +319,7 @@ Partial Public Class FrmAdmHojaDeRuta
 
         Dim mostrarPopups As Boolean = False
         ' The update runs in its own transaction. Any exception rolls it back, and no
-        ' notifications are sent because mostrarPopups stays False.
+        ' notifications are sent because the Catch sets mostrarPopups back to False.
         Cls.IniciarTrn()
         Try
             ' The menu text carries the intent. "Despachar HR" passes True (dispatch); "Retornar
@@ -329,6 +329,7 @@ Partial Public Class FrmAdmHojaDeRuta
             End If
             Cls.gettrn.Commit()
         Catch ex As Exception
+            mostrarPopups = False
             Cls.gettrn.Rollback()
             MessageBox.Show("Ha ocurrido un error al intentar guardar los datos", "Error al Guardar", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
