@@ -128,6 +128,8 @@ Public Class FrmAdmHojaRutaBasica
             FuncUtiles.CerrarBarraDeProgreso(barra)
         Catch ex As Exception
             FuncUtiles.CerrarBarraDeProgreso(barra)
+            MessageBox.Show(ex.Message, "Hoja de Ruta", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
         ' The Finally resets the flag even if binding or sorting throws; otherwise the receipts
         ' grid would stop following the selection.
@@ -249,6 +251,7 @@ Public Class FrmAdmHojaRutaBasica
                     FrmHR.MdiParent = Nothing
                     FrmHR.ShowDialog()
                 End If
+                FrmHR.Dispose()
 
                 ' Both editors may open one after the other; each one is shown only if the user
                 ' has permission for it.
@@ -257,6 +260,7 @@ Public Class FrmAdmHojaRutaBasica
                     FrmHR.MdiParent = Nothing
                     FrmHR.ShowDialog()
                 End If
+                FrmHR.Dispose()
             End If
             ' The list is reloaded after editing even if no row was bound.
             Me.BuscarHojas()
@@ -271,11 +275,13 @@ Public Class FrmAdmHojaRutaBasica
             Dim frmhr As Form = ClsPermisos.loadForm(New FrmHojaDeRuta, True)
             frmhr.MdiParent = Nothing
             frmhr.ShowDialog()
+            frmhr.Dispose()
         End If
         If ClsPermisos.getPermisoForm(New FrmHojaRutaGeolocalizacion("")) Then
             Dim frmhr As Form = ClsPermisos.loadForm(New FrmHojaRutaGeolocalizacion("FACTURA"), True)
             frmhr.MdiParent = Nothing
             frmhr.ShowDialog()
+            frmhr.Dispose()
         End If
         BuscarHojas()
     End Sub
@@ -283,6 +289,7 @@ Public Class FrmAdmHojaRutaBasica
         Dim frmhr As Form = ClsPermisos.loadForm(New FrmHojaRutaGeolocalizacion("VNL"), True)
         frmhr.MdiParent = Nothing
         frmhr.ShowDialog()
+        frmhr.Dispose()
         BuscarHojas()
     End Sub
     Private Sub btnLiquidarHoja_Click(sender As Object, e As EventArgs) Handles btnLiquidarHR.Click
@@ -291,6 +298,7 @@ Public Class FrmAdmHojaRutaBasica
             If Not ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "LIQUIDAR HOJA DE RUTA", True, "", "Creado dinamicamente, agregar descripcion") Then Return
             Dim f As New FrmHojaRutaLiquidar(CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta), ClsVariablesSesion.Instancia)
             ClsPermisos.loadForm(f, True).ShowDialog()
+            f.Dispose()
         End If
         BuscarHojas()
     End Sub
@@ -302,10 +310,12 @@ Public Class FrmAdmHojaRutaBasica
                 If Not ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "DESCARGAR HOJA DE RUTA", True, "", "Creado dinamicamente, agregar descripcion") Then Return
                 Dim f As New FrmAdmLiqHojaRuta(CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta), ClsVariablesSesion.Instancia)
                 f.ShowDialog()
+                f.Dispose()
             Else
                 If Not ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "LIQUIDAR HOJA DE RUTA", True, "", "Creado dinamicamente, agregar descripcion") Then Return
                 Dim f As New FrmAdmLiqHojaRuta(CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta), ClsVariablesSesion.Instancia)
                 f.ShowDialog()
+                f.Dispose()
             End If
         End If
 
