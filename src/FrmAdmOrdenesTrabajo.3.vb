@@ -14,6 +14,8 @@ Partial Public Class FrmAdmOrdenesTrabajo
 	Protected ClsEst As New ClsEstilo(Nothing)
 	Protected mostrarCostos As Boolean = True
 	Private usaEquipo As Boolean = False
+	Private fuenteTachada As Font
+	Private fuenteNormal As Font
 
 #End Region
 
@@ -68,10 +70,9 @@ Partial Public Class FrmAdmOrdenesTrabajo
 		If desde = Nothing Then
 			desde = Cls.FirstDay(ClsMain.FechaHoy.AddMonths(-1))
 			hasta = Cls.LastDay(ClsMain.FechaHoy.AddDays(1))
-		Else
-			dtpDesde.Value = desde
-			dtpHasta.Value = hasta
 		End If
+		dtpDesde.Value = desde
+		dtpHasta.Value = hasta
 	End Sub
 
 	Public Sub UbicarOrden(unaOrden As orden)
@@ -249,11 +250,13 @@ Partial Public Class FrmAdmOrdenesTrabajo
 
 			'cambio color a la fila por anulado
 			If orden.anulado Then
-				' A new Font is built from the font captured at load, so the strikeout never
+				' The font is built once from the font captured at load, so the strikeout never
 				' stacks on an earlier style.
-				fila.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Strikeout)
+				If fuenteTachada Is Nothing Then fuenteTachada = New Font(fuente.FontFamily, fuente.Size, FontStyle.Strikeout)
+				fila.DefaultCellStyle.Font = fuenteTachada
 			Else
-				fila.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Regular)
+				If fuenteNormal Is Nothing Then fuenteNormal = New Font(fuente.FontFamily, fuente.Size, FontStyle.Regular)
+				fila.DefaultCellStyle.Font = fuenteNormal
 			End If
 
 			' The state colour and icon come from the characteristic whose id equals the order's
@@ -286,9 +289,9 @@ Partial Public Class FrmAdmOrdenesTrabajo
 				fila.Cells(colOrdImagenes.Index).ToolTipText &= "Estado del Equipo: " & orden.vEquipoEstado.fechahora.ToShortDateString() & vbNewLine
 			End If
 
-			' Only characteristics that are still open are listed here, oldest first.
+			' Only characteristics that are still open, other than SMS ones, are listed here, oldest first.
 			For Each car In (From x In orden.lst_OrdenCaracteristica
-											Where x.fin = "1900-01-01 00:00:00" 'Orden caracteristica que no está cerrada
+											Where x.fin = "1900-01-01 00:00:00" AndAlso x.Caracteristica.tipo <> "ORDEN.SMS_ENVIADO" AndAlso x.Caracteristica.tipo <> "ORDEN.SMS_RESPONDIDO" 'Orden caracteristica que no está cerrada
 											Order By x.inicio Select x).ToList
 				If car.Caracteristica.vImagen(True, False) IsNot Nothing Then
 					lst_imgs.Add(car.Caracteristica.vImagen(True, False))
