@@ -93,6 +93,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
             Dim lstImagenes As New List(Of Image)
             ' The tooltip is reset on every binding so text does not pile up across refreshes.
             dgvRow.Cells(colLinImagenes.Index).ToolTipText = ""
+            dgvRow.Cells(colLinDescuento.Index).ToolTipText = ""
 
             With CType(dgvRow.DataBoundItem.OrdenProducto, orden_producto_stk)
                 If .id > 0 AndAlso .producto_stk_id = 0 AndAlso .deposito_id = 0 AndAlso (Not .vAnulado) Then
