@@ -592,8 +592,8 @@ Public Class FrmAdmPresupuestosEquipos
             btnPrespuestoAdvertencia.DropDownItems.Add(tsmi)
 
         Next
-        ' Count converts to Boolean: any nonzero count shows the menu.
-        btnPrespuestoAdvertencia.Visible = btnPrespuestoAdvertencia.DropDownItems.Count
+        ' The hidden first item is not counted: the menu shows only when finalize items exist.
+        btnPrespuestoAdvertencia.Visible = btnPrespuestoAdvertencia.DropDownItems.Count > 1
 
     End Sub
 
