@@ -333,17 +333,20 @@ Public Class FrmAdmPresupuestosVehiculos
 
     Private Sub btnBuscarPresup_Click(sender As Object, e As EventArgs, Optional PresupuestoUbicar As presupuesto = Nothing) Handles btnBuscar.Click
         Cursor = Cursors.WaitCursor
-        If PresupuestoUbicar IsNot Nothing AndAlso PresupuestoUbicar.id > 0 Then
-            ' A quote to locate is added to whatever Cls.lst_Presupuesto holds at that moment,
-            ' with no query, so the grid shows that list plus the quote. The id > 0 check skips
-            ' quotes that have never been saved.
-            If Not Cls.lst_Presupuesto.Exists(Function(x) x.id = PresupuestoUbicar.id) Then Cls.lst_Presupuesto.Add(PresupuestoUbicar)
-
-        ElseIf Me.ListaPresupuestosAMostrar IsNot Nothing AndAlso Me.ListaPresupuestosAMostrar.Count > 0 Then
+        If Me.ListaPresupuestosAMostrar IsNot Nothing AndAlso Me.ListaPresupuestosAMostrar.Count > 0 Then
             Cls.lst_Presupuesto = Me.ListaPresupuestosAMostrar
 
         Else
             Cls.CargarPresupuestos(dtpDesdePresup.Value, dtpHastaPresup.Value, Cls.Cliente, Cls.Vehiculo, RetornarEstadoCheckOT, cbxSucursal.SelectedValue, ArmarListaRubros, ArmarListaCaracteristicas, Nothing, Nothing, Nothing)
+        End If
+        If PresupuestoUbicar IsNot Nothing AndAlso PresupuestoUbicar.id > 0 Then
+            ' A quote to locate is added to the search result when it is missing from it, so the
+            ' grid shows that result plus the quote. The id > 0 check skips quotes that have never
+            ' been saved.
+            If Not Cls.lst_Presupuesto.Exists(Function(x) x.id = PresupuestoUbicar.id) Then
+                Cls.lst_Presupuesto = New List(Of presupuesto)(Cls.lst_Presupuesto)
+                Cls.lst_Presupuesto.Add(PresupuestoUbicar)
+            End If
         End If
 
         ' The grid is always rebuilt sorted by nro_presupuesto.
