@@ -226,12 +226,13 @@ Public Class FrmAdmTramites
     ''' Annulled procedures are drawn struck out. CellFormatting applies the same rule per cell.
     ''' </summary>
     Private Sub dgvTramites_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles dgvTramites.DataBindingComplete
+        InitializeFonts()
         For Each r As DataGridViewRow In dgvTramites.Rows
 
             If DirectCast(r.DataBoundItem, tramite).v_anulado Then
-                r.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Strikeout)
+                r.DefaultCellStyle.Font = fontStrikeout
             Else
-                r.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Regular)
+                r.DefaultCellStyle.Font = fontRegular
             End If
 
         Next
