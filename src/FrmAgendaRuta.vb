@@ -109,9 +109,10 @@ Public Class FrmAgendaRuta
 
             Dim f As New FrmIngresar("Indique el horario", "Horario", "12:00:00", "H"c, 0, True, True)
             If f.ShowDialog = DialogResult.OK Then
-                ' When the dialog is cancelled, horario is not set here, and the checks below use
-                ' the value the new line already holds.
+                ' When the dialog is cancelled, the zone is not added.
                 lzonalinea.horario = f.Tag
+            Else
+                Exit Sub
             End If
 
             
@@ -126,7 +127,7 @@ Public Class FrmAgendaRuta
                 ' A line counts as a duplicate when both horario and zona_id match.
                 If (Not Me.Cls.AgendaRuta.lstAgendaRutaLinea.Exists(Function(x) x.horario = lzonalinea.horario And x.zona_id = lzonalinea.zona_id)) Then
                     Me.Cls.AgendaRuta.lstAgendaRutaLinea.Add(lzonalinea)
-                    bsAgendaRutaLinea.ResetBindings(False)
+                    bsAgendaRutaLinea.DataSource = Me.Cls.AgendaRuta.lstAgendaRutaLinea.FindAll(Function(x) (x.EstadoFila <> "D"))
                 Else
                     MessageBox.Show("Atencion la Zona: " & lzonalinea.Zona.v_CodNombre & " en el horario " & lzonalinea.horario.TimeOfDay.ToString & "  ya esta en esta agenda de ruta ")
                 End If
@@ -356,6 +357,7 @@ Public Class FrmAgendaRuta
             If v_dias.Length > 0 Then v_dias = v_dias.Remove(v_dias.Length - 1)
 
 
+            Dim horarioAnterior As Date = agendaRL.horario
             Dim f As New FrmIngresar("Indique el horario", "Horario", agendaRL.horario, "H"c, 0, True, True)
             
             If f.ShowDialog = DialogResult.OK Then
@@ -369,13 +371,16 @@ Public Class FrmAgendaRuta
 
                 If msg.Length <= 0 Then
 
-                    If (Not Me.Cls.AgendaRuta.lstAgendaRutaLinea.Exists(Function(x) x.horario = agendaRL.horario And x.zona_id = agendaRL.zona_id)) Then
-                        Me.Cls.AgendaRuta.lstAgendaRutaLinea.Add(agendaRL)
+                    If (Not Me.Cls.AgendaRuta.lstAgendaRutaLinea.Exists(Function(x) x IsNot agendaRL And x.horario = agendaRL.horario And x.zona_id = agendaRL.zona_id)) Then
                         bsAgendaRutaLinea.ResetBindings(False)
                     Else
                         MessageBox.Show("Atencion la Zona: " & agendaRL.Zona.v_CodNombre & " en el horario " & agendaRL.horario.TimeOfDay.ToString & "  en esta de agenda de ruta ")
+                        agendaRL.horario = horarioAnterior
                     End If
 
+                Else
+                    MessageBox.Show(msg)
+                    agendaRL.horario = horarioAnterior
                 End If
 
             End If
