@@ -395,9 +395,9 @@ Public Class FrmEquipo
             Me.Tag = Cls.Equipo
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
-            ' Or and And evaluate both sides, so ValidateChildren runs even when id > 0. The item
-            ' is handed to the caller unsaved through Tag.
-            If Cls.Equipo.id > 0 Or (spcTodo.Panel1Collapsed And ValidateChildren) Then
+            ' An existing item, or a new one in the ABM-only layout, is accepted only when every
+            ' field validates. The item is handed to the caller unsaved through Tag.
+            If (Cls.Equipo.id > 0 Or spcTodo.Panel1Collapsed) And ValidateChildren Then
                 If Cls.Equipo.ExisteCodigo(txtCodigo.Text) Then
                     ErrorProvider1.SetError(txtCodigo, "El código ya existe")
                     Exit Sub
