@@ -127,6 +127,7 @@ Public Class FrmHojaRuta
         If dlg.ShowDialog = DialogResult.OK Then
             Cls.ClienteSucursal = dlg.Tag
 
+            Dim oAnterior = Cls.HojaRutaComprobante
             Cls.HojaRutaComprobante = New hoja_ruta_comprobante
             With Cls.HojaRutaComprobante
                 .hoja_ruta_id = Cls.HojaDeRuta.id
@@ -149,6 +150,7 @@ Public Class FrmHojaRuta
             Catch ex As Exception
                 Cls.gettrn.Rollback()
                 MessageBox.Show("Ha ocurrido un error. No se pudo guardar el nuevo comprobante" & vbNewLine & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Cls.HojaRutaComprobante = oAnterior
             End Try
 
             ' The in-memory list changes only after a commit. After a rollback, the grid still
