@@ -86,7 +86,7 @@ Public Class FrmHojaRutaAlrero
 
             ' A zero in either visit coordinate means no visit location was recorded.
             Dim hasUbicacionVisita = If(Cls.HojaRutaComprobante.vVisitedLatAdic = 0 OrElse Cls.HojaRutaComprobante.vVisitedLngAdic = 0, False, True)
-            Dim ubicacionCambio = If(Not Cls.HojaRutaComprobante.Cliente_sucursal.punto.latitud = Cls.HojaRutaComprobante.vVisitedLatAdic OrElse Not Cls.HojaRutaComprobante.Cliente_sucursal.punto.longitud = Cls.HojaRutaComprobante.vVisitedLngAdic, True, False)
+            Dim ubicacionCambio = If(Cls.HojaRutaComprobante.Cliente_sucursal.punto Is Nothing OrElse Not Cls.HojaRutaComprobante.Cliente_sucursal.punto.latitud = Cls.HojaRutaComprobante.vVisitedLatAdic OrElse Not Cls.HojaRutaComprobante.Cliente_sucursal.punto.longitud = Cls.HojaRutaComprobante.vVisitedLngAdic, True, False)
             ' The button is enabled only when a visit point exists and it differs from the
             ' client's stored point in latitude or longitude.
             btnEstablecerUbicacion.Enabled = ubicacionCambio And hasUbicacionVisita
@@ -253,7 +253,7 @@ Public Class FrmHojaRutaAlrero
         Next
 
         With myMap
-            .Overlays.Add(capaPuntos)
+            If Not .Overlays.Contains(capaPuntos) Then .Overlays.Add(capaPuntos)
             If capaPuntos.Markers.Count > 0 Then
                 ' ZoomAndCenterMarkers then fits every marker in the overlay into view.
                 .Position = capaPuntos.Markers.FirstOrDefault.Position
@@ -289,7 +289,7 @@ Public Class FrmHojaRutaAlrero
         End With
 
         With myMap
-            .Overlays.Add(capaPuntos)
+            If Not .Overlays.Contains(capaPuntos) Then .Overlays.Add(capaPuntos)
             If capaPuntos.Markers.Count > 0 Then
                 .Position = capaPuntos.Markers.FirstOrDefault.Position
                 .ZoomAndCenterMarkers(capaPuntos.Id)
