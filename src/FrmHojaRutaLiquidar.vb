@@ -228,15 +228,17 @@ Public Class FrmHojaRutaLiquidar
 
             ' Marking No Paga sets this invoice's receipt line to 0. Clearing the mark sets it
             ' back to the invoice total plus the credit lines' subtotals. Example: 1000 + (-150)
-            ' = 850. A receipt line with this factura_id must exist, or Find returns Nothing.
+            ' = 850. When no receipt line has this factura_id, no amount is changed.
             If Cls.HojaRutaComprobante.v_ACtaCte Then
-                Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id).importe = 0
+                Dim reciboLinea As recibo_linea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id)
+                If reciboLinea IsNot Nothing Then reciboLinea.importe = 0
 
             Else
                 Dim diferencia As Decimal = Cls.HojaRutaComprobante.Factura.lst_FacturaLinea.Where(Function(fl) fl.CredDeb.factura_linea_id > 0).Select(Function(fl) fl.CredDeb.Cred_Deb_Linea.v_SubtotalReal).Sum
                 Dim precioRecibo As Decimal = 0
                 precioRecibo = Cls.HojaRutaComprobante.Factura.v_TotalFactura + diferencia
-                Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id).importe = precioRecibo
+                Dim reciboLinea As recibo_linea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id)
+                If reciboLinea IsNot Nothing Then reciboLinea.importe = precioRecibo
             End If
 
             bgsRecibo.ResetBindings(False)
@@ -281,13 +283,13 @@ Public Class FrmHojaRutaLiquidar
                     .Cred_Deb_Linea.bonificacion *= -1
                     .Cred_Deb_Linea.iva = linea.iva
 
-                    ' The current invoice must have a receipt line with the line's factura_id, or
-                    ' the Find result is Nothing. The amount is clamped at zero as in
+                    ' When the current invoice has a receipt line with the line's factura_id, the
+                    ' credit is taken off it. The amount is clamped at zero as in
                     ' CargarNotasCredito.
                     Dim reciboLinea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id.Equals(linea.factura_id))
-                    reciboLinea.importe += linea.CredDeb.Cred_Deb_Linea.v_SubtotalReal
-                    If Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id.Equals(linea.factura_id)).importe < 0 Then
-                        Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id.Equals(linea.factura_id)).importe = 0
+                    If reciboLinea IsNot Nothing Then
+                        reciboLinea.importe += linea.CredDeb.Cred_Deb_Linea.v_SubtotalReal
+                        If reciboLinea.importe < 0 Then reciboLinea.importe = 0
                     End If
                     ' The line is removed and re-added, so after a drop it moves to the end of
                     ' lst_FacturaLinea.
@@ -335,7 +337,8 @@ Public Class FrmHojaRutaLiquidar
             cred = CType(dgvLineasNotaCredito.CurrentRow.DataBoundItem, cred_deb)
             ' The credit subtotal is taken off the receipt line before the invoice line loses its
             ' CredDeb.
-            Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id.Equals(cred.Factura_linea.factura_id)).importe -= cred.v_NCsubtotal
+            Dim reciboLinea As recibo_linea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id.Equals(cred.Factura_linea.factura_id))
+            If reciboLinea IsNot Nothing Then reciboLinea.importe -= cred.v_NCsubtotal
             Cls.HojaRutaComprobante.Factura.lst_FacturaLinea.Find(Function(x) x.CredDeb.factura_linea_id = cred.factura_linea_id).CredDeb = Nothing
             bgsNotaCredito.DataSource = Cls.CargarNotasDeCredito
             bgsRecibo.DataSource = Cls.ArmarListaDeReciboLinea
@@ -358,6 +361,7 @@ Public Class FrmHojaRutaLiquidar
 
     Private Sub dgvRecibo_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles dgvReciboLinea.EditingControlShowing
         ' All columns in this grid are text box columns, so the cast to TextBox holds.
+        RemoveHandler CType(e.Control, TextBox).KeyPress, AddressOf validarNumero
         AddHandler CType(e.Control, TextBox).KeyPress, AddressOf validarNumero
     End Sub
 
