@@ -174,6 +174,8 @@ Public Class FrmMapaPunto
         Dim g2 As Graphics = Graphics.FromImage(bmp)
         ' Se copia en la imagen la captura de la zona del mapa.
         g2.CopyFromScreen(Location.X + 20, Location.Y + pnlMapa.Location.Y + 35, 0, 0, tam)
+        g2.Dispose()
+        g.Dispose()
         Return bmp
     End Function
 
