@@ -318,18 +318,18 @@ Partial Public Class FrmOrdenEquipo
 
     Private Sub btnBuscarCliente_Click(sender As System.Object, e As System.EventArgs) Handles btnBuscarCliente.Click
 
-        ' This checks the quote's client, not the order's. When the quote has a client, the button
-        ' clears the order's client instead of searching.
-        If Cls.Presupuesto.Cliente.id > 0 Then
+        ' When the order has a client, the button clears the order's client and branch instead of
+        ' searching.
+        If Cls.Orden.Cliente.id > 0 Then
             Cls.Orden.cliente_id = 0
             Cls.Orden.Cliente = Nothing
+            Cls.Orden.cliente_sucursal_id = 0
+            Cls.Orden.ClienteSucursal = Nothing
         Else
             Dim DlgCliente As New modEntidad.DlgCliente
             If DlgCliente.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim ClienteSeleccionado As New cliente
                 ClienteSeleccionado = CType(DlgCliente.Tag, cliente)
-
-                SetClienteSucursal(ClienteSeleccionado)
 
                 'Si el equipo está asociado a otro Cliente le pregunto si es el mismo
                 If Cls.Orden.Equipo.id > 0 AndAlso Cls.Orden.Equipo.lstClienteEquipo.Count > 0 AndAlso Cls.Orden.Equipo.lstClienteEquipo.Find(Function(x) x.cliente_id = ClienteSeleccionado.id) Is Nothing Then
@@ -350,10 +350,12 @@ Partial Public Class FrmOrdenEquipo
 
                     Dim DIng As New FrmInfo("Advertencia", msg, "¿Desea seleccionar el cliente de todas formas?", MessageBoxButtons.YesNo, MessageBoxDefaultButton.Button1, False)
                     If DIng.ShowDialog = Windows.Forms.DialogResult.Yes Then
+                        SetClienteSucursal(ClienteSeleccionado)
                         Cls.Orden.Cliente = ClienteSeleccionado
                         txtTrabajo.Select()
                     End If
                 Else
+                    SetClienteSucursal(ClienteSeleccionado)
                     Cls.Orden.Cliente = ClienteSeleccionado
                     txtTrabajo.Select()
                 End If
@@ -361,6 +363,7 @@ Partial Public Class FrmOrdenEquipo
 
 
             End If
+            DlgCliente.Dispose()
         End If
         MostrarCliente()
 
