@@ -131,14 +131,15 @@ Partial Public Class FrmOrdenEquipo
                     val.cantidad = cant
                     val.id = 0
                     val.vDeshacerMovPC = True
-                    ' The split below runs whether or not a reason is entered. Only the anulado
-                    ' date and reason depend on OK.
-                    If v.ShowDialog = DialogResult.OK Then
-                        Dim motivo As String = v.Tag
-                        Dim ahora = modEntities.ClsMain.FechaHora
-                        val.anulado = ahora
-                        val.setAdicional("anulado_motivo", motivo)
+                    ' The split below runs only when a reason is entered. Cancelling leaves the
+                    ' line untouched.
+                    If v.ShowDialog <> DialogResult.OK Then
+                        Exit Sub
                     End If
+                    Dim motivo As String = v.Tag
+                    Dim ahora = modEntities.ClsMain.FechaHora
+                    val.anulado = ahora
+                    val.setAdicional("anulado_motivo", motivo)
 
                     ' For example, a line of 5 with 2 voided keeps 3, and a new voided line of 2
                     ' is added. Voiding all 5 leaves 0 and marks the original EstadoFila "D".
