@@ -273,11 +273,11 @@ Public Class FrmOrdenVehiculo
     End Sub
 
     ''' <summary>
-    ''' When Cls.Presupuesto.Cliente has an id, the order's client is cleared; otherwise the client
+    ''' When Cls.Orden.Cliente has an id, the order's client is cleared; otherwise the client
     ''' picker opens.
     ''' </summary>
     Private Sub btnBuscarCliente_Click(sender As Object, e As EventArgs) Handles btnBuscarCliente.Click
-        If Cls.Presupuesto.Cliente.id > 0 Then
+        If Cls.Orden.Cliente.id > 0 Then
             Cls.Orden.cliente_id = 0
             Cls.Orden.Cliente = Nothing
         Else
@@ -605,7 +605,7 @@ Public Class FrmOrdenVehiculo
         Dim bTrabajoAnulado As Boolean = bEsTrabajoModif And Cls.Orden_trabajo.vAnulado Or bEsProd And Cls.Orden_producto_stk.vAnulado
         If dgvLineas.CurrentRow IsNot Nothing AndAlso Not bTrabajoAnulado Then
             If bEsProdModif OrElse (bEsTrabajoModif AndAlso Cls.Orden_trabajo.Trabajo_precio.marca.ToUpper.Contains("PRECIO MODIFICABLE")) Then
-                Dim frmIng As New FrmIngresar(Cls.Orden_trabajo.v_trabajoObservacion, "Precio Unitario", Math.Round(Cls.Orden_trabajo.vSubTotalPrecio, 2), "D", 0, False, True)
+                Dim frmIng As New FrmIngresar(If(bEsTrabajoModif, Cls.Orden_trabajo.v_trabajoObservacion, Cls.Orden_producto_stk.v_ProdDescripcion), "Precio Unitario", Math.Round(If(bEsTrabajoModif, Cls.Orden_trabajo.vSubTotalPrecio, Cls.Orden_producto_stk.precio_pactado), 2), "D", 0, False, True)
                 modEstilos.ClsEstilo.AplicarEstilo(frmIng, ClsVariablesSesion.Instancia)
                 If frmIng.ShowDialog = Windows.Forms.DialogResult.OK Then
                     If bEsTrabajoModif Then
@@ -860,12 +860,11 @@ Public Class FrmOrdenVehiculo
                 oOPAnulado.id = 0
                 oOPAnulado.vDeshacerMovPC = True
 
-                If frmMotAnula.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim motivo As String = frmMotAnula.Tag
-                    Dim fechaHoraAnulacion As Date = ClsMain.FechaHora
-                    oOPAnulado.anulado = fechaHoraAnulacion
-                    oOPAnulado.setAdicional("anulado_motivo", motivo)
-                End If
+                If frmMotAnula.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+                Dim motivo As String = frmMotAnula.Tag
+                Dim fechaHoraAnulacion As Date = ClsMain.FechaHora
+                oOPAnulado.anulado = fechaHoraAnulacion
+                oOPAnulado.setAdicional("anulado_motivo", motivo)
 
                 'Marco para eliminar todo
                 Dim cantNueva As Decimal = cantOriginal - iCantAnula
