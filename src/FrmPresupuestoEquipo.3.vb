@@ -245,9 +245,6 @@ Partial Public Class FrmPresupuestoEquipo
             If dlgClie.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim ClienteSeleccionado As New cliente
                 ClienteSeleccionado = dlgClie.Tag
-                ' The branch is picked before the warning below, so the branch choice and the note
-                ' added to the observations stay even if the warning is declined.
-                SetClienteSucursal(ClienteSeleccionado)
                 ' The warning appears only when the equipment has linked clients and none of them
                 ' has the selected client's entidad_id.
                 If Cls.Presupuesto.Equipo.id > 0 AndAlso Cls.Presupuesto.Equipo.lstClienteEquipo.Count > 0 AndAlso
@@ -260,10 +257,12 @@ Partial Public Class FrmPresupuestoEquipo
                     msg = msg & vbNewLine & vbNewLine & "*Si Guarda el presupuesto con un cliente distinto, este se asociará al equipo. " & vbNewLine & " Para más información vaya a la Gestión de Equipos"
                     Dim frm As New FrmInfo("Advertencia", msg, "¿Desea seleccionar el cliente de todas formas?", MessageBoxButtons.YesNo, MessageBoxDefaultButton.Button1)
                     If frm.ShowDialog = DialogResult.Yes Then
+                        SetClienteSucursal(ClienteSeleccionado)
                         Cls.Presupuesto.Cliente = ClienteSeleccionado
                         txtTrabajo.Select()
                     End If
                 Else
+                    SetClienteSucursal(ClienteSeleccionado)
                     Cls.Presupuesto.Cliente = ClienteSeleccionado
                     txtTrabajo.Select()
                 End If
