@@ -113,6 +113,7 @@ Public Class FrmTramite
                 _Cliente = CType(DlgCliente.Tag, cliente)
                 Cls.Tramite.Cliente = _Cliente
             End If
+            DlgCliente.Dispose()
         End If
 
         MostrarCliente()
@@ -151,6 +152,7 @@ Public Class FrmTramite
                 _Cliente = CType(DlgCliente.Tag, cliente)
                 Cls.Tramite.ClienteBeneficiario = _Cliente
             End If
+            DlgCliente.Dispose()
         End If
 
         MostrarBeneficiario()
