@@ -233,7 +233,7 @@ Public Class FrmVehiculoEstado
         ' Both ends are inclusive by calendar day. When Panel1 is collapsed the grid is hidden and
         ' no list is loaded.
         If dgvVehiculoEstado.Visible Then
-            dgvVehiculoEstado.DataSource = Cls.Vehiculo.lstVehiculoEstado.FindAll(Function(VHest As vehiculo_estado) VHest.fechahora.Date >= dtpDesde.Value And VHest.fechahora.Date <= dtpHasta.Value).ToList
+            dgvVehiculoEstado.DataSource = Cls.Vehiculo.lstVehiculoEstado.FindAll(Function(VHest As vehiculo_estado) VHest.fechahora.Date >= dtpDesde.Value.Date And VHest.fechahora.Date <= dtpHasta.Value.Date).ToList
         End If
     End Sub
 
