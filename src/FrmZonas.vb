@@ -66,8 +66,10 @@ Public Class FrmZonas
     Private Sub PintarGrilla()
         For Each _row As DataGridViewRow In dgvZonas.Rows
             With DirectCast(_row.DataBoundItem, zona)
-                _row.Cells(colColor.Name).Style.BackColor = System.Drawing.ColorTranslator.FromHtml("#" & .color)
-                _row.Cells(colColor.Name).Style.SelectionBackColor = System.Drawing.ColorTranslator.FromHtml("#" & .color)
+                If .color <> "" Then
+                    _row.Cells(colColor.Name).Style.BackColor = System.Drawing.ColorTranslator.FromHtml("#" & .color)
+                    _row.Cells(colColor.Name).Style.SelectionBackColor = System.Drawing.ColorTranslator.FromHtml("#" & .color)
+                End If
             End With
         Next
     End Sub
@@ -162,7 +164,7 @@ Public Class FrmZonas
         Dim dc As New ColorDialog()
         dc.AllowFullOpen = True
         dc.ShowHelp = True
-        dc.Color = Me.lklColor.BackColor
+        dc.Color = Me.pnlColor.BackColor
         If dc.ShowDialog = DialogResult.OK Then
             pnlColor.BackColor = dc.Color
         End If
@@ -176,6 +178,13 @@ Public Class FrmZonas
         If ValidateChildren() Then
             Dim confirmado As Boolean
             With Cls.Zona
+                Dim antColor As String = .color
+                Dim antNombre As String = .nombre
+                Dim antCodigo As String = .codigo
+                Dim antDescripcion As String = .descripcion
+                Dim antImporte = .importe
+                Dim antUsuario = .usuario_id
+                Dim antDefecto As Boolean = .vEsZonaDefecto
                 ' Hex of ToArgb keeps the alpha byte, so opaque red is stored as "FFFF0000", not
                 ' "FF0000".
                 .color = Hex(pnlColor.BackColor.ToArgb)
@@ -202,6 +211,13 @@ Public Class FrmZonas
                     confirmado = True
                 Catch ex As Exception
                     Cls.gettrn.Rollback()
+                    .color = antColor
+                    .nombre = antNombre
+                    .codigo = antCodigo
+                    .descripcion = antDescripcion
+                    .importe = antImporte
+                    .usuario_id = antUsuario
+                    .setAdicional("zona_defecto", CStr(IIf(antDefecto, "1", "0")))
                     MessageBox.Show(ex.Message)
                 End Try
             End With
@@ -247,10 +263,11 @@ Public Class FrmZonas
     ''' Cls.Zona as it was.
     ''' </summary>
     Private Sub btnModificarPoligono_Click(sender As Object, e As EventArgs) Handles btnModificarPoligono.Click
-        Dim frm As New FrmZonaPuntoNueva(Cls.Zona)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Cls.Zona = CType(frm.Tag, zona)
-        End If
+        Using frm As New FrmZonaPuntoNueva(Cls.Zona)
+            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Cls.Zona = CType(frm.Tag, zona)
+            End If
+        End Using
     End Sub
 
     ''' <summary>
