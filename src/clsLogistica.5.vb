@@ -122,7 +122,7 @@ Partial Public Class ClsLogistica
             Dim ivaBono As Decimal = 0
             If FacturaNC.conciliado Then
                 For Each grupoBono In FacturaNC.lst_FacturaLinea.Where(Function(l) l.bonificacion <> 0).GroupBy(Function(l) l.iva, Function(iva, c) New With {.iva = iva, .Group = c}) _
-                                .Select(Function(c) New With {.totIva = c.Group.Sum(Function(x) x.v_bonificacion), .totBono = c.Group.Sum(Function(x) x.v_iva_bonificacion), .porcIva = c.Group.First.iva}).ToList()
+                                .Select(Function(c) New With {.totIva = c.Group.Sum(Function(x) x.v_iva_bonificacion), .totBono = c.Group.Sum(Function(x) x.v_bonificacion), .porcIva = c.Group.First.iva}).ToList()
 
                     If grupoBono.totIva <> 0 Then
                         libro = New modEntities.libro_diario
@@ -137,7 +137,7 @@ Partial Public Class ClsLogistica
                             .conciliado = FacturaNC.conciliado
                             .vencimiento = FacturaNC.fecha
                             lstLibros.Add(libro)
-                            ivaBonificacion += .debe
+                            ivaBonificacion += grupoBono.totIva
                         End With
                     End If
                 Next
@@ -247,6 +247,7 @@ Partial Public Class ClsLogistica
         progressBar.Value = 0
         progressBar.Maximum = HojaDeRuta.lstHojaRutaComprobante.Count
         progressForm.Show()
+        Try
         Dim lstReciboYaGuardado As New List(Of recibo)
         Dim pto_vta As New pto_vta
         For Each hojacomp In HojaDeRuta.lstHojaRutaComprobante.FindAll(Function(x) x.Factura.tipo_factura.ToUpper <> "COMPRA")
@@ -299,7 +300,9 @@ Partial Public Class ClsLogistica
                 End If
             End If
         Next
-        progressForm.Close()
+        Finally
+            progressForm.Close()
+        End Try
     End Sub
 
     ''' <summary>
