@@ -257,6 +257,7 @@ Partial Public Class FrmPresupuestoEquipo
                         Dim cs As cliente_sucursal = frmSucursal.Tag
                         Cls.Presupuesto.cliente_sucursal_id = cs.id
                     End If
+                    frmSucursal.Dispose()
                 ElseIf c.lst_Cliente_sucursal.Count = 1 Then
                     'Seleccionar sucursal si solo existe una
                     Cls.Presupuesto.cliente_sucursal_id = c.lst_Cliente_sucursal.FirstOrDefault.id
