@@ -313,6 +313,7 @@ Public Class ClsVehiculo
                         Dim Tel As String = CStr(FSelTelefono.Tag)
                         vehEst.v_TelefonoDepurado = Tel
                     End If
+                    FSelTelefono.Dispose()
                 End If
             Next
 

@@ -492,10 +492,9 @@ Public Class FrmVehiculo
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
 
-                ' An existing vehicle (id > 0) is accepted without running validation. A new one
-                ' is accepted only in the ABM-only layout and only when every field validates;
-                ' otherwise the click does nothing.
-                If Cls.Vehiculo.id > 0 Or (spcTodo.Panel1Collapsed And ValidateChildren) Then
+                ' An existing vehicle (id > 0), or a new one in the ABM-only layout, is accepted
+                ' only when every field validates; otherwise the click does nothing.
+                If (Cls.Vehiculo.id > 0 Or spcTodo.Panel1Collapsed) And ValidateChildren Then
                     If Cls.Vehiculo.ExistePatente(txtChapa.Text, True) Then
                         ErrorProvider1.SetError(txtChapa, "La patente ya existe")
                         Exit Sub
