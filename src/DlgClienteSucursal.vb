@@ -132,8 +132,8 @@ Public Class DlgClienteSucursal
 
             Dim oPolygon As New GMapPolygon(lstGMapPoint, z.v_CodNombre)
 
-            ' The stored color has no leading '#', so "FF0000" becomes "#FF0000".
-            Dim myColor As Color = ColorTranslator.FromHtml("#" & z.color)
+            ' The stored color has no leading '#'; HtmlColor adds it, so "FF0000" becomes "#FF0000".
+            Dim myColor As Color = ColorTranslator.FromHtml(z.HtmlColor)
 
             oPolygon.Fill = New SolidBrush(Color.Transparent)
             oPolygon.Stroke = New Pen(myColor, 2)

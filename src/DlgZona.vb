@@ -49,8 +49,10 @@ Public Class DlgZona
                 ' The stored colour has no leading '#', which FromHtml needs, for example "FF0000"
                 ' becomes "#FF0000". Setting SelectionBackColor as well keeps the swatch visible
                 ' on the selected row.
-                rw.Cells(colColor.Name).Style.BackColor = ColorTranslator.FromHtml("#" & .color)
-                rw.Cells(colColor.Name).Style.SelectionBackColor = ColorTranslator.FromHtml("#" & .color)
+                If .color <> "" Then
+                    rw.Cells(colColor.Name).Style.BackColor = ColorTranslator.FromHtml("#" & .color)
+                    rw.Cells(colColor.Name).Style.SelectionBackColor = ColorTranslator.FromHtml("#" & .color)
+                End If
                 If .vEsBaja Then
                     With rw.DefaultCellStyle
                         .ForeColor = Drawing.Color.Red

@@ -148,8 +148,10 @@ Public Class FrmAgendaRuta
 
             ' The stored color has no leading "#". FromHtml needs it, so "FF0000" becomes
             ' "#FF0000".
-            dgvr.Cells(Me.colorCol.Name).Style.BackColor = ColorTranslator.FromHtml("#" & z.color)
-            dgvr.Cells(Me.colorCol.Name).Style.SelectionBackColor = ColorTranslator.FromHtml("#" & z.color)
+            If z.color <> "" Then
+                dgvr.Cells(Me.colorCol.Name).Style.BackColor = ColorTranslator.FromHtml("#" & z.color)
+                dgvr.Cells(Me.colorCol.Name).Style.SelectionBackColor = ColorTranslator.FromHtml("#" & z.color)
+            End If
 
         Next
 

@@ -745,7 +745,7 @@ Public Class FrmPedidosMapa
         For Each fila As DataGridViewRow In dgvVendedorZona.Rows
             vzTmp = New VendedorZonaAux
             vzTmp = fila.DataBoundItem
-            If Not vzTmp Is Nothing AndAlso vzTmp.vZonaHtmlColor.Length > 0 Then
+            If Not vzTmp Is Nothing AndAlso vzTmp.vZonaHtmlColor.Length > 0 AndAlso vzTmp.vColor.Length > 0 Then
                 With vzTmp
                     ' vColor is stored without "#", so it is added here before parsing.
                     fila.DefaultCellStyle.BackColor = ColorTranslator.FromHtml("#" & .vColor)
