@@ -280,6 +280,7 @@ Partial Public Class FrmAdmHojaDeRuta
             ' cleared first.
             frm.MdiParent = Nothing
             frm.ShowDialog()
+            frm.Dispose()
 
             ' Reloaded after the dialog closes, so any edits to the sheet show up in the grid.
             BuscarHojas()
@@ -289,6 +290,7 @@ Partial Public Class FrmAdmHojaDeRuta
     Private Sub btnLiquidarHoja_Click(sender As Object, e As EventArgs) Handles btnLiquidarHR.Click
         Dim frmLiqHR As Form = ClsPermisos.loadForm(New FrmHojaRutaLiquidar(DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta), ClsVariablesSesion.Instancia), True)
         frmLiqHR.ShowDialog()
+        frmLiqHR.Dispose()
         BuscarHojas()
     End Sub
 
@@ -302,12 +304,14 @@ Partial Public Class FrmAdmHojaDeRuta
                 If ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "DESCARGAR HOJA DE RUTA", True, "", "Creado dinamicamente, agregar descripcion") Then
                     frmDesHR = New FrmAdmLiqHojaRuta(DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta), ClsVariablesSesion.Instancia)
                     frmDesHR.ShowDialog()
+                    frmDesHR.Dispose()
                 Else : Exit Sub
                 End If
             Else
                 If ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "LIQUIDAR HOJA DE RUTA", True, "", "Creado dinamicamente, agregar descripcion") Then
                     frmDesHR = New FrmAdmLiqHojaRuta(DirectCast(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta), ClsVariablesSesion.Instancia)
                     frmDesHR.ShowDialog()
+                    frmDesHR.Dispose()
                 Else : Exit Sub
                 End If
             End If

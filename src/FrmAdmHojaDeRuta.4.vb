@@ -86,6 +86,7 @@ Partial Public Class FrmAdmHojaDeRuta
         ' appears.
         mhoja.MdiParent = Nothing
         mhoja.ShowDialog()
+        mhoja.Dispose()
         BuscarHojas()
     End Sub
 
@@ -113,7 +114,7 @@ Partial Public Class FrmAdmHojaDeRuta
 
             ' Once any remito has lines, the responsible user is locked. Changing it then needs
             ' the "MODIFICAR RESPONSABLE CARGA" permission through btnModificarResp.
-            If CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante.Exists(Function(x) x.Remito.lst_RemitoLinea.Count > 0) Then
+            If CType(dgvHojaRuta.CurrentRow.DataBoundItem, hoja_ruta).lstHojaRutaComprobante.Exists(Function(x) x.remito_id > 0 AndAlso x.Remito.lst_RemitoLinea.Count > 0) Then
                 cbxUsuarioResp.Enabled = False
                 btnModificarResp.Visible = True
                 btnModificarResp.Image = My.Resources.Resources.lock
@@ -338,6 +339,7 @@ Partial Public Class FrmAdmHojaDeRuta
                 Cls.gettrn.Commit()
 
             Catch ex As Exception
+                blnDespachar = False
                 Cls.gettrn.Rollback()
 
                 MessageBox.Show("Ha ocurrido un error al intentar guardar los datos.", "Error al Guardar", MessageBoxButtons.OK, MessageBoxIcon.Information)
