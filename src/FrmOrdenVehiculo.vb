@@ -306,6 +306,7 @@ Public Class FrmOrdenVehiculo
                     txtTrabajo.Select()
                 End If
             End If
+            oDlg.Dispose()
         End If
         ' Runs on every path, including a cancelled picker, so the labels match the order.
         MostrarCliente()

@@ -267,6 +267,7 @@ Partial Public Class FrmPresupuestoEquipo
                     txtTrabajo.Select()
                 End If
             End If
+            dlgClie.Dispose()
         End If
         MostrarCliente()
         ' This is called directly with a null event argument.

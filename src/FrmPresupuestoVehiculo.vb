@@ -472,6 +472,7 @@ Public Class FrmPresupuestoVehiculo
                     txtTrabajo.Select()
                 End If
             End If
+            frm.Dispose()
         End If
         MostrarCliente()
     End Sub
