@@ -212,8 +212,8 @@ Partial Public Class FrmOrdenEquipo
         Dim lineaAnulada = (esTrabajo And Cls.Orden_trabajo.vAnulado) Or (tieneProdStk And Cls.Orden_producto_stk.vAnulado)
         If dgvLineas.CurrentRow IsNot Nothing AndAlso Not lineaAnulada Then
             If productoModificable OrElse (esTrabajo AndAlso Cls.Orden_trabajo.Trabajo_precio.marca.ToUpper.Contains("PRECIO MODIFICABLE")) Then
-                ' The prompt starts from the current unit subtotal rounded to 2 decimals.
-                Dim D As New FrmIngresar(Cls.Orden_trabajo.v_trabajoObservacion, "Precio Unitario", Math.Round(Cls.Orden_trabajo.vSubTotalPrecio, 2), "D"c, 0, False, True)
+                ' The prompt starts from the line's current unit price rounded to 2 decimals.
+                Dim D As New FrmIngresar(If(esTrabajo, Cls.Orden_trabajo.v_trabajoObservacion, Cls.Orden_producto_stk.v_ProdDescripcion), "Precio Unitario", Math.Round(If(esTrabajo, Cls.Orden_trabajo.vSubTotalPrecio, Cls.Orden_producto_stk.precio_pactado), 2), "D"c, 0, False, True)
                 ClsEstilo.AplicarEstilo(D, ClsVariablesSesion.Instancia)
                 If D.ShowDialog = DialogResult.OK Then
                     If esTrabajo Then
