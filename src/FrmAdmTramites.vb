@@ -99,10 +99,9 @@ Public Class FrmAdmTramites
         If desde = Date.MinValue Then
             desde = Cls.get_FirstDay(FechaHoy.AddMonths(-1))
             hasta = Cls.get_LastDay(FechaHoy.AddDays(1))
-        Else
-            dtpDesde.Value = desde
-            dtpHasta.Value = hasta
         End If
+        dtpDesde.Value = desde
+        dtpHasta.Value = hasta
 
     End Sub
     ''' <summary>
