@@ -1109,7 +1109,7 @@ Public Class FrmHojaRutaGeolocalizacion
 
         Dim R As GMap.NET.WindowsForms.GMapRoute = New GMap.NET.WindowsForms.GMapRoute(Puntos, "Ruta")
         Me.Ruta.Routes.Add(R)
-        Me.myMap.Overlays.Add(Me.Ruta)
+        If Not Me.myMap.Overlays.Contains(Me.Ruta) Then Me.myMap.Overlays.Add(Me.Ruta)
 
         ' Changing the zoom and restoring it leaves the view unchanged but makes the control
         ' redraw with the new route overlay.

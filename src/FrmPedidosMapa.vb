@@ -29,6 +29,9 @@ Public Class FrmPedidosMapa
 
     Private colBack As Color
     Private colSelBack As Color
+    Private fntBaja As Font
+    Private fntNormal As Font
+    Private fntSubrayada As Font
     Private ttMyMap As ToolTip
     Private POR_VENDEDORES As String = "Por Vendedores"
     Private POR_ZONAS As String = "Por Zonas"
@@ -649,7 +652,7 @@ Public Class FrmPedidosMapa
             Next
 
             With myMap
-                .Overlays.Add(capaPuntos)
+                If Not .Overlays.Contains(capaPuntos) Then .Overlays.Add(capaPuntos)
                 If capaPuntos.Markers.Count > 0 Then
                     ' Centers on the first marker, or on the session branch when there are none.
                     .Position = capaPuntos.Markers.FirstOrDefault.Position
@@ -741,6 +744,9 @@ Public Class FrmPedidosMapa
     ''' DataBindingComplete, since every rebinding creates fresh rows.
     ''' </summary>
     Private Sub PintarGrilla()
+        If fntBaja Is Nothing Then fntBaja = New Font(dgvVendedorZona.DefaultCellStyle.Font, FontStyle.Strikeout)
+        If fntNormal Is Nothing Then fntNormal = New Font(dgvVendedorZona.DefaultCellStyle.Font, FontStyle.Regular)
+        If fntSubrayada Is Nothing Then fntSubrayada = New Font(dgvVendedorZona.DefaultCellStyle.Font, FontStyle.Underline)
         Dim vzTmp As VendedorZonaAux
         For Each fila As DataGridViewRow In dgvVendedorZona.Rows
             vzTmp = New VendedorZonaAux
@@ -754,11 +760,11 @@ Public Class FrmPedidosMapa
                         With fila.DefaultCellStyle
                             .ForeColor = Color.Red
                             .SelectionForeColor = Color.Red
-                            .Font = New Font(dgvVendedorZona.DefaultCellStyle.Font, FontStyle.Strikeout)
+                            .Font = fntBaja
                         End With
                     Else
                         With fila.DefaultCellStyle
-                            .Font = New Font(dgvVendedorZona.DefaultCellStyle.Font, FontStyle.Regular)
+                            .Font = fntNormal
                             .ForeColor = colBack
                             .SelectionForeColor = colSelBack
                         End With
@@ -766,7 +772,7 @@ Public Class FrmPedidosMapa
                 End With
             End If
         Next
-        dgvVendedorZona.Columns(VendedorColorCol.Index).DefaultCellStyle.Font = New Font(dgvVendedorZona.DefaultCellStyle.Font, FontStyle.Underline)
+        dgvVendedorZona.Columns(VendedorColorCol.Index).DefaultCellStyle.Font = fntSubrayada
     End Sub
     ''' <summary>
     ''' Colors rows green for "E" and coral for "S".
