@@ -121,6 +121,24 @@ Public Class LiquidacionTests
     End Sub
 
     <Fact>
+    Public Sub Una_factura_pagada_en_dos_pagos_reparte_su_nota_de_credito_entre_ellos()
+        Dim hr = HojaConFactura()
+        Dim f = hr.lstHojaRutaComprobante.First.Factura
+        ' The invoice was paid on account in two payments, 200 + 100.
+        EntidadBase.Ejecutar("UPDATE pago SET importe = 200 WHERE factura_id = @p0", Conn, Nothing, f.id)
+        Call New pago With {.factura_id = f.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "CTA CTE").id, .importe = 100}.Insert(Conn, Nothing)
+        Dim frm As New FrmHojaRutaLiquidar(Recargada(hr), ClsVariablesSesion.Instancia)
+        frm.Show()
+        ArrastrarLineaANotaCredito(frm, 1)
+        Dialogos.Responder(DialogResult.OK, Sub() frm.btnAceptar.PerformClick())
+        Dim nc = CInt(Escalar("SELECT nota_credito_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id))
+        ' The note's payments add up to its total, not to the total once per payment.
+        Assert.Equal(2D, Escalar("SELECT COUNT(*) FROM pago WHERE factura_id = @p0", nc))
+        Assert.Equal(-100D, Escalar("SELECT SUM(importe) FROM pago WHERE factura_id = @p0", nc))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Descargar_y_liquidar_desde_la_administracion_de_la_liquidacion()
         Dim hr = HojaConFactura(2)
         Dim f = hr.lstHojaRutaComprobante.First.Factura
@@ -164,6 +182,29 @@ Public Class LiquidacionTests
         Dim detalle = frm.GetType.GetMethod("lklMasDetalles_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         vistos = Dialogos.Responder(DialogResult.OK, Sub() detalle.Invoke(frm, {frm.lklMasDetalles, New LinkLabelLinkClickedEventArgs(Nothing)}))
         Assert.Contains(vistos, Function(v) v.StartsWith("Detalle Formas de Pago"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Un_recibo_de_dos_facturas_de_la_hoja_descuenta_su_pago_anterior_una_vez()
+        Dim hr = HojaConFactura(2)
+        Dim f1 = hr.lstHojaRutaComprobante(0).Factura, f2 = hr.lstHojaRutaComprobante(1).Factura
+        ' The second invoice is 200; one receipt holds both, and 150 was already paid on it.
+        EntidadBase.Ejecutar("UPDATE factura_linea SET cantidad = 2 WHERE factura_id = @p0", Conn, Nothing, f2.id)
+        Dim rec As New recibo With {.cliente_id = f1.entidad_id, .sucursal_id = 1, .fechahora = Now}
+        rec.Insert(Conn, Nothing)
+        Call New recibo_linea With {.recibo_id = rec.id, .factura_id = f1.id, .comprobante = f1.nro_factura, .importe = 300}.Insert(Conn, Nothing)
+        Call New recibo_linea With {.recibo_id = rec.id, .factura_id = f2.id, .comprobante = f2.nro_factura, .importe = 200}.Insert(Conn, Nothing)
+        Call New pago With {.recibo_id = rec.id, .forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre = "EFECTIVO").id, .importe = 150}.Insert(Conn, Nothing)
+        EntidadBase.Ejecutar("UPDATE hoja_ruta_comprobante SET recibo_id = @p0 WHERE hoja_ruta_id = @p1", Conn, Nothing, rec.id, hr.id)
+        Dim frm As New FrmAdmLiqHojaRuta(Recargada(hr), ClsVariablesSesion.Instancia)
+        frm.Show()
+        Dialogos.Responder(DialogResult.OK, Sub() frm.tabDescargar.btnGuardar.PerformClick())
+        frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion
+        Dim liq = frm.tabLiquidar
+        ' A row per line: the earlier payment is taken off the first line only.
+        liq.chkAgrupado.Checked = False
+        Assert.Equal({150D.ToString("C2"), 200D.ToString("C2")}, liq.dgvRecibos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, ClsFilaRecibo).vSaldoCtaCte).ToArray)
         frm.Close()
     End Sub
 
@@ -244,6 +285,16 @@ Public Class LiquidacionTests
         frm.dgvReciboLinea.CurrentCell = frm.dgvReciboLinea.Rows(1).Cells(1)
         frm.btnQuitarReciboLinea.PerformClick()
         Assert.Equal(1, frm.dgvReciboLinea.RowCount)
+        ' With the invoice's own line taken off too, No Paga can still be ticked and cleared.
+        frm.dgvReciboLinea.CurrentCell = frm.dgvReciboLinea.Rows(0).Cells(1)
+        frm.btnQuitarReciboLinea.PerformClick()
+        Assert.Equal(0, frm.dgvReciboLinea.RowCount)
+        Dim clic = frm.GetType.GetMethod("dgvComprobante_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each noPaga In {True, False}
+            CType(frm.dgvComprobantes.Rows(0).DataBoundItem, hoja_ruta_comprobante).v_ACtaCte = noPaga
+            clic.Invoke(frm, {frm.dgvComprobantes, New DataGridViewCellEventArgs(1, 0)})
+            Assert.Equal(If(noPaga, 300D, 0D).ToString("c"), frm.lblTotalCtaCte.Text.Trim)
+        Next
         frm.Close()
     End Sub
 
@@ -292,6 +343,36 @@ Public Class LiquidacionTests
         Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)
         Assert.Equal(ret.id, Escalar("SELECT r.retencion_id FROM pago_retencion r JOIN pago p ON p.id = r.pago_id WHERE p.recibo_id = @p0 AND r.nro_retencion = 'R-77'", reciboId))
         Assert.Equal(300D, Escalar("SELECT r.importe_neto FROM pago_retencion r JOIN pago p ON p.id = r.pago_id WHERE p.recibo_id = @p0", reciboId))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Liquidar_con_vale_en_cuotas_guarda_sus_vencimientos_y_comprobantes()
+        Dim hr = HojaConFactura()
+        If Escalar("SELECT COUNT(*) FROM forma_pago WHERE tipo = 'VALE'") = 0 Then Call New forma_pago With {.nombre = "VALE", .tipo = "VALE"}.Insert(Conn, Nothing)
+        If Escalar("SELECT COUNT(*) FROM convenio") = 0 Then Call New convenio With {.nombre = "Mutual", .entidad_id = 1}.Insert(Conn, Nothing)
+        ClsEnumerados.Instancia.Formas_Pago = Nothing : ClsEnumerados.Instancia.lstConvenios = Nothing
+        Dim frm As New FrmAdmLiqHojaRuta(hr, ClsVariablesSesion.Instancia)
+        frm.Show()
+        Dialogos.Responder(DialogResult.OK, Sub() frm.tabDescargar.btnGuardar.PerformClick())
+        frm.tbcAdmHojaRuta.SelectedTab = frm.tbpLiquidacion
+        Dim liq = frm.tabLiquidar
+        CType(liq.dgvFormaPago.Rows(0).DataBoundItem, ClsFilaFormaPagoRecibo).Seleccionado = True
+        liq.cbxFormaPago.SelectedItem = CType(liq.cbxFormaPago.DataSource, List(Of forma_pago)).Find(Function(x) x.tipo = "VALE")
+        ' Three installments from 31 March, the first voucher "0012".
+        Dim marzo31 As New Date(Date.Today.Year, 3, 31)
+        Aceptando(Of FrmLiquidarHojaRuta.DlgDatosPago)(Sub(d)
+                                                          Dim campos = d.Controls.OfType(Of FlowLayoutPanel).First.Controls
+                                                          campos.OfType(Of TextBox).First.Text = "3"
+                                                          campos.OfType(Of DateTimePicker).First.Value = marzo31
+                                                          d.dgvPorRecibo.Rows(0).Cells("vale_comprobante").Value = "0012"
+                                                          d.btnAceptar.PerformClick()
+                                                      End Sub, Sub() liq.btnAplicarFormaPago.PerformClick())
+        Dialogos.Responder(DialogResult.OK, Sub() liq.btnLiquidar.PerformClick())
+        Dim reciboId = Escalar("SELECT recibo_id FROM hoja_ruta_comprobante WHERE hoja_ruta_id = @p0", hr.id)
+        Dim cuotas = EntidadBase.FillList(Of pago_vale_linea)("SELECT l.* FROM pago_vale_linea l JOIN pago_vale v ON v.id = l.pago_vale_id JOIN pago p ON p.id = v.pago_id WHERE p.recibo_id = @p0 ORDER BY l.cuota", Conn, Nothing, reciboId)
+        Assert.Equal({marzo31, New Date(marzo31.Year, 4, 30), New Date(marzo31.Year, 5, 31)}, cuotas.Select(Function(l) l.vencimiento.Date).ToArray)
+        Assert.Equal({"0012", "0013", "0014"}, cuotas.Select(Function(l) l.nro_comprobante).ToArray)
         frm.Close()
     End Sub
 
