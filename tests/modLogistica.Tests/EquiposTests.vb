@@ -89,6 +89,12 @@ Public Class EquiposTests
         Dim eq = NuevoEquipo()
         Dim frm As New FrmEquipo(PorCodigo(eq.codigo), False)
         frm.Show()
+        ' without a code it is not accepted
+        frm.txtCodigo.Text = ""
+        frm.btnAceptarSel.PerformClick()
+        Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+        Assert.Null(frm.Tag)
+        frm.txtCodigo.Text = eq.codigo
         frm.txtCapacidad.Text = "9000"
         frm.btnAceptarSel.PerformClick()
         Assert.Equal(DialogResult.OK, frm.DialogResult)

@@ -206,6 +206,28 @@ Partial Public Class OrdenesTests
     End Sub
 
     <Fact>
+    Public Sub Orden_de_vehiculo_anular_parte_de_la_linea_sin_motivo_la_deja_como_estaba()
+        Dim cli = ClienteModificable()
+        Dim dep As deposito = Nothing, depOT As deposito = Nothing
+        UnidadEnDeposito(dep, depOT)
+        Dim pCant = ProductoConCinco(dep)
+        Dim frm As New FrmOrdenVehiculo(cli, NuevoVehiculo(cli))
+        frm.Show()
+        frm.txtProducto.Text = pCant.descripcion
+        Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        ' 1 of the 3 is to be voided, and the reason prompt is cancelled.
+        Contestar(Sub() frm.btnAnularTrabajo.PerformClick(), Sub(f) f.Close(), Nothing, "1")
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
+        Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0", conn, Nothing, CType(frm.Tag, orden).id)
+        Assert.Equal({"3:False"}, ops.Select(Function(x) CInt(x.cantidad) & ":" & x.vAnulado))
+        Assert.Equal(2D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Orden_de_vehiculo_descuento_en_parte_de_la_linea_toma_del_deposito_solo_lo_que_lleva()
         Dim cli = ClienteModificable()
         Dim dep As deposito = Nothing, depOT As deposito = Nothing
@@ -237,11 +259,22 @@ Partial Public Class OrdenesTests
         frm.txtProducto.Text = pCant.descripcion
         Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
         Fila(frm.dgvLineas, 0, pCant.id)
+        ' The price prompt offers the product and its price; accepting it as offered keeps the price.
+        Dim ofrecido As String = Nothing, precio As Decimal = -1
+        Contestar(Sub() frm.btnModificarPrecio.PerformClick(), Sub(f)
+                                                                     ofrecido = CType(f, modFunciones.FrmIngresar).lblMensaje.Text
+                                                                     precio = CDec(CType(f, modFunciones.FrmIngresar).txtValor.Text)
+                                                                     CType(f, modFunciones.FrmIngresar).btnAceptar.PerformClick()
+                                                                 End Sub, Nothing)
+        Assert.Equal(pCant.descripcion, ofrecido)
+        Assert.Equal(100D, precio)
+        Fila(frm.dgvLineas, 0, pCant.id)
         Contestar(Sub() frm.btnModificarDescripcion.PerformClick(), Nothing, "Aceite sintético", "1")
         Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
         Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
         Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0 ORDER BY cantidad", conn, Nothing, CType(frm.Tag, orden).id)
         Assert.Equal({"1:Aceite sintético", "2:"}, ops.Select(Function(x) CInt(x.cantidad) & ":" & x.descripcion))
+        Assert.Equal({100D, 100D}, ops.Select(Function(x) x.precio_pactado))
         Assert.Equal(2D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
         CerrarReportes()
         frm.Close()
@@ -324,6 +357,28 @@ Partial Public Class OrdenesTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Orden_de_equipo_anular_parte_de_la_linea_sin_motivo_la_deja_como_estaba()
+        Dim o = OrdenDeEquipo(ClienteModificable(), NuevoTrabajo())
+        Dim dep As deposito = Nothing, depOT As deposito = Nothing
+        UnidadEnDeposito(dep, depOT)
+        Dim pCant = ProductoConCinco(dep)
+        Dim frm As New FrmOrdenEquipo(o.Clone, True)
+        frm.Show()
+        frm.txtProducto.Text = pCant.descripcion
+        Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        ' 1 of the 3 is to be voided, and the reason prompt is cancelled.
+        Contestar(Sub() frm.btnAnularTrabajo.PerformClick(), Sub(f) f.Close(), Nothing, "1")
+        Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)
+        Assert.True(frm.Tag IsNot Nothing, String.Join(" / ", vistos))
+        Dim ops = EntidadBase.FillList(Of orden_producto_stk)("SELECT * FROM orden_producto_stk WHERE orden_id = @p0 AND producto_id = @p1", conn, Nothing, o.id, pCant.id)
+        Assert.Equal({"3:False"}, ops.Select(Function(x) CInt(x.cantidad) & ":" & x.vAnulado))
+        Assert.Equal(2D, producto_cantidad.FillByProductoDeposito(pCant.id, dep.id, conn).cantidad)
+        CerrarReportes()
+        frm.Close()
+    End Sub
+
     ''' <summary>An equipment order of the client with the jobs, saved, read back as the orders screen reads it.</summary>
     Private Function OrdenDeEquipo(cli As cliente, ParamArray trabajos As trabajo_precio()) As orden
         Dim eq As New equipo With {.codigo = "EQ" & Id6()}
@@ -392,6 +447,18 @@ Partial Public Class OrdenesTests
         frm.Show()
         frm.txtProducto.Text = pCant.descripcion
         Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
+        Fila(frm.dgvLineas, 0, pCant.id)
+        ' The price prompt offers the product and its price; accepting it (and the 3 units) as offered keeps the price.
+        Dim ofrecido As String = Nothing, precio As Decimal = -1
+        Contestar(Sub() frm.btnModificarPrecio.PerformClick(), Sub(f)
+                                                                     If f.Text = "Precio Unitario" Then
+                                                                         ofrecido = CType(f, modFunciones.FrmIngresar).lblMensaje.Text
+                                                                         precio = CDec(CType(f, modFunciones.FrmIngresar).txtValor.Text)
+                                                                     End If
+                                                                     CType(f, modFunciones.FrmIngresar).btnAceptar.PerformClick()
+                                                                 End Sub, Nothing)
+        Assert.Equal(pCant.descripcion, ofrecido)
+        Assert.Equal(100D, precio)
         Fila(frm.dgvLineas, 0, pCant.id)
         Contestar(Sub() frm.btnModificarPrecio.PerformClick(), Nothing, "150", "1")
         Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)

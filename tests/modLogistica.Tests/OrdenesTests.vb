@@ -147,6 +147,32 @@ Public Class OrdenesTests
         frm.Close()
     End Sub
 
+    ''' <summary>The order the form is editing (its ClsServicios).</summary>
+    Private Shared Function OrdenDe(frm As Form) As orden
+        Return CType(frm.GetType.GetField("Cls", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), ClsServicios).Orden
+    End Function
+
+    ''' <summary>Picks the client in the client search the click opens.</summary>
+    Private Shared Sub ElegirCliente(boton As Button, cli As cliente)
+        ConModal(Of modEntidad.DlgCliente)(Sub(d)
+                                               d.txtBuscar.Text = cli.ApeyNom
+                                               d.btnAceptar.PerformClick()
+                                           End Sub, DialogResult.Cancel, Sub() boton.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub Nueva_orden_de_vehiculo_quitar_cliente_la_deja_sin_cliente()
+        Dim cli = NuevoCliente()
+        Dim frm As New FrmOrdenVehiculo()
+        Dialogos.Responder(DialogResult.Cancel, Sub() frm.Show())
+        ElegirCliente(frm.btnBuscarCliente, cli)
+        Assert.Equal(cli.id, OrdenDe(frm).cliente_id)
+        ' The button now reads "Quitar cliente": it takes the client off.
+        Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnBuscarCliente.PerformClick())
+        Assert.Equal(0, OrdenDe(frm).cliente_id)
+        frm.Dispose()
+    End Sub
+
     <Fact>
     Public Sub Iniciar_indicar_mecanico_finalizar_y_supervisar_siguen_los_estados()
         Dim o = NuevaOrden()
@@ -218,6 +244,22 @@ Public Class OrdenesTests
         Assert.Equal("INGRESADA", Estado(o))
         CerrarReportes()
         frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Nueva_orden_de_equipo_quitar_cliente_la_deja_sin_cliente_ni_sucursal()
+        Dim cli = NuevoCliente()
+        Call New cliente_sucursal With {.cliente_id = cli.id, .nombre = "Casa"}.Insert(conn, Nothing)
+        Dim frm As New FrmOrdenEquipo()
+        Dialogos.Responder(DialogResult.Cancel, Sub() frm.Show())
+        ElegirCliente(frm.btnBuscarCliente, cli)
+        Assert.Equal(cli.id, OrdenDe(frm).cliente_id)
+        Assert.NotEqual(0, OrdenDe(frm).cliente_sucursal_id)
+        ' The button now reads "Quitar cliente": it takes the client and its branch off.
+        Dialogos.Responder(DialogResult.Cancel, Sub() frm.btnBuscarCliente.PerformClick())
+        Assert.Equal(0, OrdenDe(frm).cliente_id)
+        Assert.Equal(0, OrdenDe(frm).cliente_sucursal_id)
+        frm.Dispose()
     End Sub
 
     Private Shared Sub CerrarReportes()
