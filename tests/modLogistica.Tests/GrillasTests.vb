@@ -27,6 +27,26 @@ Public Class GrillasTests
     End Sub
 
     <Fact>
+    Public Sub Zonas_la_grilla_muestra_una_zona_sin_color()
+        Dim c = Cod()
+        Dim z As New zona With {.codigo = c, .nombre = "Zona " & c, .color = ""}
+        z.Insert(conn, Nothing)
+        ClsEnumerados.Instancia.lstZona = Nothing
+        Try
+            Using frm = CType(Inicio.Abrir("FrmZonas"), FrmZonas)
+                frm.Show()
+                frm.txtbuscar.Text = c
+                frm.btnBuscar.PerformClick()
+                Assert.Equal("Zona " & c, frm.dgvZonas.Rows(0).Cells(frm.ocupacionDataGridView.Index).FormattedValue)
+            End Using
+        Finally
+            ' Later tests list the zones too: the row without colour does not outlive this one.
+            z.Delete(conn, Nothing)
+            ClsEnumerados.Instancia.lstZona = Nothing : ClsEnumerados.Instancia.lstZonaTodas = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Equipo_dar_de_baja_la_segunda_fila_acorta_la_lista_sin_error()
         Dim c = Cod()
         Dim ma As New marca With {.descripcion = "EQ " & c, .pertenece = "EQUIPO"}

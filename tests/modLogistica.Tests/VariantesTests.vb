@@ -256,6 +256,8 @@ Public Class VariantesTests
                                                           dlg.dgvRemitos.CurrentCell = fila.Cells(dlg.checkRemitoCol.Index)
                                                           Invocar(dlg, "dgvRemitos_CellClick", dlg.dgvRemitos, New DataGridViewCellEventArgs(dlg.checkRemitoCol.Index, fila.Index))
                                                       Next
+                                                      ' The mouse passing over the branch list and out again keeps the ticked notes.
+                                                      Invocar(dlg.clbSucursales, "OnMouseLeave", EventArgs.Empty)
                                                       dlg.btnAgregarRemitos.PerformClick()
                                                   End Sub)
             Assert.Equal(2, frm.dgvRemitos.RowCount)

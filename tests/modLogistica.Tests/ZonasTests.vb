@@ -35,6 +35,44 @@ Public Class ZonasTests
         GetType(Control).GetMethod(evento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New MouseEventArgs(boton, 1, x, y, 0)})
     End Sub
 
+    ''' <summary>
+    ''' Runs accion answering its modals: DlgZona picks elegida, FrmIngresar takes hora (Nothing cancels it), any other closes
+    ''' with OK. Returns the texts of those others.
+    ''' </summary>
+    Private Shared Function Agendar(accion As Action, elegida As zona, hora As String) As List(Of String)
+        Dim vistos As New List(Of String)
+        Dim previos = Application.OpenForms.Cast(Of Form).ToList
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form).ToList
+                                   If previos.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
+                                   previos.Add(f)
+                                   Dim ing = TryCast(f, modFunciones.FrmIngresar)
+                                   If TypeOf f Is DlgZona Then
+                                       CType(f, DlgZona).txtZonaBusqueda.Text = elegida.nombre
+                                       CType(f, DlgZona).btnAceptar.PerformClick()
+                                   ElseIf ing IsNot Nothing AndAlso hora IsNot Nothing Then
+                                       ing.txtValor.Text = hora
+                                       ing.btnAceptar.PerformClick()
+                                   Else
+                                       Dim msg = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                       vistos.Add(f.Text & ": " & If(msg IsNot Nothing, CStr(msg.GetValue(f)), ""))
+                                       f.DialogResult = If(ing IsNot Nothing, DialogResult.Cancel, DialogResult.OK)
+                                   End If
+                                   If f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Cancel
+                                   f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            accion()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return vistos
+    End Function
+
     <Fact>
     Public Sub FrmZonas_alta_modificacion_y_baja_de_una_zona()
         Dim c = Cod()
@@ -122,6 +160,11 @@ Public Class ZonasTests
             Dialogos.Responder(DialogResult.Yes, Sub() dlg.btnBajaZona.PerformClick())
             Assert.True(dlg.chkVerBajas.Checked)
             Assert.Equal(1, dlg.dgvZona.Rows.Count)
+            ' With the box already ticked, the next zone deactivated is shown as such at once.
+            Dim otra = NuevaZona()
+            dlg.txtZonaBusqueda.Text = otra.nombre
+            Dialogos.Responder(DialogResult.Yes, Sub() dlg.btnBajaZona.PerformClick())
+            Assert.Equal(Color.Red, dlg.dgvZona.Rows(0).DefaultCellStyle.ForeColor)
         End Using
         Assert.False(IsDBNull(Campo("SELECT baja FROM zona WHERE id = @p0", z.id)))
     End Sub
@@ -242,6 +285,8 @@ Public Class ZonasTests
             frm.cbxVechiculos.SelectedValue = v.id
             cls.AgendaRuta.lstAgendaRutaLinea.Add(New agenda_ruta_linea With {.Zona = z, .zona_id = z.id, .horario = #1900-01-01 10:30:00#})
             CType(GetType(FrmAgendaRuta).GetField("bsAgendaRutaLinea", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), BindingSource).ResetBindings(False)
+            ' Cancelling the time of a zone being added adds no line (one line is saved below).
+            Agendar(Sub() frm.AgregarZonaToolStripMenuItem.PerformClick(), z, Nothing)
             Dialogos.Responder(DialogResult.OK, Sub() frm.btoGuardar.PerformClick())
             Assert.Equal("LUNES,MIÉRCOLES", Campo("SELECT dias FROM agenda_ruta WHERE codigo = @p0", c))
             Assert.Equal(1L, CLng(Campo("SELECT COUNT(*) FROM agenda_ruta_linea l JOIN agenda_ruta a ON a.id = l.agenda_ruta_id WHERE a.codigo = @p0", c)))
@@ -250,6 +295,20 @@ Public Class ZonasTests
             cls.AgendaRuta = Nothing
             Assert.Contains(c, cls.VerificarZonaHorarioDuplicado("MIÉRCOLES,VIERNES", z, #2000-05-05 10:30:00#))
             Assert.Equal("", cls.VerificarZonaHorarioDuplicado("VIERNES", z, #2000-05-05 10:30:00#))
+
+            ' The saved agenda chosen and modified: a zone added shows in its grid, and its line moved to a free time is no clash.
+            Dim z2 = NuevaZona()
+            frm.dgvAgendaRuta.CurrentCell = Nothing
+            frm.dgvAgendaRuta.CurrentCell = frm.dgvAgendaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, agenda_ruta).codigo = c).Cells(0)
+            frm.btoModificar.PerformClick()
+            Dim vistos = Agendar(Sub() frm.AgregarZonaToolStripMenuItem.PerformClick(), z2, "11:00")
+            Assert.Equal(2, frm.dgvAgendaZonaLinea.RowCount)
+            Dim fila = frm.dgvAgendaZonaLinea.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, agenda_ruta_linea).zona_id = z.id)
+            frm.dgvAgendaZonaLinea.CurrentCell = fila.Cells(frm.dgvAgendaZonaLinea.Columns.Cast(Of DataGridViewColumn).First(Function(x) x.Visible).Index)
+            vistos.AddRange(Agendar(Sub() frm.ModificarHoraToolStripMenuItem.PerformClick(), Nothing, "12:15"))
+            Assert.Empty(vistos)
+            Dialogos.Responder(DialogResult.OK, Sub() frm.btoGuardar.PerformClick())
+            Assert.Equal("12:15:00 " & z.id & ",11:00:00 " & z2.id, Campo("SELECT GROUP_CONCAT(CONCAT(TIME(l.horario), ' ', l.zona_id) ORDER BY TIME(l.horario) DESC) FROM agenda_ruta_linea l JOIN agenda_ruta a ON a.id = l.agenda_ruta_id WHERE a.codigo = @p0", c))
 
             frm.dgvAgendaRuta.CurrentCell = frm.dgvAgendaRuta.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, agenda_ruta).codigo = c).Cells(0)
             Dialogos.Responder(DialogResult.Yes, Sub() frm.btoEliminar.PerformClick())
