@@ -270,6 +270,15 @@ Public Class PresupuestosTests
         Assert.Equal(antes + 1, ids.Count)
         Assert.Contains(otro.id, ids)
         Assert.Contains(creado.id, ids)
+        ' Ubicar uno fuera de las fechas con una fila elegida lo suma a lo buscado, no a lo elegido.
+        Dim viejo = NuevoPresupuesto(cli, 600)
+        EntidadBase.Ejecutar("UPDATE presupuesto SET fechahora = @p0 WHERE id = @p1", conn, Nothing, Date.Today.AddYears(-1), viejo.id)
+        Seleccionar(frm.dgvPresupuestos, p)
+        frm.RefrescarPresupuestos(presupuesto.FillById(viejo.id, conn))
+        ids = frm.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id).ToList
+        Assert.Equal(antes + 2, ids.Count)
+        Assert.Contains(otro.id, ids)
+        Assert.Contains(viejo.id, ids)
         CerrarReportes()
         frm.Close()
     End Sub
@@ -408,6 +417,37 @@ Public Class PresupuestosTests
         Assert.Equal(suc.id, p.Presupuesto.cliente_sucursal_id)
         Assert.Equal(cli.id, p.Presupuesto.Cliente.id)
         Assert.Equal(suc.id, p.Presupuesto.cliente_sucursal_id)
+    End Sub
+
+    <Fact>
+    Public Sub Equipo_de_otro_cliente_si_no_se_acepta_la_advertencia_queda_sin_cliente_ni_sucursal()
+        Dim cli = NuevoCliente("Cliente ", True)
+        Dim otro = NuevoCliente("Otro Cliente ", True)
+        For Each n In {"Planta", "Depósito"}
+            Nuevo(Of cliente_sucursal)(Sub(s)
+                                           s.cliente_id = otro.id
+                                           s.nombre = n
+                                       End Sub)
+        Next
+        Dim frm = FormEquipo(NuevoEquipo(cli), 100)
+        frm.btnBuscarCliente.PerformClick()
+        Dim vistos As New List(Of String)
+        Aceptando(Of Form)(Sub(f)
+                               If TypeOf f Is modEntidad.DlgCliente Then
+                                   CType(f, modEntidad.DlgCliente).txtBuscar.Text = otro.ApeyNom
+                                   CType(f, modEntidad.DlgCliente).btnAceptar.PerformClick()
+                               ElseIf TypeOf f Is modFunciones.FrmGrillaConBuscador Then
+                                   CType(f, modFunciones.FrmGrillaConBuscador).btnAceptar.PerformClick()
+                               Else
+                                   vistos.Add(f.Text)
+                                   f.DialogResult = DialogResult.No
+                                   f.Close()
+                               End If
+                           End Sub, Sub() frm.btnBuscarCliente.PerformClick())
+        Assert.Contains("Advertencia", vistos)
+        Assert.Equal(0, frm.Cls.Presupuesto.Cliente.id)
+        Assert.Equal(0, frm.Cls.Presupuesto.cliente_sucursal_id)
+        frm.Close()
     End Sub
 
     ''' <summary>The vehicle quote form as the menu opens it, with the client's vehicle (and a recent check-in) and one job loaded.</summary>
