@@ -99,10 +99,9 @@ Public Class FrmAdmTramites
         If desde = Date.MinValue Then
             desde = Cls.get_FirstDay(FechaHoy.AddMonths(-1))
             hasta = Cls.get_LastDay(FechaHoy.AddDays(1))
-        Else
-            dtpDesde.Value = desde
-            dtpHasta.Value = hasta
         End If
+        dtpDesde.Value = desde
+        dtpHasta.Value = hasta
 
     End Sub
     ''' <summary>
@@ -226,12 +225,13 @@ Public Class FrmAdmTramites
     ''' Annulled procedures are drawn struck out. CellFormatting applies the same rule per cell.
     ''' </summary>
     Private Sub dgvTramites_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles dgvTramites.DataBindingComplete
+        InitializeFonts()
         For Each r As DataGridViewRow In dgvTramites.Rows
 
             If DirectCast(r.DataBoundItem, tramite).v_anulado Then
-                r.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Strikeout)
+                r.DefaultCellStyle.Font = fontStrikeout
             Else
-                r.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Regular)
+                r.DefaultCellStyle.Font = fontRegular
             End If
 
         Next
