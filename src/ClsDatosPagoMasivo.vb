@@ -218,10 +218,9 @@ Public Class ClsDatosPagoMasivo
                         .cuotas = Math.Max(1, Ent(comunes, "vale_cuotas"))
 
                         Dim vto As DateTime = Fec(comunes, "vale_vencimiento")
-                        ' Each due date comes from base plus i - 1 months rather than by adding a
+                        ' Each due date comes from vto plus i - 1 months rather than by adding a
                         ' month to the previous one. For example, a first due date of 15 Mar with
                         ' 3 installments gives 15 Mar, 15 Apr and 15 May.
-                        Dim base As DateTime = vto
                         Dim comp As String = Txt(propios, "vale_comprobante")
 
                         ' Clearing first means that filling the same payment again replaces its
@@ -245,7 +244,7 @@ Public Class ClsDatosPagoMasivo
                             Else
                                 l.importe = p.importe / .cuotas
                             End If
-                            l.vencimiento = base.AddMonths(i - 1)
+                            l.vencimiento = vto.AddMonths(i - 1)
                             .lstPagoValeLinea.Add(l)
                         Next
                     End With

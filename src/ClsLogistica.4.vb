@@ -325,19 +325,19 @@ Partial Public Class ClsLogistica
 
                 ' Once all lines are on it, the note's total is split across the payments in
                 ' proportion to their amounts; the last payment takes the remainder.
-                Dim totalPagos As Decimal = FacturaNC.lst_Pago.Sum(Function(p) CDec(p.importe))
-                Dim restoNC As Decimal = CDec(FacturaNC.v_TotalFactura)
+                Dim totalPagos As Decimal = FacturaNC.lst_Pago.Sum(Function(p) p.importe)
+                Dim restoNC As Decimal = FacturaNC.v_TotalFactura
                 Dim nroPago As Integer = 0
                 For Each pagoFact As pago In FacturaNC.lst_Pago
                     nroPago += 1
                     If nroPago = FacturaNC.lst_Pago.Count Then
                         pagoFact.importe = restoNC
                     ElseIf totalPagos <> 0 Then
-                        pagoFact.importe = Round(CDec(FacturaNC.v_TotalFactura) * CDec(pagoFact.importe) / totalPagos, 2)
+                        pagoFact.importe = Round(FacturaNC.v_TotalFactura * pagoFact.importe / totalPagos, 2)
                     Else
-                        pagoFact.importe = Round(CDec(FacturaNC.v_TotalFactura) / FacturaNC.lst_Pago.Count, 2)
+                        pagoFact.importe = Round(FacturaNC.v_TotalFactura / FacturaNC.lst_Pago.Count, 2)
                     End If
-                    restoNC -= CDec(pagoFact.importe)
+                    restoNC -= pagoFact.importe
                 Next
 
                 Dim facturaVta As New ClsFacturaVta With {.Factura = FacturaNC}

@@ -22,7 +22,6 @@ Public Class FrmAdmTramites
     Public Event RefreshNeeded(ByVal motivo As MotivoRefresh)
     Public Event UbicarPrespuesto(ByVal Pres As presupuesto)
     Private frmImgAdm As FrmImagenesTramiteAdm
-    Private fuente As Font
     Dim colFore As Color
     Dim colBack As Color
     Dim colSelFore As Color
@@ -157,7 +156,6 @@ Public Class FrmAdmTramites
         ' switched off.
         pnlBack = pnlNoFacturados.BackColor
 
-        fuente = dgvTramites.DefaultCellStyle.Font
         btnModificarTramite.Image = My.Resources.lock
 
         With dtpDesde
