@@ -129,7 +129,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
 				tsmi.Checked = (estado <> "ENTREGADA")
 				tsmi.Text = estado
 				tsmi.Tag = estado
-				AddHandler tsmi.Click, AddressOf tsmi1ToolStripMenuItem_Click
+				AddHandler tsmi.Click, AddressOf tsmiEstado_Click
 				.DropDownItems.Add(tsmi)
 			Next
 		End With
@@ -228,7 +228,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
 	End Sub
 #End Region
 
-	Private Sub tsmi1ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+	Private Sub tsmiEstado_Click(sender As Object, e As EventArgs)
 		With CType(sender, ToolStripMenuItem)
 			' The check state is toggled here because the items are not created with CheckOnClick.
 			.Checked = Not .Checked
