@@ -42,12 +42,12 @@ set +e
 # The tests run in the runner's own domain (-noappdomain): unloading a test domain finalizes the forms left
 # undisposed (closed modal dialogs), which crashed Mono's libgdiplus before the summary was printed.
 # Mono's libgdiplus now and then crashes natively (inside a form's constructor, or freeing a font while another
-# is drawn), its crash report can hang (hence the timeout), and a slow Xvfb can leave the run without a display;
+# is drawn), its crash report can hang and ignores SIGTERM (hence the timeout, which kills the whole run), and a slow Xvfb can leave the run without a display;
 # a run that ends without its summary is run again on a new test database, up to three times.
 for _ in 1 2 3; do
   mysql -uroot -e "DROP DATABASE IF EXISTS \`$DB\`; CREATE DATABASE \`$DB\` CHARACTER SET utf8mb4"
   mysql -uroot "$DB" < src/modEntities/schema.sql
-  timeout --kill-after=20 1200 xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -noappdomain -nologo "$@" 2>&1 | tee /tmp/xunit-$$.log
+  timeout -s KILL 1200 xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -noappdomain -nologo "$@" 2>&1 | tee /tmp/xunit-$$.log
   rc=${PIPESTATUS[0]}
   grep -q "=== TEST EXECUTION SUMMARY ===" /tmp/xunit-$$.log && break
   echo "The test run ended without its summary (exit code $rc); running it again."
