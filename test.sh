@@ -47,7 +47,7 @@ set +e
 for _ in 1 2 3; do
   mysql -uroot -e "DROP DATABASE IF EXISTS \`$DB\`; CREATE DATABASE \`$DB\` CHARACTER SET utf8mb4"
   mysql -uroot "$DB" < src/modEntities/schema.sql
-  timeout -s KILL 1200 xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -noappdomain -nologo "$@" 2>&1 | tee /tmp/xunit-$$.log
+  timeout -s KILL 600 xvfb-run -a mono "$RUNNER" tests/modLogistica.Tests/bin/Debug/net48/modLogistica.Tests.dll -noshadow -noappdomain -nologo "$@" 2>&1 | tee /tmp/xunit-$$.log
   rc=${PIPESTATUS[0]}
   grep -q "=== TEST EXECUTION SUMMARY ===" /tmp/xunit-$$.log && break
   echo "The test run ended without its summary (exit code $rc); running it again."
