@@ -229,15 +229,14 @@ Public Class FrmHojaRutaLiquidar
             ' Marking No Paga sets this invoice's receipt line to 0. Clearing the mark sets it
             ' back to the invoice total plus the credit lines' subtotals. Example: 1000 + (-150)
             ' = 850. When no receipt line has this factura_id, no amount is changed.
+            Dim reciboLinea As recibo_linea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id)
             If Cls.HojaRutaComprobante.v_ACtaCte Then
-                Dim reciboLinea As recibo_linea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id)
                 If reciboLinea IsNot Nothing Then reciboLinea.importe = 0
 
             Else
                 Dim diferencia As Decimal = Cls.HojaRutaComprobante.Factura.lst_FacturaLinea.Where(Function(fl) fl.CredDeb.factura_linea_id > 0).Select(Function(fl) fl.CredDeb.Cred_Deb_Linea.v_SubtotalReal).Sum
                 Dim precioRecibo As Decimal = 0
                 precioRecibo = Cls.HojaRutaComprobante.Factura.v_TotalFactura + diferencia
-                Dim reciboLinea As recibo_linea = Cls.HojaRutaComprobante.Recibo.lst_ReciboLinea.Find(Function(x) x.factura_id = Cls.HojaRutaComprobante.factura_id)
                 If reciboLinea IsNot Nothing Then reciboLinea.importe = precioRecibo
             End If
 

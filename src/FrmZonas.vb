@@ -184,7 +184,7 @@ Public Class FrmZonas
                 Dim antDescripcion As String = .descripcion
                 Dim antImporte = .importe
                 Dim antUsuario = .usuario_id
-                Dim antDefecto As Boolean = .vEsZonaDefecto
+                Dim antAdicionales As String = .adicionales
                 ' Hex of ToArgb keeps the alpha byte, so opaque red is stored as "FFFF0000", not
                 ' "FF0000".
                 .color = Hex(pnlColor.BackColor.ToArgb)
@@ -217,7 +217,7 @@ Public Class FrmZonas
                     .descripcion = antDescripcion
                     .importe = antImporte
                     .usuario_id = antUsuario
-                    .setAdicional("zona_defecto", CStr(IIf(antDefecto, "1", "0")))
+                    .adicionales = antAdicionales
                     MessageBox.Show(ex.Message)
                 End Try
             End With
