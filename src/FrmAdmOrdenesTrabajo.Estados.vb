@@ -239,7 +239,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
     Private Function sePuedenFinalizar(Optional ByRef lstO As List(Of orden) = Nothing, Optional ByVal ServicioAgil As Boolean = False) As Boolean
         ' With no selection, nothing is checked and False is returned.
         If dgvOTrabajo.SelectedRows.Count > 0 Then
-            If lstO Is Nothing Then lstO = New List(Of orden)
+            If lstO Is Nothing Then lstO = New List(Of orden) Else lstO.Clear()
             For Each r As DataGridViewRow In dgvOTrabajo.SelectedRows
                 Cls.Orden = DirectCast(r.DataBoundItem, orden)
                 lstO.Add(Cls.Orden)
@@ -260,7 +260,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
 
     Private Function sePuedenSupervisar(Optional ByRef lstO As List(Of orden) = Nothing, Optional ByVal ServicioAgil As Boolean = False) As Boolean
         If dgvOTrabajo.SelectedRows.Count > 0 Then
-            If lstO Is Nothing Then lstO = New List(Of orden)
+            If lstO Is Nothing Then lstO = New List(Of orden) Else lstO.Clear()
             For Each r As DataGridViewRow In dgvOTrabajo.SelectedRows
                 Cls.Orden = DirectCast(r.DataBoundItem, orden)
                 lstO.Add(Cls.Orden)
@@ -280,11 +280,12 @@ Partial Public Class FrmAdmOrdenesTrabajo
 
     Private Function sePuedenIniciar(Optional ByRef lstO As List(Of orden) = Nothing, Optional ByVal ServicioAgil As Boolean = False) As Boolean
         If dgvOTrabajo.SelectedRows.Count > 0 Then
-            If lstO Is Nothing Then lstO = New List(Of orden)
+            If lstO Is Nothing Then lstO = New List(Of orden) Else lstO.Clear()
             For Each r As DataGridViewRow In dgvOTrabajo.SelectedRows
                 ' Leaves Cls.Orden set to the last selected row's order. Callers read
-                ' Cls.Orden.Vehiculo for the single-order confirmation text. The list is appended
-                ' to, never cleared, and Nothing is replaced with a new list.
+                ' Cls.Orden.Vehiculo for the single-order confirmation text. The list is cleared
+                ' first, so the recheck after confirming does not add the orders twice, and
+                ' Nothing is replaced with a new list.
                 Cls.Orden = DirectCast(r.DataBoundItem, orden)
                 lstO.Add(Cls.Orden)
             Next
