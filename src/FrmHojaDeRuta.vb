@@ -119,8 +119,8 @@ Public Class FrmHojaDeRuta
     End Sub
 
     Private Sub CerrarTodo()
-        cbxVehiculo.Enabled = True
-        cbxChofer.Enabled = True
+        cbxVehiculo.Enabled = False
+        cbxChofer.Enabled = False
     End Sub
 
     Private Sub btnAsignar_Click(sender As Object, e As EventArgs) Handles btnAsignar.Click
