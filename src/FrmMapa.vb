@@ -71,7 +71,8 @@ Public Class FrmMapa
 
             Dim pl As New GMapPolygon(lstPuntos, Zona.nombre)
 
-            PintarZona(ConvertToRbg(Zona.HtmlColor))
+            pl.Fill = New SolidBrush(Color.FromArgb(50, ConvertToRbg(Zona.HtmlColor)))
+            pl.Stroke = New Pen(ConvertToRbg(Zona.HtmlColor))
             MarkerOverlay.Polygons.Add(pl)
 
         Next

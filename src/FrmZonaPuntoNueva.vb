@@ -146,7 +146,8 @@ Public Class FrmZonaPuntoNueva
                 VerticesPoligono.Add(p)
             Next
             Dim nuevozona As New GMapPolygon(VerticesPoligono, zon.nombre)
-            PintarZona(ConvertToRbg(zon.HtmlColor))
+            nuevozona.Fill = New SolidBrush(Color.FromArgb(50, ConvertToRbg(zon.HtmlColor)))
+            nuevozona.Stroke = New Pen(ConvertToRbg(zon.HtmlColor))
             MarkerOverlay.Polygons.Add(nuevozona)
         Next
     End Sub
