@@ -87,6 +87,7 @@ Public Class FrmZonaPuntoNueva
             .MapProvider = GoogleMapProvider.Instance
             .DragButton = MouseButtons.Left
             .Overlays.Add(polygons)
+            .Overlays.Add(MarkerOverlay)
 
             If polygon Is Nothing Then
                 .Position = puntoLatLng
