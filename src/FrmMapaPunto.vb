@@ -80,9 +80,9 @@ Public Class FrmMapaPunto
         pnlCabecera.BackColor = Color.FromArgb(255, 228, 19)
         Text = "Localización del vehículo"
 
-        ' The button is shown when the flag is True, which is the default for the parameterless
+        ' The button is hidden when the flag is True, which is the default for the parameterless
         ' constructor.
-        btnAtras.Visible = ocultarBtnAtras
+        btnAtras.Visible = Not ocultarBtnAtras
 
         Dim punto As New PointLatLng
 
