@@ -522,10 +522,12 @@ Public Class FrmHojaRutaCeramica
         If e.RowIndex > -1 AndAlso e.ColumnIndex = Me.checkZonaCol.Index Then
 
             ' The grid is read-only, so the tick is flipped here in code, and the orders are
-            ' reloaded on each click.
+            ' reloaded unticked on each click, so the ticked ones leave the summary first.
             Me.dgvZonas.Rows(e.RowIndex).Cells(checkZonaCol.Index).Value = Not Me.dgvZonas.Rows(e.RowIndex).Cells(checkZonaCol.Index).Value
+            For Each oe In Cls.lstOrdenesDeEntregaAsignadas.ToList : Cls.OrdenDeEntrega = oe : Cls.RestarOrdenDeEntrega() : Next
 
             Me.CargarOrdenesDeEntregaPendientes()
+            bgsResumen.ResetBindings(False)
         End If
     End Sub
 
