@@ -249,13 +249,13 @@ Public Class FrmHojaRutaCeramica
                         .SelectionForeColor = colSelBack
                     End With
                 End If
-                ' Unticking replaces the order with its entry from the Original list, matched by
-                ' id, at the same index. The grid row then points to that object, so quantity
-                ' edits made while it was ticked do not carry over.
+                ' Unticking replaces the order with a copy of its entry from the Original list,
+                ' matched by id, at the same index. The grid row then points to that copy, so
+                ' quantity edits made while it was ticked do not carry over.
                 Dim idx = Cls.lstOrdenesDeEntregaPendientesParaDomicilio.IndexOf(Cls.OrdenDeEntrega)
                 Dim oeid = Cls.OrdenDeEntrega.id
                 Cls.OrdenDeEntrega = (From oe As orden_entrega In Cls.lstOrdenesDeEntregaPendientesParaDomicilioOriginal
-                                      Where oe.id = oeid Select oe).FirstOrDefault
+                                      Where oe.id = oeid Select oe.Clone()).FirstOrDefault
 
 
                 ' The lines go into a new list. A line removed later through the quantity dialog
