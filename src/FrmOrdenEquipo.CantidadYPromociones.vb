@@ -219,7 +219,7 @@ Partial Public Class FrmOrdenEquipo
             End If
 
             'pedir cantidades
-            Dim cantidad As Integer = 0
+            Dim cantidad As Decimal = 0
             ' A line of exactly 1 is removed without asking for a quantity.
             If cant <> 1 Then
                 cantidad = ClsProductoExistencia.SolicitarCantidades(npe, tipoInputLinea, True, cant, "Indique la cantidad a quitar:")
