@@ -316,7 +316,7 @@ Partial Public Class FrmOrdenEquipo
                 tempOpValstk.cantidad = cantidad_quitar
 
                 ' Only the removed part is marked "D", and only when the unit was never saved. A
-                ' saved unit keeps its clone unmarked and clears entero, which raises the warning.
+                ' saved unit is left as it is and clears entero, which raises the warning.
                 With tempOpValstk
                     If .id = 0 Then
                         .EstadoFila = "D"
@@ -325,17 +325,19 @@ Partial Public Class FrmOrdenEquipo
                     End If
                 End With
 
-                ' Example: current 10, remove 3. The first unit keeps 7 and a clone of 3 is added
-                ' to the order. At 0, the first unit itself is marked "D".
-                lst.First.cantidad = cantidadActual - cantidad_quitar 'para que quede lo que no se le quita
-                ' Keeps ProductoCantidad in step with the reduced line quantity.
-                lst.First.ProductoCantidad.cantidad = lst.First.cantidad
-                If lst.First.cantidad = 0 Then
-                    lst.First.EstadoFila = "D"
+                If entero Then
+                    ' Example: current 10, remove 3. The first unit keeps 7 and a clone of 3 is added
+                    ' to the order. At 0, the first unit itself is marked "D".
+                    lst.First.cantidad = cantidadActual - cantidad_quitar 'para que quede lo que no se le quita
+                    ' Keeps ProductoCantidad in step with the reduced line quantity.
+                    lst.First.ProductoCantidad.cantidad = lst.First.cantidad
+                    If lst.First.cantidad = 0 Then
+                        lst.First.EstadoFila = "D"
+                    End If
+
+
+                    Cls.Orden.lst_OrdenProducto_stk.Add(tempOpValstk) 'lo que se quita y no se quiere
                 End If
-
-
-                Cls.Orden.lst_OrdenProducto_stk.Add(tempOpValstk) 'lo que se quita y no se quiere
             End If
         End If
 
