@@ -173,9 +173,9 @@ Partial Public Class FrmPresupuestoEquipo
         With Cls.PresupuestoLinea
             ' The menu rules are checked again here because a double click on the grid reaches
             ' this handler without opening the menu.
-            If (Cls.SePuedeModificarLinea AndAlso .trabajo_precio_id > 0 AndAlso .TrabajoPrecio.marca.ToUpper.Contains("DESCRIPCION MODIFICABLE")) _
+            If Cls.SePuedeModificarLinea AndAlso ((.trabajo_precio_id > 0 AndAlso .TrabajoPrecio.marca.ToUpper.Contains("DESCRIPCION MODIFICABLE")) _
               Or (.promocion_linea_id > 0 AndAlso .producto_id = 0 AndAlso .trabajo_precio_id = 0) _
-              Or modServicios.ClsPresupuesto.ProductoModificable(.Producto) Then
+              Or modServicios.ClsPresupuesto.ProductoModificable(.Producto)) Then
 
                 Dim frmIngreso As New FrmIngresar("Indique la nueva descripción para:  " & Cls.PresupuestoLinea.vDescripcionOriginal & ".", "Descripción", Cls.PresupuestoLinea.descripcion, "S", Nothing, True, True)
                 ClsEstilo.AplicarEstilo(frmIngreso, ClsVariablesSesion.Instancia)

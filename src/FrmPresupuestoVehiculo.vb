@@ -643,8 +643,8 @@ Public Class FrmPresupuestoVehiculo
         With Cls.PresupuestoLinea
             ' This is reached from a double-click too, and a double-click skips the menu's
             ' enabling rules, so the editable conditions are checked again here.
-            If (Cls.SePuedeModificarLinea AndAlso .trabajo_precio_id > 0 AndAlso .TrabajoPrecio.marca.ToUpper.Contains("DESCRIPCION MODIFICABLE")) Or
-                    (.promocion_linea_id > 0 AndAlso (.producto_id = 0 AndAlso .trabajo_precio_id = 0)) Or modServicios.ClsPresupuesto.ProductoModificable(.Producto) Then
+            If Cls.SePuedeModificarLinea AndAlso ((.trabajo_precio_id > 0 AndAlso .TrabajoPrecio.marca.ToUpper.Contains("DESCRIPCION MODIFICABLE")) Or
+                    (.promocion_linea_id > 0 AndAlso (.producto_id = 0 AndAlso .trabajo_precio_id = 0)) Or modServicios.ClsPresupuesto.ProductoModificable(.Producto)) Then
 
                 Dim new_descripcion As New FrmIngresar("Indique la nueva descripción para:  " & Cls.PresupuestoLinea.vDescripcionOriginal & ".", "Descripción", Cls.PresupuestoLinea.descripcion, "S", 0, True, True)
                 ClsEstilo.AplicarEstilo(new_descripcion, ClsVariablesSesion.Instancia)
