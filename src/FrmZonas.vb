@@ -155,6 +155,9 @@ Public Class FrmZonas
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
+        ' Points cleared and not saved are read again from the database.
+        Cls.Zona.lstZonaPunto = Nothing
+        VerificarZona()
         CerrarTodo()
 
     End Sub
