@@ -800,13 +800,16 @@ Public Class FrmPedidosMapa
             End If
         Next
 
-        ' Once hidden, these columns stay hidden for the life of the form, because nothing here
-        ' sets them visible again.
+        ' The columns are hidden while no listed order has articles, and shown again when one has.
         If Not lstPedidos.Exists(Function(x) x.vTotalArticulos > 0) Then
             colTotalPedido.Visible = False
+        Else
+            colTotalPedido.Visible = True
         End If
         If Not lstPedidos.Exists(Function(x) x.vTotalArticulos > 0) Then
             colCantArticulos.Visible = False
+        Else
+            colCantArticulos.Visible = True
         End If
     End Sub
 
