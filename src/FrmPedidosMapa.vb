@@ -552,11 +552,12 @@ Public Class FrmPedidosMapa
             If Not (gMarkerSel Is Nothing) Then
                 ExisteGmarkerSel = DirectCast(gMarkerSel.Tag, pedido).id
             End If
-            ' Same order as the previous tick: toggle its marker.
+            ' Same order as the previous tick: toggle its marker, found by order and place, so the
+            ' order's address marker is left alone.
             If ExisteGmarkerSel = pedidoSeleccionado.id Then
                 marcadorIntermitente = (From m In capaPuntos.Markers
                                         Let GoogleMarker = DirectCast(m, Markers.GMarkerGoogle)
-                                        Where DirectCast(GoogleMarker.Tag, pedido).id = DirectCast(gMarkerSel.Tag, pedido).id
+                                        Where DirectCast(GoogleMarker.Tag, pedido).id = DirectCast(gMarkerSel.Tag, pedido).id AndAlso GoogleMarker.Position.Equals(gMarkerSel.Position)
                                         Select GoogleMarker
                                         ).FirstOrDefault()
                 If Not marcadorIntermitente Is Nothing Then
@@ -584,7 +585,7 @@ Public Class FrmPedidosMapa
 
                     marcadorIntermitente = (From m In capaPuntos.Markers
                                             Let GoogleMarker = DirectCast(m, Markers.GMarkerGoogle)
-                                            Where DirectCast(GoogleMarker.Tag, pedido).id = DirectCast(gMarkerSel.Tag, pedido).id
+                                            Where DirectCast(GoogleMarker.Tag, pedido).id = DirectCast(gMarkerSel.Tag, pedido).id AndAlso GoogleMarker.Position.Equals(gMarkerSel.Position)
                                             Select GoogleMarker
                                             ).FirstOrDefault()
                     If marcadorIntermitente Is Nothing Then
