@@ -941,11 +941,13 @@ Public Class FrmPedidosMapa
     End Sub
 
     ''' <summary>
-    ''' The grid is read-only, so the checkboxes are toggled here in code. This relies on
-    ''' SelectionChanged having already set vendedorZonaSelec to the clicked row.
+    ''' The grid is read-only, so the checkboxes are toggled here in code, on the clicked row.
+    ''' vendedorZonaSelec is set to it again, as CargarCantClientesVisit leaves it on the single
+    ''' checked row.
     ''' </summary>
     Private Sub dgvVendedores_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvVendedorZona.CellClick
         If dgvVendedorZona.Rows.Count > 0 AndAlso Not dgvVendedorZona.CurrentRow Is Nothing AndAlso e.RowIndex > -1 Then
+            vendedorZonaSelec = dgvVendedorZona.Rows(e.RowIndex).DataBoundItem
             If e.ColumnIndex = VendedorCheckCol.Index Then
                 vendedorZonaSelec.vCheck = Not vendedorZonaSelec.vCheck
 
