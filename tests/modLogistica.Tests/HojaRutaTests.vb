@@ -195,6 +195,8 @@ Partial Public Class HojaRutaTests
         Next
         Dim frm As New FrmHojaDeRuta(hoja_ruta.FillListByFecha(Date.Today, Conn()).Single(Function(h) h.id = hr.id), True)
         frm.Show()
+        Assert.False(frm.cbxVehiculo.Enabled)
+        Assert.False(frm.cbxChofer.Enabled)
         frm.dgvFactAsignados.CurrentCell = frm.dgvFactAsignados.Rows(0).Cells(0)
         frm.btnEliminar.PerformClick()
         frm.dgvFactNoAsignados.CurrentCell = frm.dgvFactNoAsignados.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, factura).id = f2.id).Cells(0)

@@ -61,19 +61,21 @@ Public Class VariantesTests
         Return z
     End Function
 
-    ''' <summary>A pending home-delivery order of branch 1 for the client branch: one line of qty units of a new product, due today.</summary>
-    Private Function NuevaOrden(cs As cliente_sucursal, qty As Decimal) As orden_entrega
+    ''' <summary>A pending home-delivery order of branch 1 for the client branch, due today: one line per quantity given, each of a new product.</summary>
+    Private Function NuevaOrden(cs As cliente_sucursal, ParamArray qtys() As Decimal) As orden_entrega
         Dim entidadId = CInt(Campo("SELECT entidad_id FROM cliente WHERE id = @p0", cs.cliente_id))
-        Dim p As New producto With {.descripcion = "Baldosa " & Cod()}
-        p.Insert(conn, Nothing)
         Dim f As New factura With {.entidad_id = entidadId, .cliente_sucursal_id = cs.id, .sucursal_id = 1, .fecha = Date.Today}
         f.Insert(conn, Nothing)
-        Dim fl As New factura_linea With {.factura_id = f.id, .producto_id = p.id, .cantidad = qty, .descripcion = p.descripcion}
-        fl.Insert(conn, Nothing)
         Dim oe As New orden_entrega With {.entidad_id = entidadId, .nro_orden = "0001-" & Cod(), .sucursal_id = 1, .usuario_id = 1, .fechahora = Now, .fecha_entrega = Date.Today}
         oe.Insert(conn, Nothing)
-        Call New orden_entrega_linea With {.orden_entrega_id = oe.id, .factura_linea_id = fl.id, .producto_id = p.id, .cantidad = qty, .descripcion = p.descripcion,
-                                           .tipo_entrega = "ENTREGA A DOMICILIO", .fecha_entrega = Date.Today}.Insert(conn, Nothing)
+        For Each qty In qtys
+            Dim p As New producto With {.descripcion = "Baldosa " & Cod()}
+            p.Insert(conn, Nothing)
+            Dim fl As New factura_linea With {.factura_id = f.id, .producto_id = p.id, .cantidad = qty, .descripcion = p.descripcion}
+            fl.Insert(conn, Nothing)
+            Call New orden_entrega_linea With {.orden_entrega_id = oe.id, .factura_linea_id = fl.id, .producto_id = p.id, .cantidad = qty, .descripcion = p.descripcion,
+                                               .tipo_entrega = "ENTREGA A DOMICILIO", .fecha_entrega = Date.Today}.Insert(conn, Nothing)
+        Next
         Return oe
     End Function
 
@@ -199,6 +201,47 @@ Public Class VariantesTests
         Assert.Equal(Date.Today, hr.fechahora.Date)
         Assert.Equal(5D, CDec(Campo("SELECT SUM(rl.cantidad) FROM hoja_ruta_comprobante h JOIN remito_linea rl ON rl.remito_id = h.remito_id WHERE h.hoja_ruta_id = @p0", hr.id)))
         Assert.False(Pendiente(oe))
+    End Sub
+
+    ''' <summary>The totals that the summary grid shows for the order's products, smallest first.</summary>
+    Private Shared Function Resumen(frm As FrmHojaRutaCeramica, oe As orden_entrega) As Decimal()
+        Return frm.dgvResumen.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, resumen_producto)).
+            Where(Function(r) r.lstOrdenesEntregaIdsAfectadas.Contains(oe.id)).Select(Function(r) r.totalSeleccionado).OrderBy(Function(x) x).ToArray
+    End Function
+
+    <Fact>
+    Public Sub Ceramica_una_zona_tildada_saca_las_ordenes_del_resumen_y_destildar_devuelve_la_linea_quitada()
+        Dim z = NuevaZona(-29.6, -62.6)
+        ClsEnumerados.Instancia.lstZona = Nothing
+        Dim oe = NuevaOrden(NuevaSucursalCliente(-29.6, -62.6, z.id), 3, 4)
+        Using frm As New FrmHojaRutaCeramica(ClsVariablesSesion.Instancia)
+            frm.Show()
+            Tildar(frm, oe)
+            Assert.Equal({3D, 4D}, Resumen(frm, oe))
+            ' Find 9: a zone click reloads the zone's orders unticked and takes them out of the summary.
+            Dim filaZona = frm.dgvZonas.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, zona).id = z.id)
+            frm.dgvZonas.CurrentCell = filaZona.Cells(frm.checkZonaCol.Index)
+            Invocar(frm, "dgvZonas_CellClick", frm.dgvZonas, New DataGridViewCellEventArgs(frm.checkZonaCol.Index, filaZona.Index))
+            Assert.Equal({oe.id}, frm.dgvOE.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, orden_entrega).id).ToArray)
+            Assert.False(CBool(frm.dgvOE.Rows(0).Cells(frm.checkCol.Index).Value))
+            Assert.Empty(Resumen(frm, oe))
+            Tildar(frm, oe)
+            Assert.Equal({3D, 4D}, Resumen(frm, oe))
+            ' Find 12: after an untick and a tick, a line set to 0 leaves the order, and the next untick brings it back.
+            Tildar(frm, oe) : Tildar(frm, oe)
+            frm.dgvDetalleOE.CurrentCell = frm.dgvDetalleOE.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, orden_entrega_linea).cantidad = 4D).Cells(0)
+            Invocar(frm, "cmsDetalle_Opening", frm.cmsDetalle, New ComponentModel.CancelEventArgs)
+            Conducir(Of modFunciones.FrmIngresar)(Sub() frm.btnSeleccionarCantDetalle.PerformClick(),
+                                                  Sub(ing)
+                                                      ing.txtValor.Text = "0"
+                                                      ing.btnAceptar.PerformClick()
+                                                  End Sub)
+            Assert.Equal(1, frm.dgvDetalleOE.RowCount)
+            Assert.Equal({3D}, Resumen(frm, oe))
+            Tildar(frm, oe) : Tildar(frm, oe)
+            Assert.Equal(2, frm.dgvDetalleOE.RowCount)
+            Assert.Equal({3D, 4D}, Resumen(frm, oe))
+        End Using
     End Sub
 
     <Fact>
