@@ -26,6 +26,8 @@ Public Class MapasTests
         Assert.Equal(New Point(30, 40), frm.Location)
 
         frm.Show()
+        ' Opened from the menu, the back button stays hidden (find 5).
+        Assert.False(frm.btnAtras.Visible)
         Dim mapa = frm.myMap
         Dim auto = mapa.Overlays.First.Markers.Last
         Dim desde = mapa.FromLatLngToLocal(auto.Position)

@@ -156,14 +156,51 @@ Public Class VentasTests
         ped.Insert(Conn, Nothing)
         Call New pedido_linea With {.pedido_id = ped.id, .cantidad = 3, .precio = 10}.Insert(Conn, Nothing)
         Call New pedido With {.cliente_sucursal_id = cs.id, .vendedor_id = vend.id, .fechahora = Today.AddHours(11), .latitud = -31.43, .longitud = -64.2}.Insert(Conn, Nothing)
+        ' The zone is the seller's, so the seller's row alone checked shows the visit info; the other seller has no zone.
+        z.usuario_id = vend.id : z.Update(Conn, Nothing)
+        ClsEnumerados.Instancia.lstZonaTodas = Nothing
+        Dim otro As New usuario With {.nombre = "Otro", .apellido = "Dor" & z.id, .login = "o" & z.id}
+        otro.Insert(Conn, Nothing)
+        Call New pedido With {.cliente_sucursal_id = cs.id, .vendedor_id = otro.id, .fechahora = Today.AddHours(12)}.Insert(Conn, Nothing)
 
         Using frm As New FrmPedidosMapa
             frm.Show()
             frm.dtpDesde.Value = Today : frm.dtpHasta.Value = Today
             Dialogos.Responder(DialogResult.OK, Sub() frm.btnBuscar.PerformClick())
-            Dim fila = frm.dgvVendedorZona.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(frm.VendedorNombreCol.Index).Value) = vend.AyN)
+            Dim filaDe = Function(v As usuario) frm.dgvVendedorZona.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(frm.VendedorNombreCol.Index).Value) = v.AyN)
+            Dim fila = filaDe(vend)
             Assert.Equal(1, CInt(fila.Cells(frm.VendedorPedidosConGPSCol.Index).Value))
             Assert.Equal(1, CInt(fila.Cells(frm.VendedorVisitasConGPSCol.Index).Value))
+
+            ' A click on the current cell leaves it current, as the mouse does.
+            Dim clic = Sub(f As DataGridViewRow, col As DataGridViewColumn)
+                           If f.DataGridView.CurrentCell IsNot f.Cells(col.Index) Then f.DataGridView.CurrentCell = f.Cells(col.Index)
+                           GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.DataGridView, {New DataGridViewCellEventArgs(col.Index, f.Index)})
+                       End Sub
+            Dim marcado = Function(v As usuario) CBool(filaDe(v).Cells(frm.VendedorCheckCol.Index).Value)
+            ' The total and quantity columns, hidden while only the visit is listed, show with the order's articles (find 19).
+            clic(filaDe(otro), frm.VendedorCheckCol)
+            Assert.False(frm.colTotalPedido.Visible)
+            clic(fila, frm.VendedorCheckCol)
+            Assert.True(frm.colTotalPedido.Visible)
+            Assert.True(frm.colCantArticulos.Visible)
+            ' Unticking the other seller leaves the seller's row the single ticked one; a new click on the same
+            ' cell ticks the other seller again, not the seller (find 21).
+            clic(filaDe(otro), frm.VendedorCheckCol)
+            Assert.True(frm.gbxInfoVisitas.Visible)
+            clic(filaDe(otro), frm.VendedorCheckCol)
+            Assert.True(marcado(otro))
+            Assert.True(marcado(vend))
+
+            ' With the order's address shown, the blink of the selected order leaves the address marker on the map (find 20).
+            Dim filaPed = frm.dgvPedidosZonasVarias.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, pedido).id = ped.id)
+            clic(filaPed, frm.PedidoMostrarDireccionCol)
+            For i = 1 To 4
+                GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.Timer1, {EventArgs.Empty})
+            Next
+            Dim posiciones = frm.myMap.Overlays.Distinct.SelectMany(Function(o) o.Markers).Select(Function(m) m.Position).ToList
+            Assert.Contains(New GMap.NET.PointLatLng(-31.42, -64.19), posiciones)
+            Assert.Contains(New GMap.NET.PointLatLng(-31.41, -64.18), posiciones)
         End Using
     End Sub
 

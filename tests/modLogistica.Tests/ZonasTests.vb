@@ -94,6 +94,21 @@ Public Class ZonasTests
             Dialogos.Responder(DialogResult.OK, Sub() frm.btnGuardar.PerformClick())
             Assert.Equal("Norte 2", Campo("SELECT nombre FROM zona WHERE codigo = @p0", c))
 
+            ' Polygon points deleted and then cancelled come back (find 17).
+            For i = 1 To 3
+                EntidadBase.Ejecutar("INSERT INTO zona_punto (id, zona_id, latitud, longitud) VALUES (@p0, @p1, @p2, -64.1)", conn, Nothing, i, z.id, -31.4 - i * 0.01)
+            Next
+            Dim zg = CType(enGrilla(frm).DataBoundItem, zona)
+            zg.lstZonaPunto = Nothing
+            frm.txtbuscar.Text = c : frm.btnBuscar.PerformClick()
+            Assert.Equal("Poligono de 3 vertices", frm.lblPoligono.Text)
+            frm.btnEditar.PerformClick()
+            Dialogos.Responder(DialogResult.Yes, Sub() frm.btnEliminarPoligono.PerformClick())
+            Assert.Equal("Poligono de 0 vertices", frm.lblPoligono.Text)
+            frm.btnCancelar.PerformClick()
+            Assert.Equal(3, zg.lstZonaPunto.Count)
+            Assert.Equal("Poligono de 3 vertices", frm.lblPoligono.Text)
+
             ' Deleted from the whole list, it leaves the grid.
             frm.txtbuscar.Text = "" : frm.btnBuscar.PerformClick()
             frm.dgvZonas.CurrentCell = enGrilla(frm).Cells(frm.fecha_celebracion.Index)
