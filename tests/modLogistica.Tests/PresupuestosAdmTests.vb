@@ -32,8 +32,8 @@ Public Class PresupuestosAdmTests
                                 End Sub)
     End Function
 
-    ''' <summary>A saved quote of the client with one job line: for a vehicle, or (equipo) for equipment.</summary>
-    Private Function NuevoPresupuesto(cli As cliente, precio As Decimal, Optional equipo As Boolean = False) As presupuesto
+    ''' <summary>A saved quote of the client with one job line (and the product's line when given): for a vehicle, or (equipo) for equipment.</summary>
+    Private Function NuevoPresupuesto(cli As cliente, precio As Decimal, Optional equipo As Boolean = False, Optional producto As producto = Nothing) As presupuesto
         Dim c As New ClsPresupuesto
         c.Presupuesto.Cliente = cli
         If equipo Then
@@ -52,6 +52,7 @@ Public Class PresupuestosAdmTests
                                                     t.descripcion = "Alineación"
                                                     t.precio_vta = precio
                                                 End Sub), Nothing, 1)
+        If producto IsNot Nothing Then c.AgregarLinea(Nothing, producto, 2)
         c.IniciarTrn()
         If equipo Then c.PersistirPresupuestoEquipo() Else c.PersistirPresupuestoVehiculo()
         c.gettrn.Commit()
@@ -170,7 +171,12 @@ Public Class PresupuestosAdmTests
     <Fact>
     Public Sub Cargar_orden_de_trabajo_desde_el_presupuesto_la_guarda_con_sus_lineas()
         For Each equipo In {False, True}
-            Dim p = NuevoPresupuesto(NuevoCliente(), 500, equipo)
+            Dim pr = Nuevo(Of producto)(Sub(x)
+                                            x.descripcion = "Aceite " & Codigo()
+                                            x.cod_bar = Codigo()
+                                            x.MarKa = "DESCRIPCION MODIFICABLE"
+                                        End Sub)
+            Dim p = NuevoPresupuesto(NuevoCliente(), 500, equipo, pr)
             Dim vistos As List(Of String)
             If equipo Then
                 Dim frm = AbrirEquipos(p)
@@ -183,11 +189,20 @@ Public Class PresupuestosAdmTests
                 frm.Close()
             End If
             CerrarReportes()
-            Dim o = EntidadBase.FillOne(Of orden)("SELECT o.* FROM orden o JOIN orden_trabajo t ON t.orden_id = o.id WHERE t.presupuesto_linea_id = @p0", conn, Nothing, p.lstPresupuestoLinea.Single.id)
+            Dim o = EntidadBase.FillOne(Of orden)("SELECT o.* FROM orden o JOIN orden_trabajo t ON t.orden_id = o.id WHERE t.presupuesto_linea_id = @p0", conn, Nothing, p.lstPresupuestoLinea.Single(Function(l) l.trabajo_precio_id > 0).id)
             Assert.True(o IsNot Nothing, String.Join(" | ", vistos))
             Assert.Equal(p.entidad_id, o.cliente_id)
             Assert.Equal(If(equipo, p.equipo_id, p.vehiculo_id), If(equipo, o.equipo_id, o.vehiculo_id))
             Assert.False(presupuesto.FillById(p.id, conn).vPendiente)
+            ' The order took the modifiable product line too: a double click on it in the quote's editor asks for no new description (find 16).
+            Dim ed As Form = If(equipo, New FrmPresupuestoEquipo(presupuesto.FillById(p.id, conn), True), CType(New FrmPresupuestoVehiculo(presupuesto.FillById(p.id, conn), True), Form))
+            ed.Show()
+            Dim dgv = CType(ed.Controls.Find("dgvPresupuestoLinea", True).Single, DataGridView)
+            Dim fila = dgv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, presupuesto_linea).producto_id = pr.id)
+            dgv.CurrentCell = fila.Cells("colDescripcion")
+            Assert.Empty(Dialogos.Responder(DialogResult.OK, Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})))
+            Assert.Equal(pr.descripcion, fila.Cells("colDescripcion").FormattedValue)
+            ed.Close()
         Next
     End Sub
 
