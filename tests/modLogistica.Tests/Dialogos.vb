@@ -11,8 +11,7 @@ Public Class Dialogos
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form).ToList
                                    If previos.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
-                                   Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   vistos.Add(f.Text & ": " & If(msg IsNot Nothing, CStr(msg.GetValue(f)), String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
+                                   vistos.Add(Texto(f))
                                    f.DialogResult = respuesta
                                    f.Close()
                                Next
@@ -25,5 +24,11 @@ Public Class Dialogos
             t.Dispose()
         End Try
         Return vistos
+    End Function
+
+    ''' <summary>The dialog's caption and text (a message box's message, else its controls' texts).</summary>
+    Public Shared Function Texto(f As Form) As String
+        Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return f.Text & ": " & If(msg IsNot Nothing, CStr(msg.GetValue(f)), String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
     End Function
 End Class

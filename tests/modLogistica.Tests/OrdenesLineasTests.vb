@@ -420,8 +420,17 @@ Partial Public Class OrdenesTests
         Contestar(Sub() frm.btnBuscarProductoStk.PerformClick(), Nothing, "3")
         Fila(frm.dgvLineas, 0, pStk.id)
         Contestar(Sub() frm.btnProductoStk.PerformClick(), Nothing)
-        Fila(frm.dgvLineas, 0, pCant.id)
-        Contestar(Sub() frm.btnModificarCantidad.PerformClick(), Nothing, "1")
+        ' With decimal quantities, Quitar takes 0,5 of the 3 (find 15) and Modificar cantidad another 0,5.
+        Ajustar("PRODUCTO CANTIDAD CON DECIMALES", "SI")
+        Try
+            Fila(frm.dgvLineas, 0, pCant.id)
+            Contestar(Sub() frm.btnQuitar.PerformClick(), Nothing, "0,5")
+            Fila(frm.dgvLineas, 0, pCant.id)
+            Assert.Equal(2.5D, CDec(frm.dgvLineas.CurrentRow.Cells(frm.colCantidad.Index).Value))
+            Contestar(Sub() frm.btnModificarCantidad.PerformClick(), Nothing, "0,5")
+        Finally
+            Ajustar("PRODUCTO CANTIDAD CON DECIMALES", "NO")
+        End Try
         Fila(frm.dgvLineas, 0, pCant.id)
         Contestar(Sub() frm.btnDescuento.PerformClick(), dto)
         Dim vistos = Contestar(Sub() frm.btnAceptar.PerformClick(), Nothing)

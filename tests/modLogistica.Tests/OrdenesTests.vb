@@ -100,9 +100,9 @@ Public Class OrdenesTests
         Assert.Equal(1, frm.dgvOTrabLinea.Rows.Count)
         frm.Close()
     End Sub
-    ''' <summary>Runs the action; the first modal form of type T that opens is handed to manejar, every other modal is answered with the answer given.</summary>
-    Private Shared Sub ConModal(Of T As Form)(manejar As Action(Of T), respuesta As DialogResult, accion As Action)
-        Dim previos = Application.OpenForms.Cast(Of Form).ToList
+    ''' <summary>Runs the action; the first modal form of type T that opens is handed to manejar, every other modal is answered with the answer given (their texts are returned).</summary>
+    Private Shared Function ConModal(Of T As Form)(manejar As Action(Of T), respuesta As DialogResult, accion As Action) As List(Of String)
+        Dim previos = Application.OpenForms.Cast(Of Form).ToList, vistos As New List(Of String)
         Dim hecho = False
         Dim tm As New Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
@@ -112,6 +112,7 @@ Public Class OrdenesTests
                                         hecho = True
                                         manejar(CType(f, T))
                                     Else
+                                        vistos.Add(Dialogos.Texto(f))
                                         f.DialogResult = respuesta
                                         f.Close()
                                     End If
@@ -124,7 +125,8 @@ Public Class OrdenesTests
             tm.Stop()
             tm.Dispose()
         End Try
-    End Sub
+        Return vistos
+    End Function
 
     <Fact>
     Public Sub Nueva_orden_de_vehiculo_con_un_trabajo_se_guarda_ingresada()
@@ -177,6 +179,15 @@ Public Class OrdenesTests
     Public Sub Iniciar_indicar_mecanico_finalizar_y_supervisar_siguen_los_estados()
         Dim o = NuevaOrden()
         Dim frm = Pantalla(o)
+        ' Cancelled while the confirmation is open: the recheck refuses the order, naming it once (find 2).
+        Dim vistos = ConModal(Of modFunciones.FrmConfirmar)(Sub(f)
+                                                                EntidadBase.Ejecutar("UPDATE orden SET anulado = 1 WHERE id = @p0", conn, Nothing, o.id)
+                                                                f.AcceptButton.PerformClick()
+                                                            End Sub, DialogResult.OK, Sub() frm.btnIniciarServicio.PerformClick())
+        Assert.Equal(": Orden Nro " & o.nro_orden & ": está anulada.", vistos.Single)
+        EntidadBase.Ejecutar("UPDATE orden SET anulado = 0 WHERE id = @p0", conn, Nothing, o.id)
+        frm.Close()
+        frm = Pantalla(o)
         Dialogos.Responder(DialogResult.Yes, Sub() frm.btnIniciarServicio.PerformClick())
         Assert.Equal("EN CURSO", Estado(o))
         frm.dgvOTrabajo.CurrentCell = frm.dgvOTrabajo.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, orden).id = o.id).Cells(frm.colOrdNro.Index)
