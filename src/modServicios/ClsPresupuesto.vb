@@ -152,7 +152,7 @@ Public Class ClsPresupuesto
                 .Vehiculo.lstClienteVehiculo = Nothing
             End If
             Dim vep = .VehiculoEstadoPresupuesto
-            If EnlaceAGuardar(vep.EstadoFila, vep.id) AndAlso vep.Vehiculo_estado.vDatosCargados Then
+            If EnlaceAGuardar(vep.EstadoFila, vep.id) AndAlso (vep.Vehiculo_estado.id > 0 OrElse vep.Vehiculo_estado.vDatosCargados) Then
                 If vep.Vehiculo_estado.vehiculo_id = 0 Then vep.Vehiculo_estado.vehiculo_id = .vehiculo_id
                 PersistirVueltaAuto(vep.Vehiculo_estado)
                 vep.vehiculo_estado_id = vep.Vehiculo_estado.id
