@@ -474,6 +474,14 @@ Public Class PresupuestosTests
     Public Sub Presupuesto_de_vehiculo_guarda_y_genera_la_orden_de_trabajo()
         Dim cli = NuevoCliente("Cliente ")
         Dim frm = FormVehiculo(cli, 700)
+        ' A product line besides the job: the order's product and job lines both pass the quote's check-in link.
+        Dim pr = Nuevo(Of producto)(Sub(x)
+                                        x.descripcion = "Aceite " & Codigo()
+                                        x.cod_bar = Codigo()
+                                        x.precio = 50
+                                    End Sub)
+        frm.txtProducto.Text = pr.cod_bar
+        Tecla(frm.txtProducto, Keys.Enter)
         Dim nro = frm.lblNroPresup.Text
         Dim vistos = Aceptar(Sub() frm.btnGenerarOrden.PerformClick())
         Dim p = EntidadBase.FillOne(Of presupuesto)("SELECT * FROM presupuesto WHERE nro_presupuesto = @p0", conn, Nothing, nro)
@@ -481,7 +489,9 @@ Public Class PresupuestosTests
         Dim o = EntidadBase.FillOne(Of orden)("SELECT * FROM orden WHERE cliente_id = @p0", conn, Nothing, cli.id)
         Assert.True(o IsNot Nothing, String.Join(" | ", vistos))
         Assert.Equal(p.vehiculo_id, o.vehiculo_id)
-        Assert.Equal(700D, o.v_precioTotal)
+        Assert.Equal(750D, o.v_precioTotal)
+        ' The recent check-in picked for the quote (no km loaded) is linked to the quote itself.
+        Assert.Equal(p.vehiculo_id, p.VehiculoEstadoPresupuesto.Vehiculo_estado.vehiculo_id)
         CerrarReportes()
         frm.Close()
     End Sub
